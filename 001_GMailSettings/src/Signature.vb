@@ -1,0 +1,7 @@
+''' <summary>
+''' Holds one signature text and the address it belongs to.
+''' </summary>
+Public Class Signature
+    Public Email As String
+    Public Value As String
+End Class

@@ -1,0 +1,65 @@
+Partial Class Mainform
+    Inherits System.Windows.Forms.Form
+
+    Private WithEvents WebClient1 As System.Net.WebClient
+
+    Friend WithEvents UiPanelManager1 As Janus.Windows.UI.Dock.UIPanelManager
+    Friend WithEvents uiPanel1 As Janus.Windows.UI.Dock.UIPanelGroup
+    Friend WithEvents uiPanel0 As Janus.Windows.UI.Dock.UIPanelGroup
+    Friend WithEvents uipEditor As Janus.Windows.UI.Dock.UIPanel
+    Friend WithEvents uiPanel2Container As Janus.Windows.UI.Dock.UIPanelInnerContainer
+    Friend WithEvents DropDownCommand1 As Janus.Windows.Ribbon.DropDownCommand
+    Friend WithEvents VisualStyleManager1 As Janus.Windows.Common.VisualStyleManager
+    Friend WithEvents Ribbon1 As Janus.Windows.Ribbon.Ribbon
+    Friend WithEvents RibbonTab1 As Janus.Windows.Ribbon.RibbonTab
+    Friend WithEvents rbexit As Janus.Windows.Ribbon.DropDownCommand
+    Friend WithEvents rgTools As Janus.Windows.Ribbon.RibbonGroup
+    Friend WithEvents rcmdproject As Janus.Windows.Ribbon.ButtonCommand
+    Friend WithEvents UiStatusBar1 As Janus.Windows.UI.StatusBar.UIStatusBar
+    Friend WithEvents uipNav As Janus.Windows.UI.Dock.UIPanelGroup
+    Friend WithEvents uipGroups As Janus.Windows.UI.Dock.UIPanel
+    Friend WithEvents uipGroupsContainer As Janus.Windows.UI.Dock.UIPanelInnerContainer
+    Friend WithEvents uipnEditor As Janus.Windows.UI.Dock.UIPanel
+    Friend WithEvents uipneditorContainer As Janus.Windows.UI.Dock.UIPanelInnerContainer
+    Friend WithEvents uipnGroups As Janus.Windows.UI.Dock.UIPanel
+    Friend WithEvents uipnGroupsContainer As Janus.Windows.UI.Dock.UIPanelInnerContainer
+    Friend WithEvents RibbonGroup2 As Janus.Windows.Ribbon.RibbonGroup
+    Friend WithEvents rcmdlogin As Janus.Windows.Ribbon.ButtonCommand
+    Friend WithEvents uipnSpecial As Janus.Windows.UI.Dock.UIPanel
+    Friend WithEvents uipnSpecialContainer As Janus.Windows.UI.Dock.UIPanelInnerContainer
+    Friend WithEvents uipSpecial As Janus.Windows.UI.Dock.UIPanel
+    Friend WithEvents uipSpecialContainer As Janus.Windows.UI.Dock.UIPanelInnerContainer
+    Friend WithEvents rcmdconfigcisign As Janus.Windows.Ribbon.ButtonCommand
+    Friend WithEvents rgCylaVik As Janus.Windows.Ribbon.RibbonGroup
+    Friend WithEvents rcmddeploy As Janus.Windows.Ribbon.ButtonCommand
+    Friend WithEvents rcmdstartcisign As Janus.Windows.Ribbon.ButtonCommand
+    Friend WithEvents ButtonCommand1 As Janus.Windows.Ribbon.ButtonCommand
+    Friend WithEvents rcmdimport As Janus.Windows.Ribbon.ButtonCommand
+    Friend WithEvents rcmdupdate As Janus.Windows.Ribbon.ButtonCommand
+    Friend WithEvents rcmdeditrtf As Janus.Windows.Ribbon.ButtonCommand
+    Friend WithEvents rcmdedittxt As Janus.Windows.Ribbon.ButtonCommand
+    Friend WithEvents rgrpPreview As Janus.Windows.Ribbon.RibbonGroup
+    Friend WithEvents rcmdpreviewhtmcisign As Janus.Windows.Ribbon.ButtonCommand
+    Friend WithEvents rcmdpreviewrtfcisign As Janus.Windows.Ribbon.ButtonCommand
+    Friend WithEvents rcmdpreviewtxtcisign As Janus.Windows.Ribbon.ButtonCommand
+    Friend WithEvents RibbonGroup5 As Janus.Windows.Ribbon.RibbonGroup
+    Friend WithEvents rcmdhelp As Janus.Windows.Ribbon.ButtonCommand
+    Friend WithEvents rcmdimportpicture As Janus.Windows.Ribbon.ButtonCommand
+    Friend WithEvents rcmdConvertToUnicode As Janus.Windows.Ribbon.ButtonCommand
+    Friend WithEvents ddcmdoptions As Janus.Windows.Ribbon.DropDownCommand
+    Friend WithEvents rtTools As Janus.Windows.Ribbon.RibbonTab
+    Friend WithEvents RibbonGroup6 As Janus.Windows.Ribbon.RibbonGroup
+    Friend WithEvents lblcmdParamHeader As Janus.Windows.Ribbon.LabelCommand
+    Friend WithEvents TextBoxCommand1 As Janus.Windows.Ribbon.TextBoxCommand
+    Friend WithEvents rcmdparamstartcisign As Janus.Windows.Ribbon.ButtonCommand
+    Friend WithEvents ButtonCommand2 As Janus.Windows.Ribbon.ButtonCommand
+    Friend WithEvents rgrpMode As Janus.Windows.Ribbon.RibbonGroup
+    Friend WithEvents cbCylaVikMode As Janus.Windows.Ribbon.ButtonCommand
+    Friend WithEvents cbCIMPMode As Janus.Windows.Ribbon.ButtonCommand
+    Friend WithEvents cbRtfTxtAuto As Janus.Windows.Ribbon.ButtonCommand
+    Friend WithEvents cbUnicodeAuto As Janus.Windows.Ribbon.ButtonCommand
+    Friend WithEvents cbcSpecialVarContainer As Janus.Windows.Ribbon.ContainerControlCommand
+    Friend WithEvents cbcSpecialVar As Janus.Windows.EditControls.UIComboBox
+    Friend WithEvents RibbonGroup3 As Janus.Windows.Ribbon.RibbonGroup
+    Friend WithEvents bcwpcompatible As Janus.Windows.Ribbon.ButtonCommand
+End Class

@@ -1,0 +1,5 @@
+Partial Public Class Mainform
+
+    Inherits System.Windows.Forms.Form
+
+End Class

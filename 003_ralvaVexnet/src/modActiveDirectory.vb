@@ -1,0 +1,22 @@
+Imports System.DirectoryServices
+Module modActiveDirectory
+
+    Public Function GetDomainName() As String
+        GetDomainName = Security.Principal.WindowsIdentity.GetCurrent.Name
+        GetDomainName = Mid(GetDomainName, 1, InStr(GetDomainName, "\") - 1)
+    End Function
+
+    Public Function AuthenticateUser(ByVal strDomain As String, ByVal strLoginName As String, ByVal strPassword As String) As Boolean
+        Try
+            ' The directory entry binds lazily, so the credentials are only checked by FindOne
+            ' below.
+            Dim objDirectoryEntry As New DirectoryEntry("LDAP://" & strDomain, strLoginName, strPassword)
+            Dim objDirectorySearch As New DirectorySearcher(objDirectoryEntry) With {.PageSize = 9000}
+            objDirectorySearch.FindOne()
+            AuthenticateUser = True
+        Catch ex As Exception
+            AuthenticateUser = False
+        End Try
+    End Function
+
+End Module
