@@ -1,0 +1,24 @@
+#!/usr/bin/env bash
+# Builds every project of all.sln and runs every test project under Mono; ends with "N passed, N failed".
+set -u
+cd "$(dirname "$0")"
+export MONO_IOMAP=all
+dotnet build all.sln -nologo -v q 2>&1 | grep -E "error|Build succeeded|Warn.*\(s\)|Error\(s\)" | grep -v "warning" ; build=${PIPESTATUS[0]}
+[ "$build" = 0 ] || { echo "build failed"; echo "0 passed, 1 failed"; exit 1; }
+runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
+mkdir -p testresults
+passed=0; failed=0
+for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
+  name=$(basename "$dll" .dll)
+  [ -x stubs/before-tests.sh ] && stubs/before-tests.sh
+  xvfb-run -a mono "$runner" "$dll" -noshadow -xml "testresults/$name.xml" 2>&1 | tail -40
+  if [ -f "testresults/$name.xml" ]; then
+    t=$(grep -o '<assembly [^>]*' "testresults/$name.xml" | head -1)
+    p=$(echo "$t" | grep -o ' passed="[0-9]*"' | grep -o '[0-9]*'); f=$(echo "$t" | grep -o ' failed="[0-9]*"' | grep -o '[0-9]*')
+    passed=$((passed + ${p:-0})); failed=$((failed + ${f:-0}))
+    [ -n "$p" ] || failed=$((failed + 1))
+  else failed=$((failed + 1)); fi
+  rm -f "testresults/$name.xml"
+done
+echo "$passed passed, $failed failed"
+[ "$failed" = 0 ]
