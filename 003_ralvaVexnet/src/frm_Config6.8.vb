@@ -126,10 +126,10 @@ Partial Public Class frm_Config6
             ' come first. For example, a FileNamePrefix of "Sig" shows "One Signature for all
             ' Accounts - Template:  (Sig)". An empty prefix shows "(<nothing>)" in place of a
             ' name.
-            If ralvaVex.garbeLor.FileNamePrefix <> "" Then
+            If garbeLor.FileNamePrefix <> "" Then
                 ' The closing parenthesis is added after the prefix, so the template name is shown
                 ' as-is, with no trimming or escaping.
-                cbOneSignatureForAll.Text = cbOneSignatureForAll.Text & "(" & ralvaVex.garbeLor.FileNamePrefix & ")"
+                cbOneSignatureForAll.Text = cbOneSignatureForAll.Text & "(" & garbeLor.FileNamePrefix & ")"
             Else
                 cbOneSignatureForAll.Text = cbOneSignatureForAll.Text & "(<nothing>)"
             End If
@@ -387,8 +387,8 @@ Partial Public Class frm_Config6
             ' The same appending rule as the German branch applies. An empty FileNamePrefix yields
             ' "(<nothing>)", and any other prefix is wrapped in parentheses after the template
             ' caption.
-            If ralvaVex.garbeLor.FileNamePrefix <> "" Then
-                cbOneSignatureForAll.Text = cbOneSignatureForAll.Text & "(" & ralvaVex.garbeLor.FileNamePrefix & ")"
+            If garbeLor.FileNamePrefix <> "" Then
+                cbOneSignatureForAll.Text = cbOneSignatureForAll.Text & "(" & garbeLor.FileNamePrefix & ")"
             Else
                 cbOneSignatureForAll.Text = cbOneSignatureForAll.Text & "(<nothing>)"
             End If

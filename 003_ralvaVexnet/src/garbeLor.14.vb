@@ -22,31 +22,9 @@ Module garbeLor
 
 #Region "funcs"
 
-    Public PathForOpen As String
-    Public PathForSave As String
 
     Public DebugMode As Boolean
 
-    Public CurrentUser As CIUser
-
-    ''' <summary>
-    ''' DisallowUserChange_XP_2K3 writes this name as NewSignature, and the sentinels
-    ''' "&lt;nothing&gt;" and "&lt;default&gt;" clear it.
-    ''' </summary>
-    Public last_NEW_Signature As String
-    Private last_FR_Signature As String
-
-    ''' <summary>
-    ''' CitrixStartKey is prefixed to every HKEY_CURRENT_USER path in this module, so it must be
-    ''' empty or end with a backslash.
-    ''' </summary>
-    Public CitrixStartKey As String
-
-    ''' <summary>
-    ''' When this is set, signature and font settings go to HKEY_USERS under this path instead of
-    ''' the current user's hive.
-    ''' </summary>
-    Public OtherRegistryPath As String
 
     Public Function GetUserNameFromProfile() As String
         If DebugMode Then

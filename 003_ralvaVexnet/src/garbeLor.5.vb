@@ -22,7 +22,6 @@ Imports System.DirectoryServices
 Imports System.Security.Principal
 Imports Newtonsoft.Json
 Imports Newtonsoft.Json.Linq
-Imports Newtonsoft.Json.Linq.JObject
 Imports Microsoft.Win32.Registry
 Imports System.Net.Mail
 Imports System.ServiceModel.Security.Tokens
@@ -1124,7 +1123,7 @@ Partial Module garbeLor
                                                         Dim myEWSfilelist As List(Of String)
 
                                                         myEWSfilelist = cWServiceMailbox.Service_Template_List_All("_cylavik-settingfile_")
-                                                        For g = 0 To myEWSfilelist.Count - 1
+                                                        For g As Integer = 0 To myEWSfilelist.Count - 1
                                                             If Not myEWSfilelist(g).ToLower = "__ewsfilelist.txt" Then
                                                                 ' IsInsideFolder keeps names such as "..\x" or
                                                                 ' rooted paths from writing outside PathForOpen.
@@ -1148,7 +1147,7 @@ Partial Module garbeLor
                                                         Next
 
                                                         myEWSfilelist = cWServiceMailbox.Service_Template_List_All("_cylavik-mastertemplate_")
-                                                        For g = 0 To myEWSfilelist.Count - 1
+                                                        For g As Integer = 0 To myEWSfilelist.Count - 1
                                                             If IsInsideFolder(PathForOpen, myEWSfilelist(g)) AndAlso CheckForDownload(myDownloadedFiles, myFiles, sTempTemplatefolder, PathForOpen, myEWSfilelist(g)) Then
                                                                 strText = cWServiceMailbox.Service_Template_Read("_cylavik-mastertemplate_", myEWSfilelist(g))
 
@@ -1185,20 +1184,20 @@ Partial Module garbeLor
 
                                                         Dim aktImageName As String
                                                         myEWSfilelist = cWServiceMailbox.Service_Template_List_All("_cylavik_masterimage_")
-                                                        For g = 0 To myEWSfilelist.Count - 1
+                                                        For g As Integer = 0 To myEWSfilelist.Count - 1
                                                             Dim arrTempStr() As String = myEWSfilelist(g).Split("/"c)
                                                             ' Image names may carry "/" subfolders, as in
                                                             ' "logo/a.png". Every folder segment and the file
                                                             ' name must stay inside PathForOpen, or the image is
                                                             ' skipped.
                                                             Dim bInsideFolder As Boolean = IsInsideFolder(PathForOpen, arrTempStr(arrTempStr.Length - 1))
-                                                            For a = 0 To arrTempStr.Length - 2
+                                                            For a As Integer = 0 To arrTempStr.Length - 2
                                                                 If Not IsInsideFolder(PathForOpen, arrTempStr(a)) OrElse Not IsInsideFolder(Path.Combine(PathForOpen, arrTempStr(a)), arrTempStr(arrTempStr.Length - 1)) Then bInsideFolder = False
                                                             Next
                                                             If bInsideFolder AndAlso CheckForDownload(myDownloadedFiles, myFiles, sTempTemplatefolder, PathForOpen, myEWSfilelist(g)) Then
                                                                 strText = cWServiceMailbox.Service_Template_Read("_cylavik_masterimage_", myEWSfilelist(g))
                                                                 Dim newDirectoryForImage As String = String.Empty
-                                                                For a = 0 To arrTempStr.Length - 2
+                                                                For a As Integer = 0 To arrTempStr.Length - 2
                                                                     newDirectoryForImage = Path.Combine(PathForOpen, arrTempStr(a))
                                                                     If Not Directory.Exists(newDirectoryForImage) Then
                                                                         Directory.CreateDirectory(newDirectoryForImage)

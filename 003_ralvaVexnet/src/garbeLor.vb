@@ -189,10 +189,22 @@ Partial Module garbeLor
     Dim GroupMembers As List(Of String)
     Public reRun As Boolean = False
     Dim AdGroup As String
+    ''' <summary>
+    ''' DisallowUserChange_XP_2K3 writes this name as NewSignature, and the sentinels
+    ''' "&lt;nothing&gt;" and "&lt;default&gt;" clear it.
+    ''' </summary>
     Public last_NEW_Signature As String = String.Empty
     Dim last_FR_Signature As String = String.Empty
     Public useFixedOWASignature As String = String.Empty
+    ''' <summary>
+    ''' CitrixStartKey is prefixed to every HKEY_CURRENT_USER path in this module, so it must be
+    ''' empty or end with a backslash.
+    ''' </summary>
     Public CitrixStartKey As String = String.Empty
+    ''' <summary>
+    ''' When this is set, signature and font settings go to HKEY_USERS under this path instead of
+    ''' the current user's hive.
+    ''' </summary>
     Public OtherRegistryPath As String = String.Empty
 
     Dim RenameTemplate As String = String.Empty

@@ -301,7 +301,7 @@ Partial Module garbeLor
                             ' Leftover "-tmp" snapshots from earlier runs are removed before a new
                             ' snapshot is taken.
                             Dim dirs() As String = System.IO.Directory.GetDirectories(PathForOpen, "*-tmp")
-                            For Each dir In dirs
+                            For Each dir As String In dirs
                                 Try
                                     System.IO.Directory.Delete(dir, True)
                                 Catch ex As Exception
