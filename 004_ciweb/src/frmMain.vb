@@ -17,10 +17,10 @@ Public Class frmMain
     Dim WebVersionOfTemplate As String = "???"
     Dim WebVersionOfXML As String = "???"
     Dim WebVersionOfciWeb As String = "???"
-    Dim cylaVikExeFile As String = Application.StartupPath & "\runtime\galveno-sign.exe"
+    Dim cylaVikExeFile As String = Application.StartupPath & "\runtime\cylavik.exe"
     Dim DLFiles As List(Of String) = New List(Of String)
     Dim PathToWebFiles As String = String.Empty
-    Dim WebInformationfile As String = "galveno-web-info.txt"
+    Dim WebInformationfile As String = "ci-web-info.txt"
 
 
     Dim sLine As String
@@ -50,7 +50,7 @@ Public Class frmMain
     Private Function AssemblyResolve(ByVal sender As Object, ByVal e As ResolveEventArgs) As [Assembly]
         Dim name As New AssemblyName(e.Name)
         Select Case name.Name
-            Case "Ionic.Zip"
+            Case "DotNetZip"
                 Return Assembly.Load(My.Resources.Ionic_Zip)
         End Select
         Return Nothing
@@ -63,12 +63,12 @@ Public Class frmMain
 
         Dim PathOfThisProgramm As String = Application.StartupPath
         'läd das Ini
-        If Not File.Exists(PathOfThisProgramm & "\galveno-web.xml") Then
+        If Not File.Exists(PathOfThisProgramm & "\ci-web.xml") Then
             MessageBox.Show("Configuration File not found!", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Me.Close()
             Return
         Else
-            XMLWebReader(PathOfThisProgramm & "\galveno-web.xml")
+            XMLWebReader(PathOfThisProgramm & "\ci-web.xml")
             PathToWebFiles = INI_WebWebServerUrl
             If INI_WebUseTLS12 Then
                 ServicePointManager.SecurityProtocol = Tls12
@@ -98,10 +98,10 @@ Public Class frmMain
         Dim ExeFile As String
 
         '1. Prüfung ob programm schon installiert ist
-        If File.Exists(PathOfThisProgramm & "\runtime\galveno-sign.xml") Then
-            mySettings = clsCylaVikXML.XMLReaderCylaVik(PathOfThisProgramm & "\runtime\galveno-sign.xml")
+        If File.Exists(PathOfThisProgramm & "\runtime\CylaVik.xml") Then
+            mySettings = clsCylaVikXML.XMLReaderCylaVik(PathOfThisProgramm & "\runtime\CylaVik.xml")
             If mySettings.INI_EWSWhileUserNotinAD = True AndAlso mySettings.INI_EWSIsConfigured = True Then
-                ExeFile = PathOfThisProgramm & "\runtime\galveno-sign.exe"
+                ExeFile = PathOfThisProgramm & "\runtime\cylavik.exe"
                 If File.Exists(ExeFile) Then
                     lblstatus.Text = "CylaVik over EWS"
                     Threading.Thread.Sleep(500)
@@ -109,7 +109,7 @@ Public Class frmMain
                     Dim Cromandline As String = String.Empty
                     Cromandline = " /ews"
                     ChDir(PathOfThisProgramm & "\runtime\")
-                    ExeFile = "galveno-sign.exe" & Cromandline
+                    ExeFile = "cylavik.exe" & Cromandline
 
                     Dim iApp As Integer
                     iApp = Shell(ExeFile, AppWinStyle.NormalFocus)
@@ -142,7 +142,7 @@ Public Class frmMain
                     Zip_Unzip(FilesInPath(B), PathOfThisProgramm & "\webupdate")
                     ExeFile = PathOfThisProgramm & "\webupdate\autoupdate.exe"
                     If File.Exists(ExeFile) Then
-                        ExeFile = PathOfThisProgramm & "\webupdate\autoupdate.exe """ & PathOfThisProgramm & "\webupdate"" """ & PathOfThisProgramm & """ """ & PathOfThisProgramm & "\galveno-web.exe"""
+                        ExeFile = PathOfThisProgramm & "\webupdate\autoupdate.exe """ & PathOfThisProgramm & "\webupdate"" """ & PathOfThisProgramm & """ """ & PathOfThisProgramm & "\ci-web.exe"""
                         Dim iApp As Integer
                         iApp = Shell(ExeFile, AppWinStyle.NormalFocus)
                         Application.Exit()
@@ -168,14 +168,14 @@ Public Class frmMain
 
         End Try
 
-        If Not File.Exists(PathOfThisProgramm & "\runtime\galveno-sign.xml") Then
+        If Not File.Exists(PathOfThisProgramm & "\runtime\CylaVik.xml") Then
             If Not File.Exists(PathOfThisProgramm & "\cix.zip") Then
             Else
                 Zip_Unzip(PathOfThisProgramm & "\cix.zip", PathOfThisProgramm & "\runtime")
             End If
         End If
 
-        ExeFile = PathOfThisProgramm & "\runtime\galveno-sign.exe"
+        ExeFile = PathOfThisProgramm & "\runtime\cylavik.exe"
         If File.Exists(ExeFile) Then
 
             Dim Cromandline As String = String.Empty
@@ -187,7 +187,7 @@ Public Class frmMain
                 Cromandline = Cromandline & " /noowa"
             End If
 
-            ExeFile = PathOfThisProgramm & "\runtime\galveno-sign.exe" & Cromandline
+            ExeFile = PathOfThisProgramm & "\runtime\cylavik.exe" & Cromandline
 
             Dim iApp As Integer
             iApp = Shell(ExeFile, AppWinStyle.NormalFocus)
@@ -195,7 +195,7 @@ Public Class frmMain
             Application.Exit()
             Me.Close()
         Else
-            MessageBox.Show("galveno-sign.exe not Found: " & ExeFile, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show("cylavik.exe not Found: " & ExeFile, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Me.Close()
         End If
 
@@ -332,7 +332,7 @@ Public Class frmMain
                     'äktiviert proxisei môglich
                     WebClient1.Proxy = System.Net.WebRequest.GetSystemWebProxy
 
-                    WebClient1.DownloadFileAsync(url, My.Computer.FileSystem.CurrentDirectory & "\" & Filename)
+                    WebClient1.DownloadFileAsync(url, Application.StartupPath & "\" & Filename)
                 End If
             Loop
             'close the stream
@@ -372,8 +372,6 @@ Public Class frmMain
                     CurrentVersionOfXML = InfoList(i).Substring(0, InfoList(i).IndexOf(";"))
                 ElseIf InfoList(i).ToLower.EndsWith("ciw.zip") Then
                     'is now done with the product version
-                    'der Punkt bei der VersionsNr verhindert aber einen Updatelauf...
-                    'Darum wird nur die dateiVersion geprüft
                 End If
             Next
         Catch ex As Exception
@@ -418,8 +416,8 @@ Public Class frmMain
                     WebVersionOfciWeb = InfoList(i).Substring(0, InfoList(i).IndexOf(";"))
                     CurrentVersionOfciWeb = Application.ProductVersion
                     Try
-                        Dim w As Integer = CInt(WebVersionOfciWeb)
-                        Dim c As Integer = CInt(CurrentVersionOfciWeb)
+                        Dim w As Version = New Version(WebVersionOfciWeb)
+                        Dim c As Version = New Version(CurrentVersionOfciWeb)
                         If c < w Then
                             DLFiles.Add(InfoList(i).Substring(InfoList(i).IndexOf(";") + 1))
                         End If
