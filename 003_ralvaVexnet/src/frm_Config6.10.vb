@@ -46,7 +46,7 @@ Partial Public Class frm_Config6
     ''' No StartupComplete guard is needed here. Click fires only on a user click, not when Checked
     ''' is set from code while the settings load.
     ''' </summary>
-    Private Sub rbMyClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbUseWinIntegrated.Click, rbUseWinBasic.Click, rbUseFBAUser.Click, rbUseFBADomainUser.Click, cbFonts.Click, cbHandleImages2016.Click
+    Private Sub rbMyClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbUseWinIntegrated.Click, rbUseWinBasic.Click, rbUseFBAUser.Click, rbUseFBADomainUser.Click, cbFonts.Click, cbHandleImages2016.Click, cbLicenceFromCICloudPortal.Click
         SomeChanged = True
         CheckButtonState()
     End Sub
@@ -506,7 +506,7 @@ Partial Public Class frm_Config6
         Me.WindowState = FormWindowState.Minimized
     End Sub
 
-    Private Sub MyMenu1_MenuResized(ByVal isMinimized As Boolean)
+    Private Sub MyMenu1_MenuResized(ByVal isMinimized As Boolean) Handles MyMenu1.MenuResized
 
     End Sub
 
