@@ -79,14 +79,14 @@ Namespace Independentsoft.Exchange
             Dim mbx As String = MailboxDir()
             Dim parent As String = Store.FolderDir(mbx, Store.StandardFolderName(parentFolder))
             Dim folders As New List(Of Folder)
-            For Each d As String In Directory.GetDirectories(parent).OrderBy(Function(x) x)
+            For Each d As String In Directory.GetDirectories(parent)
                 If Not File.Exists(Path.Combine(d, "folder.xml")) Then Continue For
                 Dim f As Folder = Store.ReadFolder(d, AddressOf_(mbx))
                 Dim values As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase) From {
                     {"DisplayName", f.DisplayName}, {"FolderClass", f.ClassName}}
                 If restriction Is Nothing OrElse restriction.Matches(values) Then folders.Add(f)
             Next
-            Return New FindFolderResponse(Store.Version(Path.GetDirectoryName(mbx)), folders)
+            Return New FindFolderResponse(Store.Version(Path.GetDirectoryName(mbx)), folders.OrderBy(Function(f) f.DisplayName).ToList())
         End Function
 
         Public Function CreateFolder(folder As Folder, parentFolder As StandardFolder) As FolderId

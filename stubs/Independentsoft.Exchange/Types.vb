@@ -528,7 +528,7 @@ Namespace Independentsoft.Exchange
 
         Friend Shared Function ParseDate(s As String) As Date
             If String.IsNullOrEmpty(s) Then Return Date.MinValue
-            Return Date.Parse(s, CultureInfo.InvariantCulture, DateTimeStyles.RoundtripKind)
+            Return Date.Parse(s, CultureInfo.InvariantCulture, DateTimeStyles.RoundtripKind).ToLocalTime()
         End Function
     End Class
 
