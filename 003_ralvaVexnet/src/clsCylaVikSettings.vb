@@ -39,7 +39,7 @@ Public Class clsCylaVikSettings
     Public INI_Version4_strSignatureName() As String
     Public INI_Version4_strSignatureRFName() As String
 
-    Private m_UserDataPath As String
+    Private m_UserDataPath As String = String.Empty
 
     Public INI_3_DefAccountData As List(Of String)
     Public INI_3_DefDomainValues As List(Of String)
@@ -149,107 +149,108 @@ Public Class clsCylaVikSettings
     Public INI_UseUnicode As Boolean
     Public INI_UseUnicodeManually As Boolean
 
-    Public INI_4_UpdateOoFHeader As String
-    Public INI_7_ExtensionsID As String
-    Public INI_7_RoamingAddIndicator As String
-    Public INI_7_RoamingAddValues As String
-    Public INI_AD2ContactLastSyncDate As String
-    Public INI_AdController As String
-    Public INI_AddSignatureVText As String
-    Public INI_AuthenticationMode As String
-    Public INI_autoaddsignature As String
-    Public INI_AutoDiscoverUrl As String
-    Public INI_CloudDomain As String
-    Public INI_CloudHostName As String
-    Public INI_CloudJustForGroup As String
-    Public INI_CloudPass As String
-    Public INI_CloudUser As String
-    Public INI_CloudUserExchangeAccount As String
-    Public INI_CreateFilesInMultipleLanguage As String
-    Public INI_CreateMultiFilesContains As String
-    Public INI_CreateMultiFilesStartsWith As String
-    Public INI_CustomerID As String
-    Public INI_DBPath As String
-    Public INI_DeleteIgnoreThisGroup As String
-    Public INI_EWSdomain As String
-    Public INI_EWSJustForGroup As String
-    Public INI_EWSMail As String
-    Public INI_EWSMailboxPassword As String
-    Public INI_EWSMailboxUser As String
-    Public INI_EWSpassword As String
-    Public INI_EWSServerUrl As String
-    Public INI_EWSSettingsUrl As String
-    Public INI_EWSuser As String
-    Public INI_ExchangeFixVersion As String
-    Public INI_ExchangeLanguage As String
-    Public INI_ExchangeServer As String
-    Public INI_ExchangeServerDomain As String
-    Public INI_ExchangeServerPass As String
-    Public INI_ExchangeServerUser As String
-    Public INI_ExchangeServerVersion As String
-    Public INI_ExternalPicturePath As String
-    Public INI_GALDisplay As String
-    Public INI_GMailAccount As String
-    Public INI_GMailDomain As String
-    Public INI_GMailJustForGroup As String
-    Public INI_GMailSettingsExePath As String
-    Public INI_Intern As String
-    Public INI_Language As String
-    Public INI_LdapAuth As String
-    Public INI_LdapKey As String
-    Public INI_LdapPass As String
-    Public INI_LdapUser As String
-    Public INI_Logfile As String
-    Public INI_LSSTemplate As String
-    Public INI_MailFrom As String
-    Public INI_MailPass As String
-    Public INI_MailServer As String
-    Public INI_MailSubject As String
-    Public INI_MailTo As String
-    Public INI_MailUser As String
-    Public INI_MaintenanceDate As String
-    Public INI_OSDTime As String
-    Public INI_Osp As String
-    Public INI_OtherDomain As String
-    Public INI_OWAJustForGroup As String
-    Public INI_PathForMultiUserSignatures As String
-    Public INI_PicFromSig As String
-    Public INI_PicxHeight As String
-    Public INI_PicxLeft As String
-    Public INI_PicxQuality As String
-    Public INI_PicxTop As String
-    Public INI_PicxWidth As String
-    Public INI_Protocol As String
-    Public INI_ProxyPort As String
-    Public INI_ProxyProtocol As String
-    Public INI_ProxyServer As String
-    Public INI_QRBackColor As String
-    Public INI_QRForeColor As String
-    Public INI_QRXValue As String
-    Public INI_Rac As String
-    Public INI_Racf As String
-    Public INI_RacFTT As String
-    Public INI_Rbc As String
-    Public INI_RbcFTT As String
-    Public INI_RenameTo As String
-    Public INI_Replace2 As String
-    Public INI_RtfTag As String
-    Public INI_SaveDateTimeUTC As String
-    Public INI_SepArray As String
-    Public INI_SepEnd As String
-    Public INI_SepMidE As String
-    Public INI_SepMidS As String
-    Public INI_SepStart As String
-    Public INI_Serial As String
-    Public INI_SQLConnection As String
-    Public INI_SQLPass As String
-    Public INI_TemplatePath As String
-    Public INI_TerminalServer As String
-    Public INI_UserExchangeAccount As String
-    Public INI_Username As String
-    Public INI_UseTxtforOWAEndTag As String
-    Public INI_UseTxtforOWAStartTag As String
-    Public INI_WebCode As String
+    ' Text settings start empty, not Nothing: the writer calls ToString on some of them.
+    Public INI_4_UpdateOoFHeader As String = String.Empty
+    Public INI_7_ExtensionsID As String = String.Empty
+    Public INI_7_RoamingAddIndicator As String = String.Empty
+    Public INI_7_RoamingAddValues As String = String.Empty
+    Public INI_AD2ContactLastSyncDate As String = String.Empty
+    Public INI_AdController As String = String.Empty
+    Public INI_AddSignatureVText As String = String.Empty
+    Public INI_AuthenticationMode As String = String.Empty
+    Public INI_autoaddsignature As String = String.Empty
+    Public INI_AutoDiscoverUrl As String = String.Empty
+    Public INI_CloudDomain As String = String.Empty
+    Public INI_CloudHostName As String = String.Empty
+    Public INI_CloudJustForGroup As String = String.Empty
+    Public INI_CloudPass As String = String.Empty
+    Public INI_CloudUser As String = String.Empty
+    Public INI_CloudUserExchangeAccount As String = String.Empty
+    Public INI_CreateFilesInMultipleLanguage As String = String.Empty
+    Public INI_CreateMultiFilesContains As String = String.Empty
+    Public INI_CreateMultiFilesStartsWith As String = String.Empty
+    Public INI_CustomerID As String = String.Empty
+    Public INI_DBPath As String = String.Empty
+    Public INI_DeleteIgnoreThisGroup As String = String.Empty
+    Public INI_EWSdomain As String = String.Empty
+    Public INI_EWSJustForGroup As String = String.Empty
+    Public INI_EWSMail As String = String.Empty
+    Public INI_EWSMailboxPassword As String = String.Empty
+    Public INI_EWSMailboxUser As String = String.Empty
+    Public INI_EWSpassword As String = String.Empty
+    Public INI_EWSServerUrl As String = String.Empty
+    Public INI_EWSSettingsUrl As String = String.Empty
+    Public INI_EWSuser As String = String.Empty
+    Public INI_ExchangeFixVersion As String = String.Empty
+    Public INI_ExchangeLanguage As String = String.Empty
+    Public INI_ExchangeServer As String = String.Empty
+    Public INI_ExchangeServerDomain As String = String.Empty
+    Public INI_ExchangeServerPass As String = String.Empty
+    Public INI_ExchangeServerUser As String = String.Empty
+    Public INI_ExchangeServerVersion As String = String.Empty
+    Public INI_ExternalPicturePath As String = String.Empty
+    Public INI_GALDisplay As String = String.Empty
+    Public INI_GMailAccount As String = String.Empty
+    Public INI_GMailDomain As String = String.Empty
+    Public INI_GMailJustForGroup As String = String.Empty
+    Public INI_GMailSettingsExePath As String = String.Empty
+    Public INI_Intern As String = String.Empty
+    Public INI_Language As String = String.Empty
+    Public INI_LdapAuth As String = String.Empty
+    Public INI_LdapKey As String = String.Empty
+    Public INI_LdapPass As String = String.Empty
+    Public INI_LdapUser As String = String.Empty
+    Public INI_Logfile As String = String.Empty
+    Public INI_LSSTemplate As String = String.Empty
+    Public INI_MailFrom As String = String.Empty
+    Public INI_MailPass As String = String.Empty
+    Public INI_MailServer As String = String.Empty
+    Public INI_MailSubject As String = String.Empty
+    Public INI_MailTo As String = String.Empty
+    Public INI_MailUser As String = String.Empty
+    Public INI_MaintenanceDate As String = String.Empty
+    Public INI_OSDTime As String = String.Empty
+    Public INI_Osp As String = String.Empty
+    Public INI_OtherDomain As String = String.Empty
+    Public INI_OWAJustForGroup As String = String.Empty
+    Public INI_PathForMultiUserSignatures As String = String.Empty
+    Public INI_PicFromSig As String = String.Empty
+    Public INI_PicxHeight As String = String.Empty
+    Public INI_PicxLeft As String = String.Empty
+    Public INI_PicxQuality As String = String.Empty
+    Public INI_PicxTop As String = String.Empty
+    Public INI_PicxWidth As String = String.Empty
+    Public INI_Protocol As String = String.Empty
+    Public INI_ProxyPort As String = String.Empty
+    Public INI_ProxyProtocol As String = String.Empty
+    Public INI_ProxyServer As String = String.Empty
+    Public INI_QRBackColor As String = String.Empty
+    Public INI_QRForeColor As String = String.Empty
+    Public INI_QRXValue As String = String.Empty
+    Public INI_Rac As String = String.Empty
+    Public INI_Racf As String = String.Empty
+    Public INI_RacFTT As String = String.Empty
+    Public INI_Rbc As String = String.Empty
+    Public INI_RbcFTT As String = String.Empty
+    Public INI_RenameTo As String = String.Empty
+    Public INI_Replace2 As String = String.Empty
+    Public INI_RtfTag As String = String.Empty
+    Public INI_SaveDateTimeUTC As String = String.Empty
+    Public INI_SepArray As String = String.Empty
+    Public INI_SepEnd As String = String.Empty
+    Public INI_SepMidE As String = String.Empty
+    Public INI_SepMidS As String = String.Empty
+    Public INI_SepStart As String = String.Empty
+    Public INI_Serial As String = String.Empty
+    Public INI_SQLConnection As String = String.Empty
+    Public INI_SQLPass As String = String.Empty
+    Public INI_TemplatePath As String = String.Empty
+    Public INI_TerminalServer As String = String.Empty
+    Public INI_UserExchangeAccount As String = String.Empty
+    Public INI_Username As String = String.Empty
+    Public INI_UseTxtforOWAEndTag As String = String.Empty
+    Public INI_UseTxtforOWAStartTag As String = String.Empty
+    Public INI_WebCode As String = String.Empty
 
     Public Sub New()
         ReDim str_AdAttribute(AdAttributeLength)
