@@ -1,7 +1,6 @@
 Partial Class Mainform
     Inherits System.Windows.Forms.Form
 
-    Private WithEvents WebClient1 As System.Net.WebClient
 
     Friend WithEvents UiPanelManager1 As Janus.Windows.UI.Dock.UIPanelManager
     Friend WithEvents uiPanel1 As Janus.Windows.UI.Dock.UIPanelGroup

@@ -783,7 +783,7 @@ Environment.NewLine & "Damit erzeugen wir kompatible Signaturen für Outlook und
 
             For i As Integer = 0 To colList.Count - 1
                 If colList(i).Name = "##" & lblVarDesc.Text Then
-                    str = colList(i).b
+                    str = colList(i).Description
                     colList = StartMod.cDescription.SaveDescription("##" & sV.Name, str)
                     Exit For
                 End If

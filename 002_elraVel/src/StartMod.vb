@@ -180,7 +180,7 @@ Module StartMod
                     XMLManagerWriter(IniManagerFile)
                 End If
             Catch ex As Exception
-                MessageBox.Show(ex.ToString, clr(gSettings.UserLanguage).ReturnLngString(clsLanguageStringContainer.LngString.MsgError), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show(ex.ToString, If(gSettings IsNot Nothing AndAlso clr.ContainsKey(gSettings.UserLanguage), clr(gSettings.UserLanguage).ReturnLngString(clsLanguageStringContainer.LngString.MsgError), "Error"), MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
             XMLManagerReader(IniManagerFile)
             gSettings = New GlobalSettings
@@ -191,7 +191,7 @@ Module StartMod
             gSettings.UserLanguage = INI_ManagerStartUp_Language
 
             CheckLngFiles(PathForOpen, "base", gSettings.UserLanguage)
-            clr.Add(gSettings.UserLanguage, New clsLanguageStringContainer(strAppPathOneUp, gSettings.UserLanguage))
+            clr.Add(gSettings.UserLanguage, New clsLanguageStringContainer(PathForOpen, gSettings.UserLanguage))
 
             If gSettings.UserLanguage.ToLower.StartsWith("de") Then
                 My.Application.ChangeUICulture("de")
@@ -203,15 +203,15 @@ Module StartMod
                 If gSettings.UserLanguage <> INI_ManagerStartUp_Language Then
                     gSettings.UserLanguage = INI_ManagerStartUp_Language
                     CheckLngFiles(PathForOpen, "base", gSettings.UserLanguage)
-                    clr.Add(gSettings.UserLanguage, New clsLanguageStringContainer(strAppPathOneUp, gSettings.UserLanguage))
+                    clr.Add(gSettings.UserLanguage, New clsLanguageStringContainer(PathForOpen, gSettings.UserLanguage))
                 End If
             Catch ex As Exception
 
             End Try
 
             If Debug_Mode Then MessageBox.Show("01")
-            Dim sFileForEditorPath As String = Path.Combine(PathForOpen, "editor\config\xml-toolbar\ci-solution-toolbar-2013.xml")
-            Dim sFileForToolbarPath As String = Path.Combine(PathForOpen, "Ressource\ci-solution-toolbar-2013.xml")
+            Dim sFileForEditorPath As String = Path.Combine(PathForOpen, "editor\config\xml-toolbar\bralaria-toolbar-2013.xml")
+            Dim sFileForToolbarPath As String = Path.Combine(PathForOpen, "Ressource\bralaria-toolbar-2013.xml")
             Try
                 If Not File.Exists(sFileForEditorPath) AndAlso File.Exists(sFileForToolbarPath) Then
                     File.Copy(sFileForToolbarPath, sFileForEditorPath, True)
@@ -378,7 +378,7 @@ Module StartMod
 
             CleanUpComplete()
         Catch ex As Exception
-            MessageBox.Show(ex.ToString, clr(gSettings.UserLanguage).ReturnLngString(clsLanguageStringContainer.LngString.MsgError), MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.ToString, If(gSettings IsNot Nothing AndAlso clr.ContainsKey(gSettings.UserLanguage), clr(gSettings.UserLanguage).ReturnLngString(clsLanguageStringContainer.LngString.MsgError), "Error"), MessageBoxButtons.OK, MessageBoxIcon.Error)
 
         End Try
 

@@ -14,8 +14,9 @@ Module modLanguage
     ''' <summary>
     ''' Makes sure the default text file for one form or message set exists in sPath, named
     ''' "&lt;language&gt;-&lt;form&gt;.xml". Returns True if the file was already there or has just
-    ''' been written, and False if any step threw. The texts written are always the fixed English
-    ''' defaults below; sLanguage only affects the file name.
+    ''' been written, and False if any step threw. The texts written are the fixed English
+    ''' defaults below; only the manager's own message texts at the end of the "base" set are
+    ''' German for a sLanguage starting with "de".
     ''' </summary>
     Public Function CheckLngFiles(ByVal sPath As String, ByVal sFormsName As String, ByVal sLanguage As String) As Boolean
         ' Every failure in the body, from a Nothing form name to an I/O error, is caught and
@@ -395,6 +396,51 @@ Module modLanguage
                     arrLanguage.Add(New clsControl("lblMsgCreateAppointment", "Create new Appointment"))
                     arrLanguage.Add(New clsControl("lblMsgEditRecurringAppointment", "Edit Recurring Appointment"))
                     arrLanguage.Add(New clsControl("lblMsgCreateRecurringAppointment", "Create new Recurring Appointment"))
+
+                    ' The manager's own messages, in German or English after the file's language.
+                    If sLanguage.ToLower.StartsWith("de") Then
+                        arrLanguage.Add(New clsControl("Delete", "Löschen?"))
+                        arrLanguage.Add(New clsControl("DeleteVariable", "Soll die ausgewählte Spezialvariable gelöscht werden?"))
+                        arrLanguage.Add(New clsControl("DirectoryNotFound", "Verzeichnis nicht gefunden:"))
+                        arrLanguage.Add(New clsControl("EditUser", "Benutzer bearbeiten"))
+                        arrLanguage.Add(New clsControl("ErrorCopyHtm", "Fehler beim Kopieren der HTM-Datei"))
+                        arrLanguage.Add(New clsControl("ErrorCopyRtf", "Fehler beim Kopieren der RTF-Datei"))
+                        arrLanguage.Add(New clsControl("ErrorCopyTxt", "Fehler beim Kopieren der TXT-Datei"))
+                        arrLanguage.Add(New clsControl("ErrorCreateFile", "Die Datei konnte nicht erstellt werden:"))
+                        arrLanguage.Add(New clsControl("LoginFailed", "Anmeldung fehlgeschlagen"))
+                        arrLanguage.Add(New clsControl("NoFileSelected", "Es wurde keine Datei ausgewählt."))
+                        arrLanguage.Add(New clsControl("NoValidValue", "Bitte geben Sie einen gültigen Wert ein."))
+                        arrLanguage.Add(New clsControl("OperationSuccessfull", "Der Vorgang wurde erfolgreich abgeschlossen."))
+                        arrLanguage.Add(New clsControl("RTFTxtCreated", "RTF- und TXT-Dateien wurden erstellt."))
+                        arrLanguage.Add(New clsControl("RestartAfterUpdate", "Nach der Aktualisierung muss das Programm neu gestartet werden."))
+                        arrLanguage.Add(New clsControl("SaveFirst", "Bitte speichern Sie zuerst Ihre Änderungen."))
+                        arrLanguage.Add(New clsControl("SelectDirectory", "Bitte wählen Sie ein Verzeichnis aus."))
+                        arrLanguage.Add(New clsControl("UnicodeCreated", "Die Dateien wurden als Unicode gespeichert."))
+                        arrLanguage.Add(New clsControl("VarAlreadyExist", "Diese Variable existiert bereits."))
+                        arrLanguage.Add(New clsControl("WrongUsernameorPass", "Falscher Benutzername oder falsches Passwort."))
+                        arrLanguage.Add(New clsControl("reachLimit", "Die maximale Anzahl an Einträgen wurde erreicht."))
+                    Else
+                        arrLanguage.Add(New clsControl("Delete", "Delete?"))
+                        arrLanguage.Add(New clsControl("DeleteVariable", "Delete the selected special variable?"))
+                        arrLanguage.Add(New clsControl("DirectoryNotFound", "Directory not found:"))
+                        arrLanguage.Add(New clsControl("EditUser", "Edit user"))
+                        arrLanguage.Add(New clsControl("ErrorCopyHtm", "Error copying the HTM file"))
+                        arrLanguage.Add(New clsControl("ErrorCopyRtf", "Error copying the RTF file"))
+                        arrLanguage.Add(New clsControl("ErrorCopyTxt", "Error copying the TXT file"))
+                        arrLanguage.Add(New clsControl("ErrorCreateFile", "The file could not be created:"))
+                        arrLanguage.Add(New clsControl("LoginFailed", "Login failed"))
+                        arrLanguage.Add(New clsControl("NoFileSelected", "No file selected."))
+                        arrLanguage.Add(New clsControl("NoValidValue", "Please enter a valid value."))
+                        arrLanguage.Add(New clsControl("OperationSuccessfull", "The operation completed successfully."))
+                        arrLanguage.Add(New clsControl("RTFTxtCreated", "RTF and TXT files have been created."))
+                        arrLanguage.Add(New clsControl("RestartAfterUpdate", "The program has to be restarted after the update."))
+                        arrLanguage.Add(New clsControl("SaveFirst", "Please save your changes first."))
+                        arrLanguage.Add(New clsControl("SelectDirectory", "Please select a directory."))
+                        arrLanguage.Add(New clsControl("UnicodeCreated", "The files have been saved as Unicode."))
+                        arrLanguage.Add(New clsControl("VarAlreadyExist", "This variable already exists."))
+                        arrLanguage.Add(New clsControl("WrongUsernameorPass", "Wrong username or password."))
+                        arrLanguage.Add(New clsControl("reachLimit", "The maximum number of entries has been reached."))
+                    End If
 
                 Case "frmtimeline"
                     arrLanguage.Add(New clsControl("Me", "Out-Of-Office Timeline"))

@@ -378,7 +378,7 @@ Module modManagerXML
 
         Catch ex As Exception
             ' Shows the full exception text under a localized error title.
-            MessageBox.Show(ex.ToString, clr(gSettings.UserLanguage).ReturnLngString(clsLanguageStringContainer.LngString.MsgError), MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.ToString, If(gSettings IsNot Nothing AndAlso clr.ContainsKey(gSettings.UserLanguage), clr(gSettings.UserLanguage).ReturnLngString(clsLanguageStringContainer.LngString.MsgError), "Error"), MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -817,7 +817,7 @@ Module modManagerXML
                             Else
                                 ' The title comes from the user's language setting. The message
                                 ' text itself is fixed.
-                                MessageBox.Show("XML Undefined", clr(gSettings.UserLanguage).ReturnLngString(clsLanguageStringContainer.LngString.MsgError), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                MessageBox.Show("XML Undefined", If(gSettings IsNot Nothing AndAlso clr.ContainsKey(gSettings.UserLanguage), clr(gSettings.UserLanguage).ReturnLngString(clsLanguageStringContainer.LngString.MsgError), "Error"), MessageBoxButtons.OK, MessageBoxIcon.Error)
                             End If
 
                         Loop
