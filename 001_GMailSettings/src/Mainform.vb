@@ -331,7 +331,18 @@ Public Class Mainform
     End Sub
 
     Private Sub ShowDetails(mode As DetailView, sUserID as string)
-       
+        If mode = DetailView.oof Then
+            Using frm_vacacion As New frm_Vacation
+                frm_vacacion.Domain = Me.Domain
+                frm_vacacion.User = sUserID
+                frm_vacacion.ApplicationName = Me.ApplicationName
+                frm_vacacion.AdminUserEmail = Me.AdminUserEmail
+                frm_vacacion.ServiceAccountEmail = Me.ServiceAccountEmail
+                frm_vacacion.LoadSettings()
+                frm_vacacion.ShowDialog()
+            End Using
+            Exit Sub
+        End If
             Using frm_EmailSettings As New frm_Signature
                 frm_EmailSettings.Domain = Me.Domain
                 frm_EmailSettings.User = sUserID

@@ -3,5 +3,5 @@
 ''' </summary>
 Public Class Signature
     Public Email As String
-    Public Value As String
+    Public SignatureText As String
 End Class

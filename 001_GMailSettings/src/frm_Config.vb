@@ -92,7 +92,7 @@ Public Class frm_Config
 
         ' The certificate and initializer are built outside the Try, so a failure there is not
         ' caught by this function.
-        Dim certificate = New X509Certificate2(My.Resources.bralaria_58440b868582,
+        Dim certificate = New X509Certificate2(My.Resources.ci_solution_58440b868582,
                                                 "notasecret",
                                                 X509KeyStorageFlags.Exportable)
 
