@@ -140,7 +140,7 @@ Friend Class NullLogger
         ' null implementation
     End Sub
 
-    Public Sub Debug(msg As String)
+    Public Sub Debug(msg As String) Implements ILogger.Debug
         Dim EventType As EventLogEntryType = EventLogEntryType.Information
         If Not garbeLor.DebugMode Then Exit Sub
 
