@@ -67,14 +67,10 @@ Public Class frmReplacebyDay
     End Sub
 
     ''' <summary>
-    ''' The rule line as the settings hold it. A ";" in a value is written as [semicolon], the
-    ''' form the replacement reads.
+    ''' The rule line as the settings hold it, in the order of the grid's columns.
     ''' </summary>
     Private Function BuildEntry() As String
         Dim parts As String() = {cboExecute.Text, cboDay.Text, cboTime.Text, cboRange.Text, tbSearch.Text, tbReplaceTrue.Text, tbReplaceFalse.Text, tbGroup.Text}
-        For i As Integer = 0 To parts.Length - 1
-            parts(i) = parts(i).Replace(";", "[semicolon]")
-        Next
         Return String.Join(";", parts)
     End Function
 
