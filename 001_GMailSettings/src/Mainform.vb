@@ -171,6 +171,8 @@ Public Class Mainform
         Using frm_EmailSettings As New frm_Signature
             frm_EmailSettings.Domain = Me.Domain
             frm_EmailSettings.User = selectedProfile.Id
+            frm_EmailSettings.ApplicationName = Me.ApplicationName
+            frm_EmailSettings.ServiceAccountEmail = Me.ServiceAccountEmail
             frm_EmailSettings.LoadSignatureSettings()
             frm_EmailSettings.ShowDialog()
         End Using

@@ -174,6 +174,8 @@ Public Class frm_Config
             frm_Settings.Domain = Me.Domain
 
             frm_Settings.User = oProfile.Id
+            frm_Settings.ApplicationName = ApplicationName
+            frm_Settings.ServiceAccountEmail = ServiceAccountEmail
             frm_Settings.LoadSignatureSettings()
             frm_Settings.ShowDialog()
         End Using

@@ -80,8 +80,9 @@ Namespace Google.Apis.Auth.OAuth2
         End Property
 
         ''' <summary>
-        ''' True once a token is stored in Token. A certificate without its private key, or a
-        ''' signature that does not verify, ends in a faulted task, as a refused grant does.
+        ''' True once a token is stored in Token. No service-account id, a certificate without its
+        ''' private key, or a signature that does not verify, ends in a faulted task, as a refused
+        ''' grant does.
         ''' </summary>
         Public Function RequestAccessTokenAsync(taskCancellationToken As CancellationToken) As Task(Of Boolean)
             Return Task.Run(Function() RequestAccessToken(), taskCancellationToken)
@@ -91,6 +92,10 @@ Namespace Google.Apis.Auth.OAuth2
             Dim certificate As X509Certificate2 = _initializer.Certificate
             If certificate Is Nothing OrElse Not certificate.HasPrivateKey Then
                 Throw New InvalidOperationException("Error:""invalid_grant"", Description:""Invalid JWT Signature."", Uri:""""")
+            End If
+
+            If String.IsNullOrEmpty(_initializer.Id) Then
+                Throw New InvalidOperationException("Error:""invalid_request"", Description:""Invalid JWT: no issuer (service account email)."", Uri:""""")
             End If
 
             Dim now As Long = CLng((DateTime.UtcNow - New DateTime(1970, 1, 1, 0, 0, 0, DateTimeKind.Utc)).TotalSeconds)
