@@ -299,15 +299,15 @@ Public Class Deploy
 
                     ' Per-file failures inside these calls do not stop the deploy; failures on
                     ' subfolders are ignored as well.
-                    modfile.DeleteFilesByType(Label2.Text, "*.exe")
-                    modfile.DeleteFilesByType(Label2.Text, "*.dll")
-                    modfile.DeleteFilesByType(Label2.Text, "*.htm")
-                    modfile.DeleteFilesByType(Label2.Text, "*.rtf")
-                    modfile.DeleteFilesByType(Label2.Text, "*.txt")
-                    modfile.DeleteFilesByType(Label2.Text, "*.xml")
-                    modfile.DeleteFilesByType(Label2.Text, "*.vbs")
+                    Import.DeleteFilesByType(Label2.Text, "*.exe")
+                    Import.DeleteFilesByType(Label2.Text, "*.dll")
+                    Import.DeleteFilesByType(Label2.Text, "*.htm")
+                    Import.DeleteFilesByType(Label2.Text, "*.rtf")
+                    Import.DeleteFilesByType(Label2.Text, "*.txt")
+                    Import.DeleteFilesByType(Label2.Text, "*.xml")
+                    Import.DeleteFilesByType(Label2.Text, "*.vbs")
 
-                    modfile.DeleteFilesByType(Label2.Text, "*.zip")
+                    Import.DeleteFilesByType(Label2.Text, "*.zip")
 
                     For Each d In Directory.GetDirectories(Label2.Text)
                         Try
@@ -316,7 +316,7 @@ Public Class Deploy
                         End Try
                     Next
                 End If
-                modfile.CopyFolder(MyProjectPath, Label2.Text, True)
+                Import.CopyFolder(MyProjectPath, Label2.Text, True)
             End If
 
             ' The sync runs after the copy in both modes, using the settings as they are now on
@@ -483,7 +483,7 @@ Public Class Deploy
                 ' itself.
                 If r1(s) <> NewPath Then
                     If Not r1(s).Substring((r1(s).LastIndexOf("\") + 1)).ToString.StartsWith(".") Then
-                        modfile.CopyFolder(r1(s), IO.Path.Combine(NewPath, r1(s).ToString.Split("\"c)(r1(s).ToString.Split("\"c).Length - 1)), True)
+                        Import.CopyFolder(r1(s), IO.Path.Combine(NewPath, r1(s).ToString.Split("\"c)(r1(s).ToString.Split("\"c).Length - 1)), True)
                     End If
                 End If
             Next

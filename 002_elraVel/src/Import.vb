@@ -114,7 +114,7 @@ Public Class Import
         For it = 0 To dirs.Length - 1
             ' The last "\" segment is the subfolder name, so a source "X:\Sign\Logos" is copied to
             ' MyProjectPath\Logos with all file types.
-            CopyFolder(dirs(it), System.IO.Path.Combine(MyProjectPath, dirs(it).ToString.Split("\")(dirs(it).ToString.Split("\").Length - 1)), True)
+            CopyFolder(dirs(it), System.IO.Path.Combine(MyProjectPath, dirs(it).ToString.Split("\"c, "/"c)(dirs(it).ToString.Split("\"c, "/"c).Length - 1)), True)
         Next
 
         ' Reloads the templates so the main window shows the imported files. The editor is enabled
@@ -162,7 +162,7 @@ Public Class Import
     ''' Copies the whole tree recursively. Same-named files in the target are replaced, and target
     ''' files missing from the source are kept.
     ''' </summary>
-    Private Sub CopyFolder(ByVal sPath As String, ByVal NewPath As String, Optional ByVal OverWrite As Boolean = True)
+    Public Sub CopyFolder(ByVal sPath As String, ByVal NewPath As String, Optional ByVal OverWrite As Boolean = True)
         'Create the new path.  If the directory currently exists then 
         'this will effectively overwrite any files that are in the folder that have the same names as the files we are about to copy
         If Not System.IO.Directory.Exists(NewPath) Then System.IO.Directory.CreateDirectory(NewPath)
@@ -176,10 +176,10 @@ Public Class Import
             ' File.Copy below is called without an overwrite flag and throws if the target exists,
             ' so an existing target is deleted first. With OverWrite False, an existing target
             ' makes the copy throw.
-            If OverWrite = True AndAlso System.IO.File.Exists(System.IO.Path.Combine(NewPath, Files(Filez).ToString.Split("\")(Files(Filez).ToString.Split("\").Length - 1))) Then
-                System.IO.File.Delete(System.IO.Path.Combine(NewPath, Files(Filez).ToString.Split("\")(Files(Filez).ToString.Split("\").Length - 1)))
+            If OverWrite = True AndAlso System.IO.File.Exists(System.IO.Path.Combine(NewPath, Files(Filez).ToString.Split("\"c, "/"c)(Files(Filez).ToString.Split("\"c, "/"c).Length - 1))) Then
+                System.IO.File.Delete(System.IO.Path.Combine(NewPath, Files(Filez).ToString.Split("\"c, "/"c)(Files(Filez).ToString.Split("\"c, "/"c).Length - 1)))
             End If
-            System.IO.File.Copy(Files(Filez).ToString, System.IO.Path.Combine(NewPath, Files(Filez).ToString.Split("\")(Files(Filez).ToString.Split("\").Length - 1)))
+            System.IO.File.Copy(Files(Filez).ToString, System.IO.Path.Combine(NewPath, Files(Filez).ToString.Split("\"c, "/"c)(Files(Filez).ToString.Split("\"c, "/"c).Length - 1)))
         Next
 
         'Copy the folders
@@ -187,7 +187,7 @@ Public Class Import
             'This code is very important, without it we would get caught in an infinite loop!
             'Because without it it will go back to the top of the function and then get the directories in the current path
             If Not Folders(Filez) = NewPath Then _
-          CopyFolder(Folders(Filez), System.IO.Path.Combine(NewPath, Folders(Filez).ToString.Split("\")(Folders(Filez).ToString.Split("\").Length - 1)), True)
+          CopyFolder(Folders(Filez), System.IO.Path.Combine(NewPath, Folders(Filez).ToString.Split("\"c, "/"c)(Folders(Filez).ToString.Split("\"c, "/"c).Length - 1)), True)
         Next
     End Sub
 

@@ -356,7 +356,7 @@ Module StartMod
                         For index As Integer = 0 To subdirs.Length - 1
                             Dim sFolder As String = subdirs(index).Substring(subdirs(index).LastIndexOf("\") + 1)
 
-                            modfile.CopyFolder(subdirs(index), Path.Combine(sBackaupPath, sFolder), True)
+                            Import.CopyFolder(subdirs(index), Path.Combine(sBackaupPath, sFolder), True)
                         Next
 
                     End If

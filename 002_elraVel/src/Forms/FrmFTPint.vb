@@ -239,7 +239,7 @@ Public Class FrmFTPint
             Directory.CreateDirectory(tempPath)
 
             'Programmverzeichnis in Temp kopieren
-            CopyFolder(MyProjectPath, tempPath, True)
+            Import.CopyFolder(MyProjectPath, tempPath, True)
 
             'sevZip initialisieren
             If sevZIP_Init("XXXX-XXXX-XXXX-XXXX") = False Then
