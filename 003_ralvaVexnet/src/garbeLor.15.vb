@@ -446,7 +446,7 @@ Partial Module garbeLor
                         mem = mem.Replace("\/", "/")
                         mem = mem.Replace("/", "\/")
 
-                        Dim u As New DirectoryEntry("LDAP://" & mem)
+                        Dim u As New DirectoryEntry(grp.Path.Replace(CStr(grp.Properties("distinguishedName")(0)), mem))
 
                         Dim objUsrName As Object
                         objUsrName = u.Properties("sAMAccountName").Value
