@@ -145,11 +145,11 @@ Public Class TemplateEditor_frm
             MessageBox.Show("TE Editor READY")
         End If
         clsmodEventLog.WriteToEventLog("TE Editor Ready", EventLogEntryType.Information)
-        ' The editor is usable only while the autotext grid has rows, and the first row is then
+        ' The editor is usable only while the template list has rows, and the first row is then
         ' selected.
-        If StartMod.formAutotext.GridEX2.RowCount > 0 Then
+        If StartMod.templateformAutotext.GridEX2.RowCount > 0 Then
             Editor.Enabled = True
-            StartMod.formAutotext.GridEX2.Row = 0
+            StartMod.templateformAutotext.GridEX2.Row = 0
         Else
             Editor.Enabled = False
         End If
