@@ -85,7 +85,7 @@ Namespace Google.Apis.Gmail.v1
                 If address.IndexOfAny(Path.GetInvalidFileNameChars()) >= 0 OrElse (address <> user.PrimaryEmail AndAlso Not IO.File.Exists(file)) Then
                     Return ErrorReply(HttpStatusCode.NotFound, "NOT_FOUND", "Requested entity was not found.")
                 End If
-                Dim body As SendAs = JsonConvert.DeserializeObject(Of SendAs)(request.Content.ReadAsStringAsync().Result)
+                Dim body As SendAs = JsonConvert.DeserializeObject(Of SendAs)(ReadBody(request))
                 If body IsNot Nothing AndAlso body.Signature IsNot Nothing Then
                     Directory.CreateDirectory(sendAsDir)
                     IO.File.WriteAllText(file, body.Signature, New UTF8Encoding(False))
@@ -94,6 +94,18 @@ Namespace Google.Apis.Gmail.v1
             End If
 
             Return ErrorReply(HttpStatusCode.NotFound, "NOT_FOUND", "Not Found")
+        End Function
+
+        ''' <summary>The client sends its bodies gzip-compressed unless told not to.</summary>
+        Private Shared Function ReadBody(request As HttpRequestMessage) As String
+            Dim raw() As Byte = request.Content.ReadAsByteArrayAsync().Result
+            If request.Content.Headers.ContentEncoding.Contains("gzip") Then
+                Using unzip As New IO.Compression.GZipStream(New MemoryStream(raw), IO.Compression.CompressionMode.Decompress),
+                      reader As New StreamReader(unzip, Encoding.UTF8)
+                    Return reader.ReadToEnd()
+                End Using
+            End If
+            Return Encoding.UTF8.GetString(raw)
         End Function
 
         Private Shared Function ReadSendAs(sendAsDir As String, address As String) As SendAs
