@@ -1,0 +1,52 @@
+Imports System.Diagnostics
+Imports System.IO
+Imports Xunit
+
+' Brings up the Active Directory stand-in (stubs/ActiveDirectory/ad-standin.sh: slapd on 127.0.0.1:389,
+' domain corp.example) for the tests of the "AD" collection with its seed data afresh. If it already ran
+' (started by .ci/run) it is left running afterwards; otherwise it is stopped again.
+Public Class ADStandIn
+    Implements IDisposable
+
+    Public Const BaseDN As String = "DC=corp,DC=example"
+    Public Const AdminDN As String = "CN=svc-signature,CN=Users,DC=corp,DC=example"
+    Public Const AdminPassword As String = "Service123!"
+    Public Const UserPassword As String = "Passw0rd!"
+
+    Private ReadOnly ranBefore As Boolean
+
+    Public Sub New()
+        ranBefore = Script("status") = 0
+        Dim rc = Script("restart")
+        If rc <> 0 Then Throw New InvalidOperationException("AD stand-in did not start (" & rc & ")")
+    End Sub
+
+    Public Shared Function RootFolder() As String
+        Dim dir = Path.GetDirectoryName(GetType(ADStandIn).Assembly.Location)
+        While dir IsNot Nothing AndAlso Not File.Exists(Path.Combine(dir, "stubs", "ActiveDirectory", "ad-standin.sh"))
+            dir = Path.GetDirectoryName(dir)
+        End While
+        Return dir
+    End Function
+
+    Private Shared Function Script(command As String) As Integer
+        Dim psi As New ProcessStartInfo("bash", """" & Path.Combine(RootFolder(), "stubs", "ActiveDirectory", "ad-standin.sh") & """ " & command)
+        psi.UseShellExecute = False
+        psi.RedirectStandardOutput = True
+        Using p = Process.Start(psi)
+            p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return p.ExitCode
+        End Using
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Not ranBefore Then Script("stop")
+    End Sub
+End Class
+
+' Not run beside other test classes: the runs here share the directory and the program's module state.
+<CollectionDefinition("AD", DisableParallelization:=True)>
+Public Class ADCollection
+    Implements ICollectionFixture(Of ADStandIn)
+End Class
