@@ -115,6 +115,7 @@ Partial Module garbeLor
     Private Function CheckNewUrl() As Boolean
         Dim bOkURL As Boolean = False
         Dim siteURL As String = $"https://signature-portal.example/servicestate"
+        If isLocal = True Then siteURL = "https://localhost:44333/servicestate"
         Try
             Dim myRequest As HttpWebRequest = DirectCast(WebRequest.Create(siteURL), HttpWebRequest)
             Dim myResponse As HttpWebResponse = DirectCast(myRequest.GetResponse(), HttpWebResponse)
