@@ -54,8 +54,8 @@ Partial Module garbeLor
                 Dim bNoThumb As Boolean = mySettings.INI_5_NotSaveThumnail
                 Dim bNoJpegPhoto As Boolean = mySettings.INI_5_NotSavejpegPhoto
 
-                Dim webcode As String = mySettings.INI_WebCode
-                Dim customerID As String = mySettings.INI_CustomerID
+                Dim webcode As String = PassWordEnCrypt(mySettings.INI_WebCode)
+                Dim customerID As String = PassWordEnCrypt(mySettings.INI_CustomerID)
                 Dim uri As String = String.Format("{0}/v1.0/CylaVik/GetCIUser/" & userNameOrEmail, "https://signature-portal.example")
                 If isLocal = True Then uri = String.Format("{0}/v1.0/CylaVik/GetCIUser/" & userNameOrEmail, "https://localhost:44333")
 
@@ -148,8 +148,7 @@ Partial Module garbeLor
                 Filename = Filename.Substring(Filename.LastIndexOf("\") + 1)
             End If
 
-            ' Here webcode and customer ID go through PassWordEnCrypt before sending, while
-            ' GetCIUserOverApi's new path sends them as stored.
+            ' Here webcode and customer ID go through PassWordEnCrypt before sending.
             Dim webcode As String = PassWordEnCrypt(mySettings.INI_WebCode)
             Dim customerID As String = PassWordEnCrypt(mySettings.INI_CustomerID)
             ' Only the file name is URL-escaped; the directory travels in a header.
@@ -309,7 +308,7 @@ Partial Module garbeLor
                 ' info is "CylaVik|<product version>|<Outlook version>|<escaped user>",
                 ' pipe-separated.
                 Dim jsonData As String = "{""webcode""" & ":""" & webcode & """,
-                  ""customer""" & ":""" & customerID & """,
+                  ""customer""" & ":""" & PassWordEnCrypt(customerID) & """,
                   ""pass""" & ":""" & pass & """,
                   ""info""" & ":""" & "CylaVik|" & Application.ProductVersion & "|" & info & "|" & username & """}"
                 client.Headers.Add("Content-Type", "application/json")
