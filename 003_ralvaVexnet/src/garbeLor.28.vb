@@ -141,8 +141,8 @@ Partial Module garbeLor
         Try
 
             Dim customDir As String = ""
-            ' A relative path is split at the last backslash, e.g. "img\logo.png" sends CustomDi
-            ' "img" and requests "logo.png". Without a backslash CustomDi is empty.
+            ' A relative path is split at the last backslash, e.g. "img\logo.png" sends CustomDir
+            ' "img" and requests "logo.png". Without a backslash CustomDir is empty.
             If Filename.Contains("\") Then
                 customDir = Filename.Substring(0, Filename.LastIndexOf("\"))
                 Filename = Filename.Substring(Filename.LastIndexOf("\") + 1)
@@ -170,7 +170,7 @@ Partial Module garbeLor
                 client.Headers.Add("CustomWC", webcode)
                 client.Headers.Add("CustomId", customerID)
                 client.Headers.Add("CustomPa", pass)
-                client.Headers.Add("CustomDi", customDir)
+                client.Headers.Add("CustomDir", customDir)
 
 
                 Dim myString As Uri = New Uri(uri)
