@@ -362,7 +362,7 @@ DoConnect:
                 Dim Xhostentry As IPHostEntry = Dns.GetHostEntry(controllerAddress)
                 WriteToEventLog("Hostname AD-CONTROLLER: " & Xhostentry.HostName)
 
-                Using domainParamsEntry As New DirectoryEntry("LDAP://" & IIf(Not String.IsNullOrEmpty(controllerAddress), controllerAddress & "/", "") & "RootDSE", _userName, _password)
+                Using domainParamsEntry As New DirectoryEntry("LDAP://" & IIf(Not String.IsNullOrEmpty(controllerAddress), controllerAddress & "/", "RootDSE"), _userName, _password)
                     domainParamsEntry.RefreshCache()
                     _domainConfigurationPath = domainParamsEntry.Properties("configurationNamingContext")(0).ToString()
                     WriteToEventLog("domainConfigurationPath: " & _domainConfigurationPath)
@@ -1525,8 +1525,6 @@ DoConnect:
         domainSearcher.PageSize = 9000
         domainSearcher.SearchRoot = domainEntry
 
-        domainSearcher.Sort.PropertyName = "sn"
-        domainSearcher.Sort.Direction = SortDirection.Ascending
 
         ' Drops the time of day. The filter then uses the day's date followed by "000000.0Z",
         ' which is midnight UTC. The local calendar day is not converted, so the cutoff is shifted
