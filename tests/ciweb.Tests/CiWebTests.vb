@@ -37,6 +37,12 @@ Public Class CiWebRunTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         web.Dispose()
+        For Each dir As String In New String() {client, elsewhere, web.Folder}
+            Try
+                Directory.Delete(dir, True)
+            Catch ex As IOException
+            End Try
+        Next
     End Sub
 
     Private Shared Function NewFolder(kind As String) As String
@@ -61,7 +67,7 @@ Public Class CiWebRunTests
     Private Sub PublishDefaultPackages(Optional template As String = "<html><body>Signature</body></html>")
         web.AddZip("cic.zip", New String() {"cylavik.exe"}, New Byte()() {RecorderBytes()})
         web.AddZip("cit.zip", New String() {"template.htm"}, New Byte()() {Text.Encoding.UTF8.GetBytes(template)})
-        web.AddZip("cix.zip", New String() {"CylaVik.xml"}, New Byte()() {File.ReadAllBytes(WriteSettings(NewFolder("xml"), False))})
+        web.AddZip("cix.zip", New String() {"CylaVik.xml"}, New Byte()() {File.ReadAllBytes(WriteSettings(Directory.CreateDirectory(Path.Combine(web.Folder, "src")).FullName, False))})
         WriteInfo("1.2.3.4", "1.0.0.0", "1.0.0.0", "1.0.0.0")
     End Sub
 
@@ -257,6 +263,7 @@ Public Class CiWebPartsTests
         End Using
         Assert.Equal("inside.txt", File.ReadAllText(Path.Combine(target, "inside.txt")))
         Assert.False(File.Exists(Path.Combine(root, "outside.txt")))
+        Directory.Delete(root, True)
     End Sub
 
     <Fact>
@@ -281,6 +288,7 @@ Public Class CiWebPartsTests
         Assert.Equal("proxy pass 2", INI_WebProxyPass)
         Assert.Equal("jdoe", INI_WebUserToStart)
         Assert.True(INI_WebOWASignature)
+        IO.File.Delete(file)
     End Sub
 
 End Class
