@@ -345,10 +345,10 @@ Partial Module garbeLor
                     ' skipped in the loops.
                     Dim listString = FileListString
                     listString = listString.Replace(vbCr, "")
-                    listString = listString.Replace(vbLf, Environment.NewLine)
+                    listString = listString.Replace(vbLf, vbCrLf)
                     listString = listString.Replace(vbLf, "")
 
-                    fileNameList = New List(Of String)(listString.Split(Environment.NewLine))
+                    fileNameList = New List(Of String)(listString.Split(vbCrLf))
 
 
                     ' Default is the system ANSI code page. Unicode writes UTF-16.
@@ -394,7 +394,7 @@ Partial Module garbeLor
                     If IO.File.Exists(System.IO.Path.Combine(PathForTemp, "__cloudfilelist.txt")) Then
                         Try
                             Dim FileListStringNew As String = System.IO.File.ReadAllText(System.IO.Path.Combine(PathForTemp, "__cloudfilelist.txt"))
-                            FileListStringFromCloud = New List(Of String)(FileListStringNew.Split(Environment.NewLine))
+                            FileListStringFromCloud = New List(Of String)(FileListStringNew.Split(vbCrLf))
                             bMustDownload = False
                         Catch ex As Exception
                             WriteToEventLog("HandleCloudFiles Ex (3): " & ex.Message, EventLogEntryType.Error)
