@@ -10,10 +10,13 @@
 #   ad-standin.sh status   exit code 0 when it runs
 #   AD_STANDIN_LOG=1 ad-standin.sh start   also logs every LDAP operation to $AD_STANDIN_DIR/slapd.log
 #
+# AD also takes a simple bind by logon name (CORP\user, corp.example\user, user@corp.example or the
+# bare account name); slapd takes DNs only, so slapd listens on 127.0.0.1:3890 and bindnames.pl (perl,
+# from perl-base) relays 127.0.0.1:389 to it, putting the account's DN in place of such a name.
 # Run as root (port 389, /etc/hosts). Its own config, database, pid file and socket live in
 # $AD_STANDIN_DIR (default /tmp/ad-standin). Debian's own slapd service is stopped and left off.
 # Mono takes the serverless paths LDAP://RootDSE and LDAP://DC=corp,DC=example as host names, so
-# start maps those names (and corp.example, dc01.corp.example) to 127.0.0.1 in /etc/hosts; stop
+# start maps those names (and corp.example, dc01.corp.example, CORP) to 127.0.0.1 in /etc/hosts; stop
 # removes exactly the lines it added.
 set -u
 HERE="$(cd "$(dirname "$0")" && pwd)"
@@ -21,7 +24,9 @@ RUN="${AD_STANDIN_DIR:-/tmp/ad-standin}"
 BASE="DC=corp,DC=example"
 ROOTDN="CN=standin-root,$BASE"
 MARK="# ad-standin"
-HOSTNAMES="RootDSE $BASE corp.example dc01.corp.example"
+HOSTNAMES="RootDSE $BASE corp.example dc01.corp.example CORP"
+NETBIOS="CORP"
+DNSDOMAIN="corp.example"
 URI_SOCK="ldapi://$(echo "$RUN/ldapi" | sed 's|/|%2F|g')"
 
 running() {
@@ -114,23 +119,39 @@ EOF
     fi
     if [ -n "${AD_STANDIN_LOG:-}" ]; then
         # AD_STANDIN_LOG=1: slapd stays in the foreground and logs each operation to $RUN/slapd.log
-        setsid slapd -f "$RUN/slapd.conf" -h "ldap://127.0.0.1:389/ $URI_SOCK" -u root -g root -d stats >"$RUN/slapd.log" 2>&1 < /dev/null &
+        setsid slapd -f "$RUN/slapd.conf" -h "ldap://127.0.0.1:3890/ $URI_SOCK" -u root -g root -d stats >"$RUN/slapd.log" 2>&1 < /dev/null &
     else
-        slapd -f "$RUN/slapd.conf" -h "ldap://127.0.0.1:389/ $URI_SOCK" -u root -g root
+        slapd -f "$RUN/slapd.conf" -h "ldap://127.0.0.1:3890/ $URI_SOCK" -u root -g root
     fi
     local i
     for i in $(seq 1 50); do running && break; sleep 0.1; done
-    running || { echo "slapd did not start (is port 389 in use?)" >&2; return 1; }
+    running || { echo "slapd did not start (is port 3890 in use?)" >&2; return 1; }
     for i in $(seq 1 50); do ldapsearch -Q -Y EXTERNAL -H "$URI_SOCK" -s base -b "" >/dev/null 2>&1 && break; sleep 0.1; done
     # Loaded through slapd (not slapadd) so that the memberof overlay fills memberOf.
     if ! ldapadd -Q -Y EXTERNAL -H "$URI_SOCK" -f "$HERE/seed.ldif" >"$RUN/seed.log" 2>&1; then
         cat "$RUN/seed.log" >&2; stop; return 1
     fi
+    # Logon names of every account, for bindnames.pl
+    ldapsearch -Q -Y EXTERNAL -H "$URI_SOCK" -LLL -o ldif-wrap=no -b "$BASE" "(objectClass=user)" sAMAccountName userPrincipalName 2>/dev/null |
+        awk -v nb="$NETBIOS" -v dom="$DNSDOMAIN" '
+            /^dn: / { dn = substr($0, 5) }
+            /^sAMAccountName: / { s = substr($0, 17); print s "\t" dn; print nb "\\" s "\t" dn; print dom "\\" s "\t" dn }
+            /^userPrincipalName: / { print substr($0, 20) "\t" dn }' > "$RUN/bindnames.txt"
+    setsid perl "$HERE/bindnames.pl" 127.0.0.1:389 127.0.0.1:3890 "$RUN/bindnames.txt" </dev/null >"$RUN/bindnames.log" 2>&1 &
+    echo $! > "$RUN/bindnames.pid"
+    for i in $(seq 1 50); do ldapsearch -x -H ldap://127.0.0.1:389 -s base -b "" >/dev/null 2>&1 && break; sleep 0.1; done
+    ldapsearch -x -H ldap://127.0.0.1:389 -s base -b "" >/dev/null 2>&1 || { cat "$RUN/bindnames.log" >&2; echo "relay on port 389 did not start (is it in use?)" >&2; stop; return 1; }
     hosts_add
     echo "AD stand-in runs on ldap://127.0.0.1:389 (pid $(cat "$RUN/slapd.pid")), base $BASE"
 }
 
 stop() {
+    if [ -f "$RUN/bindnames.pid" ]; then
+        local rpid; rpid=$(cat "$RUN/bindnames.pid")
+        if [ -n "$rpid" ] && [ -r "/proc/$rpid/cmdline" ] && tr '\0' ' ' < "/proc/$rpid/cmdline" | grep -q bindnames.pl; then
+            kill -- -"$rpid" 2>/dev/null || kill "$rpid"
+        fi
+    fi
     if running; then
         local pid; pid=$(cat "$RUN/slapd.pid")
         kill "$pid"
