@@ -68,7 +68,7 @@ Public Class frmConnectCloud
             garbeLor.IniFile = IO.Path.Combine(garbeLor.IniFile, "__config")
 
             Dim onlyConfig As String = garbeLor.IniFile
-            garbeLor.IniFile = IO.Path.Combine(garbeLor.IniFile, "GALVENO-Sign.xml")
+            garbeLor.IniFile = IO.Path.Combine(garbeLor.IniFile, "CylaVik.xml")
             ' The downloaded file is staged in __config\__check-tmp before it is read.
             Dim cloudPath As String = IO.Path.Combine(onlyConfig, "__check-tmp")
             garbeLor.EnsureDirectoryExist(cloudPath)
