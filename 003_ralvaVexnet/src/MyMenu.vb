@@ -24,6 +24,7 @@ Public Class MyMenu
     Private m_IsMinimized As Boolean = False
     Private m_ViewMode As myViewMode = myViewMode.DefaultView
     Private m_LabelsVisible As Boolean = True
+    Private m_ShownButtons As Integer = 15
 
     Public Property DefaultWidth As Integer
         Get
@@ -98,6 +99,7 @@ Public Class MyMenu
     ''' Gives each named button its text. Buttons not in the list are hidden.
     ''' </summary>
     Public Sub UpdateButtons(ByVal lstButtonDesc As List(Of clsButtonDescription))
+        m_ShownButtons = 0
         For Each bn As System.Windows.Forms.Button In MenuButtons()
             Dim desc As clsButtonDescription = lstButtonDesc.Find(Function(d) d.ButtonName = bn.Name)
             If desc Is Nothing Then
@@ -105,8 +107,10 @@ Public Class MyMenu
             Else
                 bn.Text = desc.Text
                 bn.Visible = True
+                m_ShownButtons += 1
             End If
         Next
+        FitButtons()
     End Sub
 
     Private Function MenuButtons() As List(Of System.Windows.Forms.Button)
@@ -116,6 +120,27 @@ Public Class MyMenu
     Private Function MenuLabels() As List(Of System.Windows.Forms.Label)
         Return New List(Of System.Windows.Forms.Label) From {Label1, Label2, Label3, Label4, Label5, Label6, Label7, Label8, Label9, Label10, Label11, Label12, Label13, Label14, Label15}
     End Function
+
+    ''' <summary>
+    ''' Shares the height of the button panel among the shown buttons, so every page button is
+    ''' in view; a button is at most three lines of the menu font high. When even the smallest
+    ''' height does not fit, the panel scrolls.
+    ''' </summary>
+    Private Sub FitButtons()
+        ' Visible reads False while the menu itself is not shown yet, so the count comes from
+        ' UpdateButtons.
+        Dim iCount As Integer = m_ShownButtons
+        If iCount = 0 Then Return
+        Dim iHeight As Integer = Math.Min(Me.Font.Height * 3, pnlButtons.ClientSize.Height \ iCount)
+        iHeight = Math.Max(iHeight, Me.Font.Height + 4)
+        For Each bn As System.Windows.Forms.Button In MenuButtons()
+            bn.Height = iHeight
+        Next
+    End Sub
+
+    Private Sub pnlButtons_Resize(sender As Object, e As EventArgs) Handles pnlButtons.Resize
+        FitButtons()
+    End Sub
 
     Private Sub ShowLabels()
         For Each lbl As System.Windows.Forms.Label In MenuLabels()
