@@ -87,10 +87,10 @@ Public Class WebRequestPage
     End Function
 
     ''' <summary>
-    ''' Sends the local file sFilePath as sFileName of kind sKind (and sub folder) to the portal.
+    ''' Sends the file sFileName of the local folder sFilePath, of kind sKind (and sub folder), to the portal.
     ''' </summary>
     Public Function UploadAnyfile(ByVal sFilePath As String, ByVal sKind As String, ByVal sSubFolder As String, ByVal sFileName As String) As returnBoolean
-        Return Calling("UploadAnyfile", Function(c) c.UploadAnyfile(Password, WebCode, CustomerID, File.ReadAllBytes(sFilePath), sKind, sSubFolder, sFileName), AddressOf ErrorBoolean)
+        Return Calling("UploadAnyfile", Function(c) c.UploadAnyfile(Password, WebCode, CustomerID, File.ReadAllBytes(Path.Combine(sFilePath, sFileName)), sKind, sSubFolder, sFileName), AddressOf ErrorBoolean)
     End Function
 
     Public Function Uploadfile(ByVal sFilePath As String) As Boolean
