@@ -225,7 +225,7 @@ Partial Module garbeLor
                             mySettings = INI_SecondSettings
                             InitMe()
                             clsCylaVikXML.XMLWriterCylaVik(TmpPathForSettings, mySettings, False)
-                            File.Delete(TmpPathForSettings)
+                            File.Delete(PathForSettingsTemp)
                             WriteToEventLog("Set done..." & c.ToString)
                         Else
                             'Delete downloaded settings

@@ -139,7 +139,7 @@ Partial Module garbeLor
                                 mySettings = myFromCloudsettings
                                 InitMe()
                                 clsCylaVikXML.XMLWriterCylaVik(infname, mySettings, False)
-                                System.IO.File.Delete(infname)
+                                System.IO.File.Delete(SettingsFromCloudPath)
                                 WriteToEventLog("Set done..." & runAttempt.ToString)
                             Case Else
                                 System.IO.File.Delete(SettingsFromCloudPath)
