@@ -3,6 +3,7 @@ Module modActiveDirectory
 
     Public Function GetDomainName() As String
         GetDomainName = Security.Principal.WindowsIdentity.GetCurrent.Name
+        If InStr(GetDomainName, "\") = 0 Then Return Environ("USERDOMAIN")
         GetDomainName = Mid(GetDomainName, 1, InStr(GetDomainName, "\") - 1)
     End Function
 
