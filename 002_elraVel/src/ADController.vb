@@ -565,7 +565,7 @@ Public Class ADController
             WriteToEventLog("GetGroup1", EventLogEntryType.Information)
             groupsSearch.SearchRoot = rootDE
             WriteToEventLog("GetGroup2", EventLogEntryType.Information)
-            groupsSearch.Filter = "(&(objectClass=group) (cn=" + EscapeLdapFilterValue(SearchGroup) + "))"
+            groupsSearch.Filter = "(&(objectClass=group)(cn=" + EscapeLdapFilterValue(SearchGroup) + "))"
             WriteToEventLog("GetGroup3", EventLogEntryType.Information)
             groupsSearch.SearchScope = SearchScope.Subtree
             WriteToEventLog("GetGroup4", EventLogEntryType.Information)
