@@ -292,10 +292,6 @@ Public Class AdressListAD
             ' A non-zero PageSize makes DirectorySearcher request the results in pages.
             search.PageSize = 9000
             search.SearchRoot = EntryOrgBase
-            ' Results are sorted by surname within each filter. Across filters, the hits stay in
-            ' filter order.
-            search.Sort.PropertyName = "sn"
-            search.Sort.Direction = DirectoryServices.SortDirection.Ascending
 
             Dim safePhrase = EscapeLdapFilterValue(searchphrase)
 
@@ -303,13 +299,13 @@ Public Class AdressListAD
             For intLDAPFilterType = 0 To 3
                 'Here we check for the LDAP Filter
                 If intLDAPFilterType = 0 Then
-                    search.Filter = "(&(objectCategory=person)(mail=*)(displayName= *" & safePhrase & "*))"
+                    search.Filter = "(&(objectCategory=person)(mail=*)(displayName=*" & safePhrase & "*))"
                 ElseIf intLDAPFilterType = 1 Then
-                    search.Filter = "(&(objectCategory=person)(mail=*)(mail= *" & safePhrase & "*))"
+                    search.Filter = "(&(objectCategory=person)(mail=*)(mail=*" & safePhrase & "*))"
                 ElseIf intLDAPFilterType = 2 Then
-                    search.Filter = "(&(objectCategory=person)(givenname= *" & safePhrase & "*))"
+                    search.Filter = "(&(objectCategory=person)(givenname=*" & safePhrase & "*))"
                 ElseIf intLDAPFilterType = 3 Then
-                    search.Filter = "(&(objectCategory=person)(sn= *" & safePhrase & "*))"
+                    search.Filter = "(&(objectCategory=person)(sn=*" & safePhrase & "*))"
                 End If
 
                 search.SearchScope = System.DirectoryServices.SearchScope.Subtree
