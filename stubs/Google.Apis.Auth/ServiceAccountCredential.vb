@@ -21,7 +21,7 @@ Namespace Google.Apis.Auth.OAuth2
     Public Class ServiceAccountCredential
         Implements IConfigurableHttpClientInitializer, IHttpExecuteInterceptor
 
-        Public Const TokenServerUrl As String = "https://oauth2.googleapis.com/token"
+        Private Const TokenServerUrl As String = "https://oauth2.googleapis.com/token"
 
         Public Class Initializer
             Private ReadOnly _id As String
@@ -31,7 +31,7 @@ Namespace Google.Apis.Auth.OAuth2
                 _id = id
             End Sub
 
-            Public ReadOnly Property Id As String
+            Friend ReadOnly Property Id As String
                 Get
                     Return _id
                 End Get
@@ -60,18 +60,6 @@ Namespace Google.Apis.Auth.OAuth2
         Public Sub New(initializer As Initializer)
             _initializer = initializer
         End Sub
-
-        Public ReadOnly Property Id As String
-            Get
-                Return _initializer.Id
-            End Get
-        End Property
-
-        Public ReadOnly Property User As String
-            Get
-                Return _initializer.User
-            End Get
-        End Property
 
         Public ReadOnly Property Token As TokenResponse
             Get
@@ -153,8 +141,8 @@ Namespace Google.Apis.Auth.OAuth2.Responses
     Public Class TokenResponse
         Public Property AccessToken As String
         Public Property TokenType As String
-        Public Property ExpiresInSeconds As Long?
-        Public Property IssuedUtc As DateTime
+        Friend Property ExpiresInSeconds As Long?
+        Friend Property IssuedUtc As DateTime
     End Class
 
 End Namespace

@@ -46,12 +46,6 @@ Namespace Google.GData.Client
             _parameters = parameters
         End Sub
 
-        Public ReadOnly Property Parameters As OAuth2Parameters
-            Get
-                Return _parameters
-            End Get
-        End Property
-
         Public Function AuthorizationHeader() As String Implements IGDataRequestFactory.AuthorizationHeader
             If _parameters Is Nothing OrElse String.IsNullOrEmpty(_parameters.AccessToken) Then Return Nothing
             Return If(String.IsNullOrEmpty(_parameters.TokenType), "Bearer", _parameters.TokenType) & " " & _parameters.AccessToken
