@@ -1,0 +1,191 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports ralvaVex.net
+Imports Xunit
+
+' The program keeps its state in the module garbeLor (settings, the open dialog, the licence
+' state), so no two tests of this assembly may run at the same time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+' The configuration dialog of cylavik.exe (/config): what Init shows, CheckSaving writes back into
+' the settings, Apply saves to the settings file under the licence check, and the side menu opens
+' every page.
+Public Class ConfigDialogTests
+    Implements IDisposable
+
+    Private ReadOnly dir As String
+
+    Public Sub New()
+        dir = Path.Combine(Path.GetTempPath(), "cvcfg_" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        File.WriteAllText(Path.Combine(dir, "Standard.htm"), "<html><body>@@givenName</body></html>")
+        garbeLor.PathForOpen = dir
+        garbeLor.IniFile = Path.Combine(dir, "CylaVik.xml")
+        garbeLor.Date_MaintenanceDate = New Date(2024, 1, 1)
+        garbeLor.Demoversion = True
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If garbeLor.cf IsNot Nothing Then garbeLor.cf.Dispose()
+        garbeLor.cf = Nothing
+        Try
+            Directory.Delete(dir, True)
+        Catch ex As IOException
+        End Try
+    End Sub
+
+    Private Shared Function ShippedSettings() As clsCylaVikSettings
+        Return clsCylaVikXML.XMLReaderCylaVik(Path.Combine(Path.GetDirectoryName(GetType(ConfigDialogTests).Assembly.Location), "CylaVik.xml"))
+    End Function
+
+    ' The dialog as /config opens it: made, registered as garbeLor.cf, filled by Init.
+    Private Shared Function OpenDialog() As frm_Config6
+        garbeLor.cf = New frm_Config6
+        garbeLor.cf.Init()
+        Return garbeLor.cf
+    End Function
+
+    <Fact>
+    Public Sub CheckSaving_WritesBackWhatInitShowed()
+        Dim s As clsCylaVikSettings = ShippedSettings()
+        s.INI_OnlyDefaultProfile = True
+        s.INI_SetReg = True
+        s.INI_DeleteIgnoreThisGroup = "NoDelete"
+        s.INI_RenameTo = "_v2"
+        s.INI_DefmyOwnValues(0) = "ov-1"
+        s.INI_DefmyOwnValues(4) = "ov-5"
+        s(2) = "extensionAttribute7"
+        s.INI_PicxTop = "11"
+        s.INI_PicxLeft = "22"
+        s.INI_AuthenticationMode = "FBADOMAINUSER"
+        s.INI_autoaddsignature = "1"
+        s.INI_AllowUserData = True
+        s.INI_UserDataPath = "\\server\users\%sAMAccountName%"
+        s.INI_LdapPass = PassWordCrypt("ldap-secret")
+        s.INI_ExchangeServerPass = PassWordCrypt("ex-secret")
+        s.INI_QRImageZize = 12
+        s.INI_Quantity = 10
+        s.INI_MaintenanceDuration = 2
+        s.INI_3_DefAccountData.Add("*;Standard;Standard")
+        s.INI_3_DefAccountData.Add("$MemberOf=Sales;Sales;<nothing>")
+        s.INI_3_DefmyDeleteIfEmpty.Add("givenName;sn;, ;@@empty")
+        s.INI_3_DefDomainValues.Add("CORP;corp.example.com")
+        s.INI_3_DefmyMailServers.Add("Log;smtp.example.com;mailer;" & PassWordCrypt("mail-secret") & ";a@example.com;b@example.com;Report;True")
+        s.INI_5_DefReplaceByDate.Add("Every;Monday;24Hours;month;@@x;Mo;;Sales")
+        s.INI_5_DefCopyFiles.Add("a.png;b.png;Yes")
+        garbeLor.mySettings = s
+
+        Dim dlg As frm_Config6 = OpenDialog()
+
+        ' A fresh settings object takes everything back from the controls.
+        Dim back As clsCylaVikSettings = ShippedSettings()
+        garbeLor.mySettings = back
+        Assert.True(dlg.CheckSaving())
+
+        Assert.True(back.INI_OnlyDefaultProfile)
+        Assert.True(back.INI_SetReg)
+        Assert.Equal("NoDelete", back.INI_DeleteIgnoreThisGroup)
+        Assert.Equal("_v2", back.INI_RenameTo)
+        Assert.Equal("ov-1", back.INI_DefmyOwnValues(0))
+        Assert.Equal("ov-5", back.INI_DefmyOwnValues(4))
+        Assert.Equal("extensionAttribute7", back(2))
+        Assert.Equal("11", back.INI_PicxTop)
+        Assert.Equal("22", back.INI_PicxLeft)
+        Assert.Equal("FBADOMAINUSER", back.INI_AuthenticationMode)
+        Assert.Equal("1", back.INI_autoaddsignature)
+        Assert.Equal("\\server\users\%sAMAccountName%", back.INI_UserDataPath)
+        Assert.Equal("ldap-secret", PassWordEnCrypt(back.INI_LdapPass))
+        Assert.Equal("ex-secret", PassWordEnCrypt(back.INI_ExchangeServerPass))
+        Assert.Equal(12, back.INI_QRImageZize)
+        Assert.Equal(10, back.INI_Quantity)
+        Assert.Equal(2, back.INI_MaintenanceDuration)
+        Assert.Equal("01.01.2024", back.INI_MaintenanceDate)
+        Assert.Equal(s.INI_Language, back.INI_Language)
+
+        Assert.Equal(New String() {"*;Standard;Standard", "$MemberOf=Sales;Sales;<nothing>"}, back.INI_3_DefAccountData.ToArray())
+        Assert.Equal("givenName;sn;, ;@@empty", back.INI_3_DefmyDeleteIfEmpty.Single())
+        Assert.Equal("CORP;corp.example.com", back.INI_3_DefDomainValues.Single())
+        Assert.Equal("Every;Monday;24Hours;month;@@x;Mo;;Sales", back.INI_5_DefReplaceByDate.Single())
+        Assert.Equal("a.png;b.png;Yes", back.INI_5_DefCopyFiles.Single())
+        ' The mail server password is held decrypted in the grid and stored encrypted again.
+        Dim mail As String() = back.INI_3_DefmyMailServers.Single().Split(";"c)
+        Assert.Equal(8, mail.Length)
+        Assert.Equal("mail-secret", PassWordEnCrypt(mail(3)))
+        Assert.Equal("Log;smtp.example.com;mailer", String.Join(";", mail, 0, 3))
+        Assert.Equal("a@example.com;b@example.com;Report;True", String.Join(";", mail, 4, 4))
+        Assert.Empty(back.INI_3_DefExceptions)
+    End Sub
+
+    <Fact>
+    Public Sub CheckSaving_KeepsNoUserPathWhileUserDataIsOff()
+        Dim s As clsCylaVikSettings = ShippedSettings()
+        s.INI_AllowUserData = False
+        garbeLor.mySettings = s
+        Dim dlg As frm_Config6 = OpenDialog()
+        dlg.tbPath.Text = "\\server\users"
+        dlg.tbCloudPass.Text = ""
+        Assert.True(dlg.CheckSaving())
+        Assert.Equal(String.Empty, garbeLor.mySettings.INI_UserDataPath)
+        Assert.Equal(String.Empty, garbeLor.mySettings.INI_CloudPass)
+    End Sub
+
+    <Fact>
+    Public Sub Apply_SavesToCylaVikXmlAndKeepsTrialForAMadeUpSerial()
+        garbeLor.mySettings = ShippedSettings()
+        Dim dlg As frm_Config6 = OpenDialog()
+        dlg.tbrenameto.Text = "_kept"
+        dlg.TextBoxName.Text = "Example Corp"
+        dlg.TextBoxSerial.Text = "ABCDE-12345-FGHIJ-67890-KLMNO"
+
+        Dim apply As MethodInfo = GetType(frm_Config6).GetMethod("ApplySettings", BindingFlags.NonPublic Or BindingFlags.Instance)
+        apply.Invoke(dlg, Nothing)
+
+        Assert.True(garbeLor.Demoversion)
+        Assert.Equal("Trial User", garbeLor.mySettings.INI_Username)
+        Assert.Equal("@@@@@-@@@@@-@@@@@-@@@@@", garbeLor.mySettings.INI_Serial)
+        Dim saved As clsCylaVikSettings = clsCylaVikXML.XMLReaderCylaVik(garbeLor.IniFile)
+        Assert.Equal("_kept", saved.INI_RenameTo)
+    End Sub
+
+    <Fact>
+    Public Sub SideMenu_OpensEveryPage()
+        garbeLor.mySettings = ShippedSettings()
+        Dim dlg As frm_Config6 = OpenDialog()
+        dlg.Show()
+        Application.DoEvents()
+        Dim menu As MyMenu = dlg.MyMenu1
+        Dim tabs As TabControl = dlg.TabControl1
+        Dim info As Label = dlg.lblInfo
+        Dim buttons As Button() = {menu.Button1, menu.Button2, menu.Button3, menu.Button4, menu.Button5, menu.Button6, menu.Button7, menu.Button8,
+                                   menu.Button9, menu.Button10, menu.Button11, menu.Button12, menu.Button13, menu.Button14, menu.Button15}
+        For i As Integer = buttons.Length - 1 To 0 Step -1
+            buttons(i).PerformClick()
+            Application.DoEvents()
+            Assert.Equal(i, tabs.SelectedIndex)
+            Assert.Equal(tabs.TabPages(i).Text, info.Text)
+        Next
+        dlg.Close()
+    End Sub
+
+    <Fact>
+    Public Sub GridView_KeepsExtraPartsAndDropsEmptyRows()
+        Dim gv As New GridViewRelease.GridView
+        gv.InitializeGrid(0, 2, 2, "english")
+        gv.SetColumnNames(New String() {"Netbios-Domain", "Ldap-Domain"})
+        gv.SetFullRow(1, New String() {"CORP", "corp.example.com", "extra"})
+        gv.SetFullRow(3, New String() {"LAB"})
+        Assert.Equal(3, gv.NumberOfRows)
+        Assert.Equal(New String() {"CORP;corp.example.com;extra", "LAB;"}, gv.GetRows().ToArray())
+
+        ' More names than columns add the columns, so every part of a mail server entry stays.
+        Dim mail As New GridViewRelease.GridView
+        mail.PasswordMode = True
+        mail.InitializeGrid(0, 7, 15, "deutsch")
+        mail.SetColumnNames(New String() {"Konto", "Server oder IP", "Benutzer", "Passwort", "Von", "An", "Betreff", "SSL"})
+        Assert.Equal(8, mail.NumberOfColumns)
+        mail.SetFullRow(1, New String() {"Log", "smtp", "u", "", "f", "t", "s", "False"})
+        Assert.Equal("Log;smtp;u;;f;t;s;False", mail.GetRows().Single())
+    End Sub
+
+End Class
