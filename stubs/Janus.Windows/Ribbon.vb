@@ -1,0 +1,1105 @@
+' Stand-in for Janus.Windows.Ribbon (part of the commercial Janus control library, not served by
+' any registry): a ribbon on the framework's ToolStrips.
+' - The top strip holds the File (backstage) button, the quick-access commands, one button per tab
+'   (and per tab of each visible contextual tab) and the help button at the right.
+' - Below it the selected tab shows its visible groups side by side, each a strip of its commands
+'   with the group's text under it. Large commands show their image above the text.
+' - Clicking a command raises the command's Click (button commands) and then the ribbon's
+'   CommandClick with that command. CheckOnClick toggles Checked; ActAsOptionButton checks the
+'   command and unchecks the other option commands of its group.
+' - Text box, check box and container commands host their controls on the strip, after a label
+'   with the command's text.
+' - The File button shows the backstage over the form: its commands and tabs on the left (then the
+'   control-box menu's left commands), the selected tab's page on the right; "<" goes back.
+' - Shortcut keys of button commands work while the form has focus.
+' Styles (visual style, colour scheme, glass, super tips' look, the backstage menu data) are kept
+' and change nothing; a command's super tip becomes its tool tip.
+Imports Janus.Windows.Common
+
+Namespace Janus.Windows.Ribbon
+
+    Public Enum VisualStyle
+        Office2007 = 0
+        Office2010 = 1
+        VS2005 = 2
+        VistaGlass = 3
+    End Enum
+
+    Public Enum OfficeColorScheme
+        Gray = 2
+    End Enum
+
+    Public Enum CommandSizeStyle
+        ImageAndText = 1
+        ImageAndTextLarge = 2
+    End Enum
+
+    Public Enum CommandMergeType
+        Add = 1
+    End Enum
+
+    Public Class CommandEventArgs
+        Inherits EventArgs
+
+        Private ReadOnly mCommand As CommandBase
+
+        Public Sub New(ByVal command As CommandBase)
+            mCommand = command
+        End Sub
+
+        Public ReadOnly Property Command As CommandBase
+            Get
+                Return mCommand
+            End Get
+        End Property
+    End Class
+
+    Public Delegate Sub CommandEventHandler(ByVal sender As Object, ByVal e As CommandEventArgs)
+
+    ''' <summary>Super tip settings of a group's dialog button (kept only).</summary>
+    Public Class SuperTipSettings
+        Public Property ImageListProvider As Object
+    End Class
+
+    ''' <summary>How the ribbon's super tips look (kept only).</summary>
+    Public Class SuperTipComponent
+        Public Property AutoPopDelay As Integer = 5000
+        Public Property Font As Font
+        Public Property ImageList As ImageList
+        Public Property OfficeColorScheme As Janus.Windows.Common.OfficeColorScheme
+        Public Property OfficeCustomColor As Color
+    End Class
+
+    Public Class BackstageMenu
+        Private ReadOnly mOwner As Ribbon
+        Private mText As String = "File"
+
+        Friend Sub New(ByVal owner As Ribbon)
+            mOwner = owner
+        End Sub
+
+        Public Property Text As String
+            Get
+                Return mText
+            End Get
+            Set(ByVal value As String)
+                mText = value
+                mOwner.UpdateFileButton()
+            End Set
+        End Property
+    End Class
+
+    Public Class ControlBoxMenu
+        Private ReadOnly mLeft As New JanusCollection(Of CommandBase)
+
+        Public ReadOnly Property LeftCommands As JanusCollection(Of CommandBase)
+            Get
+                Return mLeft
+            End Get
+        End Property
+    End Class
+
+    ' ---- commands -----------------------------------------------------------------------------
+
+    ''' <summary>What every command has; it keeps the strip items that show it up to date.</summary>
+    Public MustInherit Class CommandBase
+        Inherits Component
+
+        Friend ReadOnly ShownItems As New List(Of ToolStripItem)
+        Private mText As String = ""
+        Private mEnabled As Boolean = True
+        Private mVisible As Boolean = True
+        Private mImage As Image
+        Private mIcon As Icon
+
+        Public Property Key As String = ""
+        Public Property Name As String = ""
+        Public Property SizeStyle As CommandSizeStyle
+
+        Public Property Text As String
+            Get
+                Return mText
+            End Get
+            Set(ByVal value As String)
+                mText = If(value, "")
+                For Each item As ToolStripItem In ShownItems
+                    If Not TypeOf item Is ToolStripControlHost Then item.Text = mText
+                Next
+            End Set
+        End Property
+
+        Public Property Enabled As Boolean
+            Get
+                Return mEnabled
+            End Get
+            Set(ByVal value As Boolean)
+                mEnabled = value
+                For Each item As ToolStripItem In ShownItems
+                    item.Enabled = value
+                Next
+            End Set
+        End Property
+
+        Public Property Visible As Boolean
+            Get
+                Return mVisible
+            End Get
+            Set(ByVal value As Boolean)
+                mVisible = value
+                For Each item As ToolStripItem In ShownItems
+                    item.Visible = value
+                Next
+            End Set
+        End Property
+
+        Public Property Image As Image
+            Get
+                Return mImage
+            End Get
+            Set(ByVal value As Image)
+                mImage = value
+                RefreshImages()
+            End Set
+        End Property
+
+        Public Property Icon As Icon
+            Get
+                Return mIcon
+            End Get
+            Set(ByVal value As Icon)
+                mIcon = value
+                RefreshImages()
+            End Set
+        End Property
+
+        Friend Sub RefreshImages()
+            For Each item As ToolStripItem In ShownItems
+                If TypeOf item Is ToolStripControlHost OrElse TypeOf item Is ToolStripSeparator Then Continue For
+                item.Image = ImageFor(IsLarge(item))
+            Next
+        End Sub
+
+        Private Shared Function IsLarge(ByVal item As ToolStripItem) As Boolean
+            Return item.TextImageRelation = TextImageRelation.ImageAboveText AndAlso Not TypeOf item Is ToolStripMenuItem
+        End Function
+
+        ''' <summary>The image to show: Image, else the icon, 32 pixels for large commands.</summary>
+        Friend Overridable Function ImageFor(ByVal large As Boolean) As Image
+            Dim size As Integer = If(large, 32, 16)
+            Try
+                If mImage IsNot Nothing Then
+                    If mImage.Width = size AndAlso mImage.Height = size Then Return mImage
+                    Return New Bitmap(mImage, size, size)
+                End If
+                If mIcon IsNot Nothing Then
+                    Using sized As New Icon(mIcon, size, size)
+                        Return sized.ToBitmap()
+                    End Using
+                End If
+            Catch ex As ArgumentException
+            End Try
+            Return Nothing
+        End Function
+
+        ''' <summary>Makes the strip items that show this command in a group or on the tab row.</summary>
+        Friend Overridable Function CreateItems(ByVal ribbon As Ribbon, ByVal large As Boolean) As List(Of ToolStripItem)
+            Dim b As New ToolStripButton()
+            SetUp(b, ribbon, large)
+            Return New List(Of ToolStripItem) From {b}
+        End Function
+
+        ''' <summary>Makes the menu item that shows this command in a drop-down or the backstage.</summary>
+        Friend Overridable Function CreateMenuItem(ByVal ribbon As Ribbon) As ToolStripItem
+            Dim m As New ToolStripMenuItem()
+            SetUp(m, ribbon, False)
+            Return m
+        End Function
+
+        Friend Sub SetUp(ByVal item As ToolStripItem, ByVal ribbon As Ribbon, ByVal large As Boolean)
+            item.Text = mText
+            item.Enabled = mEnabled
+            item.Visible = mVisible
+            item.Tag = Me
+            If large AndAlso Not TypeOf item Is ToolStripMenuItem Then
+                item.TextImageRelation = TextImageRelation.ImageAboveText
+                item.ImageScaling = ToolStripItemImageScaling.None
+            Else
+                item.TextImageRelation = TextImageRelation.ImageBeforeText
+            End If
+            item.Image = ImageFor(large)
+            item.DisplayStyle = If(item.Image Is Nothing, ToolStripItemDisplayStyle.Text, ToolStripItemDisplayStyle.ImageAndText)
+            item.ToolTipText = ToolTip()
+            Dim r As Ribbon = ribbon
+            If Not TypeOf item Is ToolStripDropDownButton OrElse Not HasSubCommands Then
+                AddHandler item.Click, Sub(s, e) r.OnCommandClicked(Me)
+            End If
+            ShownItems.Add(item)
+            AfterSetUp(item)
+        End Sub
+
+        Friend Overridable ReadOnly Property HasSubCommands As Boolean
+            Get
+                Return False
+            End Get
+        End Property
+
+        Friend Overridable Sub AfterSetUp(ByVal item As ToolStripItem)
+        End Sub
+
+        Friend Overridable Function ToolTip() As String
+            Return ""
+        End Function
+
+        ''' <summary>Forgets the items of a strip that is being rebuilt.</summary>
+        Friend Overridable Sub ReleaseItems()
+            ShownItems.Clear()
+        End Sub
+
+        Friend Overridable Sub RaiseClick(ByVal e As CommandEventArgs)
+        End Sub
+
+        Friend Overridable ReadOnly Property Clickable As Boolean
+            Get
+                Return True
+            End Get
+        End Property
+    End Class
+
+    Public Class ButtonCommand
+        Inherits CommandBase
+
+        Private mChecked As Boolean
+        Private mSupertip As String
+
+        Public Event Click As CommandEventHandler
+
+        Public Property ActAsOptionButton As Boolean
+        Public Property CheckOnClick As Boolean
+        Public Property LargeIcon As Icon
+        Public Property Shortcut As Shortcut
+
+        Public Property Checked As Boolean
+            Get
+                Return mChecked
+            End Get
+            Set(ByVal value As Boolean)
+                mChecked = value
+                For Each item As ToolStripItem In ShownItems
+                    If TypeOf item Is ToolStripButton Then DirectCast(item, ToolStripButton).Checked = value
+                    If TypeOf item Is ToolStripMenuItem Then DirectCast(item, ToolStripMenuItem).Checked = value
+                Next
+            End Set
+        End Property
+
+        ''' <summary>Super tip as the designer stores it (XML with HeaderText and Text).</summary>
+        Public Property SupertipSettingsData As String
+            Get
+                Return mSupertip
+            End Get
+            Set(ByVal value As String)
+                mSupertip = value
+                Dim tip As String = ToolTip()
+                For Each item As ToolStripItem In ShownItems
+                    item.ToolTipText = tip
+                Next
+            End Set
+        End Property
+
+        Friend Overrides Function ImageFor(ByVal large As Boolean) As Image
+            If large AndAlso LargeIcon IsNot Nothing AndAlso Image Is Nothing Then
+                Try
+                    Using sized As New Icon(LargeIcon, 32, 32)
+                        Return sized.ToBitmap()
+                    End Using
+                Catch ex As ArgumentException
+                End Try
+            End If
+            Return MyBase.ImageFor(large)
+        End Function
+
+        Friend Overrides Sub AfterSetUp(ByVal item As ToolStripItem)
+            If TypeOf item Is ToolStripButton Then DirectCast(item, ToolStripButton).Checked = mChecked
+            If TypeOf item Is ToolStripMenuItem Then DirectCast(item, ToolStripMenuItem).Checked = mChecked
+        End Sub
+
+        Friend Overrides Function ToolTip() As String
+            If String.IsNullOrEmpty(mSupertip) Then Return ""
+            Try
+                Dim doc As System.Xml.Linq.XDocument = System.Xml.Linq.XDocument.Parse(mSupertip)
+                Dim header As String = String.Join(" ", doc.Descendants("HeaderText").Select(Function(x) x.Value))
+                Dim body As String = String.Join(" ", doc.Descendants("Text").Select(Function(x) x.Value))
+                Return (header & Environment.NewLine & body).Trim()
+            Catch ex As System.Xml.XmlException
+                Return ""
+            End Try
+        End Function
+
+        Friend Overrides Sub RaiseClick(ByVal e As CommandEventArgs)
+            RaiseEvent Click(Me, e)
+        End Sub
+    End Class
+
+    ''' <summary>A button that drops down its commands; without commands it is a plain button.</summary>
+    Public Class DropDownCommand
+        Inherits CommandBase
+
+        Private ReadOnly mCommands As New JanusCollection(Of CommandBase)
+
+        Public ReadOnly Property Commands As JanusCollection(Of CommandBase)
+            Get
+                Return mCommands
+            End Get
+        End Property
+
+        Friend Overrides ReadOnly Property HasSubCommands As Boolean
+            Get
+                Return mCommands.Count > 0
+            End Get
+        End Property
+
+        Friend Overrides Function CreateItems(ByVal ribbon As Ribbon, ByVal large As Boolean) As List(Of ToolStripItem)
+            If mCommands.Count = 0 Then Return MyBase.CreateItems(ribbon, large)
+            Dim b As New ToolStripDropDownButton()
+            SetUp(b, ribbon, large)
+            For Each c As CommandBase In mCommands
+                b.DropDownItems.Add(c.CreateMenuItem(ribbon))
+            Next
+            Return New List(Of ToolStripItem) From {b}
+        End Function
+
+        Friend Overrides Function CreateMenuItem(ByVal ribbon As Ribbon) As ToolStripItem
+            Dim m As New ToolStripMenuItem()
+            SetUp(m, ribbon, False)
+            For Each c As CommandBase In mCommands
+                m.DropDownItems.Add(c.CreateMenuItem(ribbon))
+            Next
+            Return m
+        End Function
+
+        Friend Overrides ReadOnly Property Clickable As Boolean
+            Get
+                Return mCommands.Count = 0
+            End Get
+        End Property
+    End Class
+
+    Public Class LabelCommand
+        Inherits CommandBase
+
+        Friend Overrides Function CreateItems(ByVal ribbon As Ribbon, ByVal large As Boolean) As List(Of ToolStripItem)
+            Dim l As New ToolStripLabel()
+            SetUp(l, ribbon, False)
+            Return New List(Of ToolStripItem) From {l}
+        End Function
+
+        Friend Overrides Function CreateMenuItem(ByVal ribbon As Ribbon) As ToolStripItem
+            Dim l As New ToolStripLabel()
+            SetUp(l, ribbon, False)
+            Return l
+        End Function
+
+        Friend Overrides ReadOnly Property Clickable As Boolean
+            Get
+                Return False
+            End Get
+        End Property
+    End Class
+
+    Public Class SeparatorCommand
+        Inherits CommandBase
+
+        Friend Overrides Function CreateItems(ByVal ribbon As Ribbon, ByVal large As Boolean) As List(Of ToolStripItem)
+            Return New List(Of ToolStripItem) From {CreateMenuItem(ribbon)}
+        End Function
+
+        Friend Overrides Function CreateMenuItem(ByVal ribbon As Ribbon) As ToolStripItem
+            Dim s As New ToolStripSeparator()
+            s.Visible = Visible
+            ShownItems.Add(s)
+            Return s
+        End Function
+
+        Friend Overrides ReadOnly Property Clickable As Boolean
+            Get
+                Return False
+            End Get
+        End Property
+    End Class
+
+    ''' <summary>A command that shows a control on the strip, after a label with its text.</summary>
+    Public MustInherit Class HostCommandBase
+        Inherits CommandBase
+
+        Private mHost As ToolStripControlHost
+        Private mHostedControl As Control
+        Private mControlWidth As Integer
+
+        Public Property ControlWidth As Integer
+            Get
+                Return mControlWidth
+            End Get
+            Set(ByVal value As Integer)
+                mControlWidth = value
+                If mHost IsNot Nothing AndAlso value > 0 Then mHost.Width = value
+            End Set
+        End Property
+
+        Friend MustOverride ReadOnly Property HostedControl As Control
+
+        Friend Overrides Function CreateItems(ByVal ribbon As Ribbon, ByVal large As Boolean) As List(Of ToolStripItem)
+            Dim list As New List(Of ToolStripItem)
+            If Text <> "" Then
+                Dim l As New ToolStripLabel()
+                SetUp(l, ribbon, False)
+                list.Add(l)
+            End If
+            Dim c As Control = HostedControl
+            If c Is Nothing Then Return list
+            If mHost Is Nothing OrElse mHostedControl IsNot c Then
+                mHost = New ToolStripControlHost(c)
+                mHostedControl = c
+            End If
+            If mHost.Owner IsNot Nothing Then mHost.Owner.Items.Remove(mHost)
+            If mControlWidth > 0 Then mHost.Width = mControlWidth
+            mHost.Enabled = Enabled
+            mHost.Visible = Visible
+            mHost.Tag = Me
+            ShownItems.Add(mHost)
+            list.Add(mHost)
+            Return list
+        End Function
+
+        Friend Overrides Function CreateMenuItem(ByVal ribbon As Ribbon) As ToolStripItem
+            Return CreateItems(ribbon, False).Last()
+        End Function
+
+        ''' <summary>Takes the hosted control off its strip before the strip is dropped.</summary>
+        Friend Overrides Sub ReleaseItems()
+            If mHost IsNot Nothing AndAlso mHost.Owner IsNot Nothing Then mHost.Owner.Items.Remove(mHost)
+            MyBase.ReleaseItems()
+        End Sub
+
+        Friend Overrides ReadOnly Property Clickable As Boolean
+            Get
+                Return False
+            End Get
+        End Property
+    End Class
+
+    Public Class ContainerControlCommand
+        Inherits HostCommandBase
+
+        Public Property Control As Control
+
+        Friend Overrides ReadOnly Property HostedControl As Control
+            Get
+                Return Control
+            End Get
+        End Property
+    End Class
+
+    Public Class TextBoxCommand
+        Inherits HostCommandBase
+
+        Private ReadOnly mTextBox As New TextBox()
+
+        Public ReadOnly Property TextBox As TextBox
+            Get
+                Return mTextBox
+            End Get
+        End Property
+
+        Friend Overrides ReadOnly Property HostedControl As Control
+            Get
+                Return mTextBox
+            End Get
+        End Property
+    End Class
+
+    Public Class CheckBoxCommand
+        Inherits HostCommandBase
+
+        Private ReadOnly mCheckBox As New Janus.Windows.EditControls.UICheckBox()
+
+        Public Property Checked As Boolean
+            Get
+                Return mCheckBox.Checked
+            End Get
+            Set(ByVal value As Boolean)
+                mCheckBox.Checked = value
+            End Set
+        End Property
+
+        Public ReadOnly Property CheckBox As Janus.Windows.EditControls.UICheckBox
+            Get
+                Return mCheckBox
+            End Get
+        End Property
+
+        Friend Overrides ReadOnly Property HostedControl As Control
+            Get
+                Return mCheckBox
+            End Get
+        End Property
+    End Class
+
+    ''' <summary>A gallery with no items: it shows nothing.</summary>
+    Public Class Gallery
+        Inherits CommandBase
+
+        Public Property ImageSize As Size
+        Public Property ItemsBackColor As Color
+        Public Property MaxDropDownItems As Integer
+        Public Property MaxGalleryColumns As Integer
+
+        Friend Overrides Function CreateItems(ByVal ribbon As Ribbon, ByVal large As Boolean) As List(Of ToolStripItem)
+            Return New List(Of ToolStripItem)
+        End Function
+    End Class
+
+    ''' <summary>A backstage page: its button shows TabPage on the right of the backstage.</summary>
+    Public Class BackstageTab
+        Inherits CommandBase
+
+        Public Property Font As Font
+        Public Property TabPage As BackstageTabControl
+
+        Friend Overrides ReadOnly Property Clickable As Boolean
+            Get
+                Return False
+            End Get
+        End Property
+    End Class
+
+    Public Class BackstageTabControl
+        Inherits Panel
+    End Class
+
+    ' ---- tabs and groups ------------------------------------------------------------------------
+
+    Public Class RibbonGroup
+        Inherits Component
+
+        Private ReadOnly mCommands As New JanusCollection(Of CommandBase)
+        Private ReadOnly mTip As New SuperTipSettings()
+        Private mVisible As Boolean = True
+        Private mText As String = ""
+        Friend Box As Control
+        Friend Caption As Label
+
+        Public Property Key As String = ""
+        Public Property Name As String = ""
+        Public Property Image As Image
+        Public Property ImageKey As String
+        Public Property MergeType As CommandMergeType
+
+        Public Property Text As String
+            Get
+                Return mText
+            End Get
+            Set(ByVal value As String)
+                mText = If(value, "")
+                If Caption IsNot Nothing Then Caption.Text = mText
+            End Set
+        End Property
+
+        Public Property Visible As Boolean
+            Get
+                Return mVisible
+            End Get
+            Set(ByVal value As Boolean)
+                mVisible = value
+                If Box IsNot Nothing Then Box.Visible = value
+            End Set
+        End Property
+
+        Public ReadOnly Property Commands As JanusCollection(Of CommandBase)
+            Get
+                Return mCommands
+            End Get
+        End Property
+
+        Public ReadOnly Property DialogButtonSuperTipSettings As SuperTipSettings
+            Get
+                Return mTip
+            End Get
+        End Property
+    End Class
+
+    Public Class RibbonTab
+        Inherits Component
+
+        Private ReadOnly mGroups As New JanusCollection(Of RibbonGroup)
+
+        Public Property Key As String = ""
+        Public Property Name As String = ""
+        Public Property Text As String = ""
+        Public Property Image As Image
+        Public Property ImageKey As String
+
+        Public ReadOnly Property Groups As JanusCollection(Of RibbonGroup)
+            Get
+                Return mGroups
+            End Get
+        End Property
+    End Class
+
+    ''' <summary>Tabs that show on the ribbon only while Visible is True.</summary>
+    Public Class RibbonContextualTab
+        Inherits Component
+
+        Private ReadOnly mTabs As New JanusCollection(Of RibbonTab)
+        Private mVisible As Boolean
+        Friend Owner As Ribbon
+
+        Public Property Key As String = ""
+        Public Property Name As String = ""
+        Public Property Text As String = ""
+        Public Property AllowMerge As Boolean
+        Public Property BackColor As Color = Color.Empty
+
+        Public Property Visible As Boolean
+            Get
+                Return mVisible
+            End Get
+            Set(ByVal value As Boolean)
+                mVisible = value
+                If Owner IsNot Nothing Then Owner.Rebuild()
+            End Set
+        End Property
+
+        Public ReadOnly Property Tabs As JanusCollection(Of RibbonTab)
+            Get
+                Return mTabs
+            End Get
+        End Property
+    End Class
+
+    ''' <summary>Colours the form's frame in the real library; here it only keeps its settings.</summary>
+    Public Class OfficeFormAdorner
+        Inherits Component
+        Implements ISupportInitialize
+
+        Public Sub New(ByVal container As IContainer)
+            If container IsNot Nothing Then container.Add(Me)
+        End Sub
+
+        Public Property Form As Form
+        Public Property OfficeColorScheme As OfficeColorScheme
+        Public Property VisualStyle As VisualStyle
+
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+        End Sub
+    End Class
+
+    ' ---- the ribbon ---------------------------------------------------------------------------
+
+    Public Class Ribbon
+        Inherits UserControl
+        Implements ISupportInitialize
+
+        Private ReadOnly mTabs As New JanusCollection(Of RibbonTab)
+        Private ReadOnly mContextual As New JanusCollection(Of RibbonContextualTab)
+        Private ReadOnly mBackstageCommands As New JanusCollection(Of CommandBase)
+        Private ReadOnly mQuickAccess As New JanusCollection(Of CommandBase)
+        Private ReadOnly mControlBox As New ControlBoxMenu()
+        Private ReadOnly mHelp As New ButtonCommand()
+        Private ReadOnly mSuperTip As New SuperTipComponent()
+        Private ReadOnly mBackstageMenu As BackstageMenu
+        Private ReadOnly mTabRow As New ToolStrip()
+        Private ReadOnly mGroupArea As New Panel()
+        Private ReadOnly mTabPanels As New Dictionary(Of RibbonTab, Control)
+        Private mFileButton As ToolStripButton
+        Private mSelectedTab As RibbonTab
+        Private mInit As Integer
+        Private mBackstage As Panel
+        Private mBackstageContent As Panel
+        Private mKeyForm As Form
+
+        Public Event CommandClick As CommandEventHandler
+
+        Public Sub New()
+            mBackstageMenu = New BackstageMenu(Me)
+            Dock = DockStyle.Top
+            Height = 145
+            mTabRow.Dock = DockStyle.Top
+            mTabRow.GripStyle = ToolStripGripStyle.Hidden
+            mTabRow.ShowItemToolTips = True
+            mGroupArea.Dock = DockStyle.Fill
+            Controls.Add(mGroupArea)
+            Controls.Add(mTabRow)
+            mHelp.Key = "HelpButton"
+            Dim rebuild As Action = Sub() Rebuild()
+            mTabs.Changed = rebuild
+            mContextual.Changed = Sub()
+                                      For Each ct As RibbonContextualTab In mContextual
+                                          ct.Owner = Me
+                                      Next
+                                      Rebuild()
+                                  End Sub
+            mQuickAccess.Changed = rebuild
+            mBackstageCommands.Changed = rebuild
+            Rebuild()
+        End Sub
+
+        Public Property BackstageMenuData As String
+        Public Property EnableGlassEffect As Boolean
+        Public Property VisualStyle As VisualStyle
+
+        Public ReadOnly Property BackstageCommands As JanusCollection(Of CommandBase)
+            Get
+                Return mBackstageCommands
+            End Get
+        End Property
+
+        Public ReadOnly Property BackstageMenu As BackstageMenu
+            Get
+                Return mBackstageMenu
+            End Get
+        End Property
+
+        Public ReadOnly Property ContextualTabs As JanusCollection(Of RibbonContextualTab)
+            Get
+                Return mContextual
+            End Get
+        End Property
+
+        Public ReadOnly Property ControlBoxMenu As ControlBoxMenu
+            Get
+                Return mControlBox
+            End Get
+        End Property
+
+        Public ReadOnly Property HelpButton As ButtonCommand
+            Get
+                Return mHelp
+            End Get
+        End Property
+
+        Public ReadOnly Property QuickAccessCommands As JanusCollection(Of CommandBase)
+            Get
+                Return mQuickAccess
+            End Get
+        End Property
+
+        Public ReadOnly Property SuperTipComponent As SuperTipComponent
+            Get
+                Return mSuperTip
+            End Get
+        End Property
+
+        Public ReadOnly Property Tabs As JanusCollection(Of RibbonTab)
+            Get
+                Return mTabs
+            End Get
+        End Property
+
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+            mInit += 1
+        End Sub
+
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+            If mInit > 0 Then mInit -= 1
+            If mInit = 0 Then Rebuild()
+        End Sub
+
+        ''' <summary>Called by a command's strip item when it is clicked.</summary>
+        Friend Sub OnCommandClicked(ByVal command As CommandBase)
+            If Not command.Clickable OrElse Not command.Enabled Then Exit Sub
+            If mBackstage IsNot Nothing AndAlso mBackstage.Visible Then HideBackstage()
+            Dim b As ButtonCommand = TryCast(command, ButtonCommand)
+            If b IsNot Nothing Then
+                If b.ActAsOptionButton Then
+                    For Each other As CommandBase In SiblingsOf(b)
+                        Dim ob As ButtonCommand = TryCast(other, ButtonCommand)
+                        If ob IsNot Nothing AndAlso ob IsNot b AndAlso ob.ActAsOptionButton Then ob.Checked = False
+                    Next
+                    b.Checked = True
+                ElseIf b.CheckOnClick Then
+                    b.Checked = Not b.Checked
+                End If
+            End If
+            Dim e As New CommandEventArgs(command)
+            command.RaiseClick(e)
+            RaiseEvent CommandClick(Me, e)
+        End Sub
+
+        Private Function SiblingsOf(ByVal command As CommandBase) As IEnumerable(Of CommandBase)
+            For Each t As RibbonTab In AllTabs()
+                For Each g As RibbonGroup In t.Groups
+                    If g.Commands.Contains(command) Then Return g.Commands
+                Next
+            Next
+            Return New List(Of CommandBase)
+        End Function
+
+        Private Function AllTabs() As List(Of RibbonTab)
+            Dim list As New List(Of RibbonTab)(mTabs)
+            For Each ct As RibbonContextualTab In mContextual
+                list.AddRange(ct.Tabs)
+            Next
+            Return list
+        End Function
+
+        Private Function ShownTabs() As List(Of RibbonTab)
+            Dim list As New List(Of RibbonTab)(mTabs)
+            For Each ct As RibbonContextualTab In mContextual
+                If ct.Visible Then list.AddRange(ct.Tabs)
+            Next
+            Return list
+        End Function
+
+        Private Iterator Function AllCommands() As IEnumerable(Of CommandBase)
+            Dim stack As New Stack(Of CommandBase)
+            For Each c As CommandBase In mQuickAccess
+                stack.Push(c)
+            Next
+            For Each c As CommandBase In mBackstageCommands
+                stack.Push(c)
+            Next
+            For Each c As CommandBase In mControlBox.LeftCommands
+                stack.Push(c)
+            Next
+            stack.Push(mHelp)
+            For Each t As RibbonTab In AllTabs()
+                For Each g As RibbonGroup In t.Groups
+                    For Each c As CommandBase In g.Commands
+                        stack.Push(c)
+                    Next
+                Next
+            Next
+            Dim seen As New HashSet(Of CommandBase)
+            While stack.Count > 0
+                Dim c As CommandBase = stack.Pop()
+                If Not seen.Add(c) Then Continue While
+                Yield c
+                Dim dd As DropDownCommand = TryCast(c, DropDownCommand)
+                If dd IsNot Nothing Then
+                    For Each s As CommandBase In dd.Commands
+                        stack.Push(s)
+                    Next
+                End If
+            End While
+        End Function
+
+        Friend Sub UpdateFileButton()
+            If mFileButton IsNot Nothing Then mFileButton.Text = mBackstageMenu.Text
+        End Sub
+
+        ''' <summary>Builds the tab row and the groups of every shown tab anew.</summary>
+        Friend Sub Rebuild()
+            If mInit > 0 OrElse mBackstageMenu Is Nothing Then Exit Sub
+            For Each c As CommandBase In AllCommands()
+                c.ReleaseItems()
+            Next
+            mTabRow.Items.Clear()
+            mGroupArea.Controls.Clear()
+            mTabPanels.Clear()
+            For Each t As RibbonTab In AllTabs()
+                For Each g As RibbonGroup In t.Groups
+                    g.Box = Nothing
+                    g.Caption = Nothing
+                Next
+            Next
+
+            mFileButton = New ToolStripButton(mBackstageMenu.Text)
+            mFileButton.Font = New Font(mTabRow.Font, FontStyle.Bold)
+            AddHandler mFileButton.Click, Sub(s, e) ShowBackstage()
+            mTabRow.Items.Add(mFileButton)
+            For Each c As CommandBase In mQuickAccess
+                For Each item As ToolStripItem In c.CreateItems(Me, False)
+                    If item.Image IsNot Nothing AndAlso Not TypeOf item Is ToolStripControlHost Then
+                        item.DisplayStyle = ToolStripItemDisplayStyle.Image
+                        If item.ToolTipText = "" Then item.ToolTipText = c.Text
+                    End If
+                    mTabRow.Items.Add(item)
+                Next
+            Next
+            mTabRow.Items.Add(New ToolStripSeparator())
+
+            Dim shown As List(Of RibbonTab) = ShownTabs()
+            If mSelectedTab Is Nothing OrElse Not shown.Contains(mSelectedTab) Then
+                mSelectedTab = If(shown.Count > 0, shown(0), Nothing)
+            End If
+            For Each t As RibbonTab In shown
+                Dim tb As New ToolStripButton(t.Text)
+                tb.Tag = t
+                tb.Checked = (t Is mSelectedTab)
+                For Each ct As RibbonContextualTab In mContextual
+                    If ct.Tabs.Contains(t) Then
+                        If Not ct.BackColor.IsEmpty Then tb.BackColor = ct.BackColor
+                        tb.ToolTipText = ct.Text
+                    End If
+                Next
+                Dim tab As RibbonTab = t
+                AddHandler tb.Click, Sub(s, e) SelectTab(tab)
+                mTabRow.Items.Add(tb)
+                mTabPanels(t) = BuildTabPanel(t)
+                mTabPanels(t).Visible = (t Is mSelectedTab)
+                mGroupArea.Controls.Add(mTabPanels(t))
+            Next
+
+            For Each item As ToolStripItem In mHelp.CreateItems(Me, False)
+                item.Alignment = ToolStripItemAlignment.Right
+                If item.Image IsNot Nothing Then item.DisplayStyle = ToolStripItemDisplayStyle.Image
+                If item.Image Is Nothing AndAlso item.Text = "" Then item.Text = "?"
+                mTabRow.Items.Add(item)
+            Next
+            HookShortcuts()
+        End Sub
+
+        Private Function BuildTabPanel(ByVal t As RibbonTab) As Control
+            Dim flow As New FlowLayoutPanel()
+            flow.Dock = DockStyle.Fill
+            flow.FlowDirection = FlowDirection.LeftToRight
+            flow.WrapContents = False
+            flow.AutoScroll = True
+            For Each g As RibbonGroup In t.Groups
+                Dim box As New Panel()
+                box.BorderStyle = BorderStyle.FixedSingle
+                box.Margin = New Padding(2)
+                Dim caption As New Label()
+                caption.Dock = DockStyle.Bottom
+                caption.Height = 16
+                caption.TextAlign = ContentAlignment.MiddleCenter
+                caption.Text = g.Text
+                Dim strip As New ToolStrip()
+                strip.Dock = DockStyle.Fill
+                strip.GripStyle = ToolStripGripStyle.Hidden
+                strip.ShowItemToolTips = True
+                strip.CanOverflow = True
+                For Each c As CommandBase In g.Commands
+                    For Each item As ToolStripItem In c.CreateItems(Me, c.SizeStyle = CommandSizeStyle.ImageAndTextLarge)
+                        strip.Items.Add(item)
+                    Next
+                Next
+                box.Controls.Add(strip)
+                box.Controls.Add(caption)
+                box.Height = Math.Max(40, mGroupArea.Height - 6)
+                box.Width = Math.Max(strip.PreferredSize.Width + 4, TextRenderer.MeasureText(g.Text, caption.Font).Width + 10)
+                box.Visible = g.Visible
+                g.Box = box
+                g.Caption = caption
+                flow.Controls.Add(box)
+            Next
+            AddHandler flow.Resize, Sub(s, e)
+                                         For Each ctl As Control In flow.Controls
+                                             ctl.Height = Math.Max(40, flow.ClientSize.Height - 6)
+                                         Next
+                                     End Sub
+            Return flow
+        End Function
+
+        Private Sub SelectTab(ByVal t As RibbonTab)
+            mSelectedTab = t
+            For Each item As ToolStripItem In mTabRow.Items
+                If TypeOf item.Tag Is RibbonTab Then DirectCast(item, ToolStripButton).Checked = (item.Tag Is t)
+            Next
+            For Each kv As KeyValuePair(Of RibbonTab, Control) In mTabPanels
+                kv.Value.Visible = (kv.Key Is t)
+            Next
+        End Sub
+
+        ' ---- backstage ----------------------------------------------------------------------
+
+        Private Sub ShowBackstage()
+            Dim f As Form = FindForm()
+            If f Is Nothing Then Exit Sub
+            If mBackstageCommands.Count = 0 AndAlso mControlBox.LeftCommands.Count = 0 Then Exit Sub
+            If mBackstage Is Nothing Then
+                mBackstage = New Panel()
+                mBackstage.Dock = DockStyle.Fill
+                mBackstage.BackColor = SystemColors.Window
+                mBackstageContent = New Panel()
+                mBackstageContent.Dock = DockStyle.Fill
+                mBackstage.Controls.Add(mBackstageContent)
+            End If
+            For Each c As Control In mBackstage.Controls.OfType(Of ToolStrip)().ToList()
+                mBackstage.Controls.Remove(c)
+            Next
+            Dim menu As New ToolStrip()
+            menu.Dock = DockStyle.Left
+            menu.LayoutStyle = ToolStripLayoutStyle.VerticalStackWithOverflow
+            menu.GripStyle = ToolStripGripStyle.Hidden
+            menu.AutoSize = False
+            menu.Width = 170
+            Dim back As New ToolStripButton("<  " & mBackstageMenu.Text)
+            AddHandler back.Click, Sub(s, e) HideBackstage()
+            menu.Items.Add(back)
+            menu.Items.Add(New ToolStripSeparator())
+            Dim firstTab As BackstageTab = Nothing
+            For Each c As CommandBase In mBackstageCommands.Concat(mControlBox.LeftCommands)
+                If c Is mControlBox.LeftCommands.FirstOrDefault() AndAlso mBackstageCommands.Count > 0 Then menu.Items.Add(New ToolStripSeparator())
+                Dim bt As BackstageTab = TryCast(c, BackstageTab)
+                If bt IsNot Nothing Then
+                    Dim item As New ToolStripButton(bt.Text, bt.ImageFor(False))
+                    item.Tag = bt
+                    AddHandler item.Click, Sub(s, e) ShowBackstageTab(bt)
+                    menu.Items.Add(item)
+                    If firstTab Is Nothing Then firstTab = bt
+                Else
+                    menu.Items.Add(c.CreateMenuItem(Me))
+                End If
+            Next
+            For Each item As ToolStripItem In menu.Items
+                item.TextAlign = ContentAlignment.MiddleLeft
+                item.ImageAlign = ContentAlignment.MiddleLeft
+            Next
+            mBackstage.Controls.Add(menu)
+            If mBackstage.Parent IsNot f Then f.Controls.Add(mBackstage)
+            mBackstage.Visible = True
+            mBackstage.BringToFront()
+            ShowBackstageTab(firstTab)
+        End Sub
+
+        Private Sub ShowBackstageTab(ByVal bt As BackstageTab)
+            mBackstageContent.Controls.Clear()
+            For Each strip As ToolStrip In mBackstage.Controls.OfType(Of ToolStrip)()
+                For Each item As ToolStripItem In strip.Items
+                    If TypeOf item Is ToolStripButton Then DirectCast(item, ToolStripButton).Checked = (item.Tag Is bt AndAlso bt IsNot Nothing)
+                Next
+            Next
+            If bt Is Nothing OrElse bt.TabPage Is Nothing Then Exit Sub
+            bt.TabPage.Dock = DockStyle.Fill
+            If bt.Font IsNot Nothing Then bt.TabPage.Font = bt.Font
+            mBackstageContent.Controls.Add(bt.TabPage)
+        End Sub
+
+        Private Sub HideBackstage()
+            If mBackstage IsNot Nothing Then mBackstage.Visible = False
+        End Sub
+
+        ' ---- shortcut keys --------------------------------------------------------------------
+
+        Private Sub HookShortcuts()
+            Dim f As Form = FindForm()
+            If f Is mKeyForm Then Exit Sub
+            If mKeyForm IsNot Nothing Then RemoveHandler mKeyForm.KeyDown, AddressOf Form_KeyDown
+            mKeyForm = f
+            If f Is Nothing Then Exit Sub
+            If Not AllCommands().OfType(Of ButtonCommand)().Any(Function(b) b.Shortcut <> Shortcut.None) Then Exit Sub
+            f.KeyPreview = True
+            AddHandler f.KeyDown, AddressOf Form_KeyDown
+        End Sub
+
+        Private Sub Form_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+            If Not Enabled Then Exit Sub
+            For Each b As ButtonCommand In AllCommands().OfType(Of ButtonCommand)()
+                If b.Shortcut <> Shortcut.None AndAlso CInt(b.Shortcut) = CInt(e.KeyData) AndAlso b.Visible Then
+                    OnCommandClicked(b)
+                    e.Handled = True
+                    Exit Sub
+                End If
+            Next
+        End Sub
+
+        Protected Overrides Sub OnParentChanged(ByVal e As EventArgs)
+            MyBase.OnParentChanged(e)
+            HookShortcuts()
+        End Sub
+    End Class
+
+End Namespace
