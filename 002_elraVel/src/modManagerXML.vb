@@ -163,9 +163,9 @@ Module modManagerXML
             ' The field is turned into its stored form only long enough to write it. The next line
             ' turns it back with PassWordEnCrypt, the same call the reader uses, so in memory it
             ' stays in the form a load would produce.
-            INI_ManagerExchangeServerPass = PassWordCrypt(INI_ManagerExchangeServerPass)
+            INI_ManagerExchangeServerPass = StartMod.PassWordCrypt(INI_ManagerExchangeServerPass)
             xml.WriteAttributeString("ExchangeServerPass", INI_ManagerExchangeServerPass)
-            INI_ManagerExchangeServerPass = PassWordEnCrypt(INI_ManagerExchangeServerPass)
+            INI_ManagerExchangeServerPass = StartMod.PassWordEnCrypt(INI_ManagerExchangeServerPass)
             xml.WriteEndElement()
 
             xml.WriteStartElement("Option")
@@ -194,9 +194,9 @@ Module modManagerXML
 
             xml.WriteStartElement("Option")
             ' Same store-then-restore pattern as the mail-server password.
-            INI_ManagerAP = PassWordCrypt(INI_ManagerAP)
+            INI_ManagerAP = StartMod.PassWordCrypt(INI_ManagerAP)
             xml.WriteAttributeString("AP", INI_ManagerAP)
-            INI_ManagerAP = PassWordEnCrypt(INI_ManagerAP)
+            INI_ManagerAP = StartMod.PassWordEnCrypt(INI_ManagerAP)
             xml.WriteEndElement()
 
             xml.WriteStartElement("Option")
@@ -268,9 +268,9 @@ Module modManagerXML
             xml.WriteEndElement()
 
             xml.WriteStartElement("Option")
-            INI_ManagerProxyPass = PassWordCrypt(INI_ManagerProxyPass)
+            INI_ManagerProxyPass = StartMod.PassWordCrypt(INI_ManagerProxyPass)
             xml.WriteAttributeString("ProxyPass", INI_ManagerProxyPass)
-            INI_ManagerProxyPass = PassWordEnCrypt(INI_ManagerProxyPass)
+            INI_ManagerProxyPass = StartMod.PassWordEnCrypt(INI_ManagerProxyPass)
             xml.WriteEndElement()
 
             xml.WriteStartElement("Option")
@@ -286,11 +286,11 @@ Module modManagerXML
             xml.WriteEndElement()
 
             xml.WriteStartElement("Option")
-            INI_ManagerStatisticExchangeServerPassword = PassWordCrypt(INI_ManagerStatisticExchangeServerPassword)
+            INI_ManagerStatisticExchangeServerPassword = StartMod.PassWordCrypt(INI_ManagerStatisticExchangeServerPassword)
             ' The attribute name is shorter than the field name. The reader's Case matches this
             ' exact text, so renaming it on one side only stops the value from loading.
             xml.WriteAttributeString("StatisticExchangeServerP", INI_ManagerStatisticExchangeServerPassword)
-            INI_ManagerStatisticExchangeServerPassword = PassWordEnCrypt(INI_ManagerStatisticExchangeServerPassword)
+            INI_ManagerStatisticExchangeServerPassword = StartMod.PassWordEnCrypt(INI_ManagerStatisticExchangeServerPassword)
             xml.WriteEndElement()
 
             xml.WriteStartElement("Option")
@@ -342,7 +342,7 @@ Module modManagerXML
             For i As Int32 = 0 To INI_ManagerManagerDefAccountData.Count - 1
                 xml.WriteStartElement("Option")
                 Dim temp As String = CStr(INI_ManagerManagerDefAccountData.Item(i))
-                temp = PassWordCrypt(temp)
+                temp = StartMod.PassWordCrypt(temp)
                 ' Numbering starts at 1. For example, three entries become AccountData1,
                 ' AccountData2 and AccountData3.
                 xml.WriteAttributeString("AccountData" & CStr(i + 1), temp)
@@ -350,7 +350,7 @@ Module modManagerXML
                 ' The entry is restored through PassWordEnCrypt of the written text, just as the
                 ' loop for single passwords does. The list keeps the in-memory form a load would
                 ' give.
-                Dim temp2 As String = PassWordEnCrypt(temp)
+                Dim temp2 As String = StartMod.PassWordEnCrypt(temp)
                 INI_ManagerManagerDefAccountData.Item(i) = temp2
             Next
 
@@ -359,9 +359,9 @@ Module modManagerXML
             xml.WriteEndElement()
 
             xml.WriteStartElement("Option")
-            INI_ManagerZipPass = PassWordCrypt(INI_ManagerZipPass)
+            INI_ManagerZipPass = StartMod.PassWordCrypt(INI_ManagerZipPass)
             xml.WriteAttributeString("ZipPass", INI_ManagerZipPass)
-            INI_ManagerZipPass = PassWordEnCrypt(INI_ManagerZipPass)
+            INI_ManagerZipPass = StartMod.PassWordEnCrypt(INI_ManagerZipPass)
             xml.WriteEndElement()
 
             xml.WriteStartElement("Option")
@@ -503,7 +503,7 @@ Module modManagerXML
                                             ' form with PassWordEnCrypt. If that call throws, the
                                             ' password becomes empty rather than keeping the
                                             ' stored text.
-                                            INI_ManagerExchangeServerPass = PassWordEnCrypt(INI_ManagerExchangeServerPass)
+                                            INI_ManagerExchangeServerPass = StartMod.PassWordEnCrypt(INI_ManagerExchangeServerPass)
                                         Catch ex As Exception
                                             INI_ManagerExchangeServerPass = ""
                                         End Try
@@ -562,7 +562,7 @@ Module modManagerXML
                                             ' Same conversion as the other stored passwords. If it
                                             ' fails, this field becomes empty instead of taking
                                             ' its declared default.
-                                            INI_ManagerAP = PassWordEnCrypt(INI_ManagerAP)
+                                            INI_ManagerAP = StartMod.PassWordEnCrypt(INI_ManagerAP)
                                         Catch ex As Exception
                                             INI_ManagerAP = ""
                                         End Try
@@ -675,7 +675,7 @@ Module modManagerXML
                                             INI_ManagerProxyPass = Convert.ToString(AttributeValue)
                                             ' Same conversion as the mail-server password. If it
                                             ' fails, the proxy password becomes empty.
-                                            INI_ManagerProxyPass = PassWordEnCrypt(INI_ManagerProxyPass)
+                                            INI_ManagerProxyPass = StartMod.PassWordEnCrypt(INI_ManagerProxyPass)
                                         Catch ex As Exception
                                             INI_ManagerProxyPass = ""
                                         End Try
@@ -701,7 +701,7 @@ Module modManagerXML
                                         ' Matches the shortened attribute name used by the writer.
                                         Try
                                             INI_ManagerStatisticExchangeServerPassword = Convert.ToString(AttributeValue)
-                                            INI_ManagerStatisticExchangeServerPassword = PassWordEnCrypt(INI_ManagerStatisticExchangeServerPassword)
+                                            INI_ManagerStatisticExchangeServerPassword = StartMod.PassWordEnCrypt(INI_ManagerStatisticExchangeServerPassword)
                                         Catch ex As Exception
                                             INI_ManagerStatisticExchangeServerPassword = ""
                                         End Try
@@ -758,7 +758,7 @@ Module modManagerXML
                                             ' Same conversion as the other stored passwords. If it
                                             ' fails, the zip password becomes empty.
                                             INI_ManagerZipPass = Convert.ToString(AttributeValue)
-                                            INI_ManagerZipPass = PassWordEnCrypt(INI_ManagerZipPass)
+                                            INI_ManagerZipPass = StartMod.PassWordEnCrypt(INI_ManagerZipPass)
                                         Catch ex As Exception
                                             INI_ManagerZipPass = ""
                                         End Try
@@ -803,7 +803,7 @@ Module modManagerXML
                                             ' whole read with an exception.
                                             Dim Index As Integer = CInt(AttributeName.Substring(Len("AccountData")))
                                             Try
-                                                Dim tag As String = PassWordEnCrypt(AttributeValue)
+                                                Dim tag As String = StartMod.PassWordEnCrypt(AttributeValue)
                                                 ' The entry is appended in file order, not placed by
                                                 ' its number. Calling this method twice without
                                                 ' clearing the list first adds every entry a second
