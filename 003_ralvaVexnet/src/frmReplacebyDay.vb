@@ -11,6 +11,11 @@ Public Class frmReplacebyDay
     Private SomeChanged As Boolean = False
 
     Private Sub frmReplacebyDay_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        ' Opened on its own (/dd) the form is a window of its own, with a title bar.
+        If Me.TopLevel Then
+            Me.FormBorderStyle = FormBorderStyle.Sizable
+            Me.StartPosition = FormStartPosition.CenterScreen
+        End If
         SetLanguage()
         lblConfigInfo.Text = Me.Text
 
