@@ -476,9 +476,9 @@ Public Class frmConnectCloud
 
 
                 'Bilder
-                Dim bilderPath As String = IO.Path.Combine(sourceDir, "images")
+                Dim bilderPath As String = IO.Path.Combine(sourceDir, "Images")
                 If IO.Directory.Exists(bilderPath) Then
-                    Dim backupBilderPath As String = IO.Path.Combine(backupPath, "images")
+                    Dim backupBilderPath As String = IO.Path.Combine(backupPath, "Images")
                     CopyFolder(bilderPath, backupBilderPath, True)
                 End If
 
