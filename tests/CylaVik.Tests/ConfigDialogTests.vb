@@ -188,4 +188,39 @@ Public Class ConfigDialogTests
         Assert.Equal("Log;smtp;u;;f;t;s;False", mail.GetRows().Single())
     End Sub
 
+    <Fact>
+    Public Sub UserEdit_WritesTheUsersDataFileTheRunReads()
+        garbeLor.mySettings = ShippedSettings()
+        garbeLor.CurrentUser = New CIUser("jdoe")
+        garbeLor.CurrentUser.sAMAccountName = "jdoe"
+        garbeLor.CurrentUser.TelephoneNumber = "+49 30 1000"
+        garbeLor.CurrentUser.mobile = "+49 170 1000"
+        garbeLor.UserFile = Path.Combine(dir, "jdoe.xml")
+        ModUserXML.ResetUserVariables()
+        ModUserXML.INI_USER_mobile = "+49 170 2000"
+
+        Dim frm As New frm_UserEdit6
+        frm.Show()
+        Application.DoEvents()
+        ' Directory value and own value side by side; the phone gets an own value, the mobile
+        ' goes back to the directory value.
+        Dim phone As ListViewItem = frm.lvwValues.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "telephoneNumber")
+        Dim mobile As ListViewItem = frm.lvwValues.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "mobile")
+        Assert.Equal("+49 30 1000", phone.SubItems(1).Text)
+        Assert.Equal("+49 170 2000", mobile.SubItems(2).Text)
+        phone.Selected = True
+        frm.tbValue.Text = "+49 30 1234"
+        frm.bnSet.PerformClick()
+        phone.Selected = False
+        mobile.Selected = True
+        frm.bnReset.PerformClick()
+        frm.bnOK.PerformClick()
+
+        ModUserXML.ResetUserVariables()
+        ModUserXML.XMLUserReader(garbeLor.UserFile, True)
+        Assert.Equal("+49 30 1234", ModUserXML.INI_USER_telephoneNumber)
+        Assert.Equal("NoValueSet", ModUserXML.INI_USER_mobile)
+        ModUserXML.ResetUserVariables()
+    End Sub
+
 End Class
