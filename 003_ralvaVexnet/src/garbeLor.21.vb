@@ -1491,9 +1491,9 @@ Partial Module garbeLor
 
                 Try
                     If fUni Then
-                        myWriter = New StreamWriter(FilenameSave.Replace("/", "-"), True, System.Text.Encoding.Unicode)
+                        myWriter = New StreamWriter(FilenameSave.Substring(0, FilenameSave.LastIndexOf(Path.DirectorySeparatorChar) + 1) & FilenameSave.Substring(FilenameSave.LastIndexOf(Path.DirectorySeparatorChar) + 1).Replace("/", "-"), True, System.Text.Encoding.Unicode)
                     Else
-                        myWriter = New StreamWriter(FilenameSave.Replace("/", "-"), True, System.Text.Encoding.Default)
+                        myWriter = New StreamWriter(FilenameSave.Substring(0, FilenameSave.LastIndexOf(Path.DirectorySeparatorChar) + 1) & FilenameSave.Substring(FilenameSave.LastIndexOf(Path.DirectorySeparatorChar) + 1).Replace("/", "-"), True, System.Text.Encoding.Default)
                     End If
                     myWriter.Write(sSourceStr)
                     'StreamWriter adds the content from variable "sSourceStr" to the file in "FileNameSave" 
