@@ -354,6 +354,7 @@ ByVal oSubject As String, ByVal oBody As String, ByVal EnableSSL As Boolean)
                 Dim myMailServer As Integer = GiveEMailServerNumber()
                 If myMailServer = -1 Then
                     WriteToEventLog("MailServer Returns -1", EventLogEntryType.Error)
+                    Exit Sub
                 End If
 
                 Dim myMailStatisticServer As String = String.Empty
