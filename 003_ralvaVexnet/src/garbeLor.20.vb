@@ -295,14 +295,14 @@ Partial Module garbeLor
                     Dim strTmp As String() = mySettings.INI_5_DefCopyFiles(cnt).Split(New Char() {";"c})
                     For i As Integer = 0 To strTmp.GetUpperBound(0) - 1 Step 3
 
-                        If Not File.Exists(Path.Combine(PathForOpen, strTmp(0))) Then
-                            WriteToEventLog("CopyAndParseFiles - File not exist: " & Path.Combine(PathForOpen, strTmp(0)) & " --- " & CurrentUser.sAMAccountName.ToLower, EventLogEntryType.Warning)
+                        If Not File.Exists(Path.Combine(PathForOpen, strTmp(i))) Then
+                            WriteToEventLog("CopyAndParseFiles - File not exist: " & Path.Combine(PathForOpen, strTmp(i)) & " --- " & CurrentUser.sAMAccountName.ToLower, EventLogEntryType.Warning)
                             boolWithError = True
                             Continue For
                         End If
-                        If strTmp(2).ToLower = "no" Then
-                            If File.Exists(Path.Combine(PathForSave, strTmp(1))) Then
-                                If DebugMode Then WriteToEventLog("CopyAndParseFiles - Exit while exist and overwrite set to NO. File: " & Path.Combine(PathForSave, strTmp(1)) & " --- " & CurrentUser.sAMAccountName.ToLower, EventLogEntryType.Information)
+                        If strTmp(i + 2).ToLower = "no" Then
+                            If File.Exists(Path.Combine(PathForSave, strTmp(i + 1))) Then
+                                If DebugMode Then WriteToEventLog("CopyAndParseFiles - Exit while exist and overwrite set to NO. File: " & Path.Combine(PathForSave, strTmp(i + 1)) & " --- " & CurrentUser.sAMAccountName.ToLower, EventLogEntryType.Information)
                                 Continue For
                             End If
 
@@ -311,11 +311,11 @@ Partial Module garbeLor
                         Try
                             ' Encoding.Default, the ANSI code page, is used for both reading and
                             ' writing, so the byte encoding of the template is kept.
-                            Dim strTmp2 As String = File.ReadAllText(Path.Combine(PathForOpen, strTmp(0)), System.Text.Encoding.Default)
+                            Dim strTmp2 As String = File.ReadAllText(Path.Combine(PathForOpen, strTmp(i)), System.Text.Encoding.Default)
                             strTmp2 = ClearPathVariables(strTmp2)
                             strTmp2 = clsReplacements.ReplaceTxTVariable(strTmp2, CurrentUser, mySettings)
 
-                            Dim strFile As String = clsReplacements.ReplaceTxTVariable(strTmp(1), CurrentUser, mySettings)
+                            Dim strFile As String = clsReplacements.ReplaceTxTVariable(strTmp(i + 1), CurrentUser, mySettings)
                             File.WriteAllText(Path.Combine(PathForSave, strFile), strTmp2, System.Text.Encoding.Default)
                         Catch ex As Exception
                             WriteToEventLog("CopyAndParseFiles ex: " & ex.ToString & " --- " & CurrentUser.sAMAccountName.ToLower, EventLogEntryType.Information)
