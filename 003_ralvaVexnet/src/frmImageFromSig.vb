@@ -139,7 +139,7 @@ Public Class frmImageFromSig
 			Try
 				' If cropping fails, the error is only logged in DebugMode and the uncropped
 				' render goes on to be saved.
-				image = CropBitmap(image, CInt(tbifstop.Text), CInt(tbifsleft.Text), CInt(tbifswidth.Text), CInt(tbifsheight.Text))
+				image = CropBitmap(image, CInt(tbifsleft.Text), CInt(tbifstop.Text), CInt(tbifswidth.Text), CInt(tbifsheight.Text))
 			Catch ex As Exception
 				If DebugMode Then WriteToEventLog("ERROR in CropBitmap: " + ex.ToString, EventLogEntryType.[Error])
 			End Try

@@ -1942,7 +1942,7 @@ Partial Module garbeLor
                                 Dim myBitmap As System.Drawing.Bitmap = strMyHTML2Image.Render(New Uri(myInputFile), myImageSize)
 
                                 Try
-                                    myBitmap = CropBitmap(myBitmap, mySettings.INI_PicxTop, mySettings.INI_PicxLeft, mySettings.INI_PicxWidth, mySettings.INI_PicxHeight)
+                                    myBitmap = CropBitmap(myBitmap, mySettings.INI_PicxLeft, mySettings.INI_PicxTop, mySettings.INI_PicxWidth, mySettings.INI_PicxHeight)
                                 Catch ex As Exception
                                     If DebugMode Then WriteToEventLog("ERROR in CropBitmap: " & ex.ToString, EventLogEntryType.Error)
                                 End Try
