@@ -1480,11 +1480,10 @@ Partial Module garbeLor
 
                         qrFileName = "qr-" & CurrentUser.sAMAccountName.Replace(" ", "-") & ".jpg"
 
-                        ' The newer generator reads the template from the template folder and
-                        ' writes qrcode.jpg. The older one reads the filled copy and writes
-                        ' qr-<account>.jpg, with spaces turned into "-".
+                        ' Both generators read the filled copy. The newer one writes qrcode.jpg,
+                        ' the older one qr-<account>.jpg, with spaces turned into "-".
                         If mySettings.INI_QRUseNew Then
-                            Dim strFileName As String = Path.Combine(PathForOpen, "__qrcode.txt")
+                            Dim strFileName As String = Path.Combine(PathForSave, "__qrcode.txt")
                             Dim Converter = New ColorConverter()
                             Dim BacktrackColor As Color = White
                             ' ColorConverter accepts names or "#RRGGBB". An unreadable value
