@@ -71,9 +71,7 @@ Module modFiles
     End Function
     Public Sub Get_AND_Delete_SubFolders(Path As String)
         For Each strTMP As String In Directory.GetDirectories(Path)
-            ' GetDirectories returns full paths, so Path must end with a backslash; otherwise the
-            ' cut-off name starts with "\" and the "." test below never matches.
-            Dim strJustFolderName As String = strTMP.Substring(Path.Length) ' Ordnername bekommen
+            Dim strJustFolderName As String = IO.Path.GetFileName(strTMP) ' Ordnername bekommen
             If Not strJustFolderName.StartsWith(".") Then ' Ausnahme wenn "." vorne dran ist - keine Löschung
                 DeleteFiles(strTMP)
                 ' ALLE Unterordner löschen rekursiv
@@ -108,11 +106,11 @@ Module modFiles
                     Dim strJustFolderName As String = strTMP.Substring(FromPath.Length) ' Ordnername bekommen
                     Dim CopyNow As Boolean = True
                     ' Ausnahme wenn "." vorne dran ist - keine Sicherung
-                    If strJustFolderName.StartsWith(".") Then
+                    If IO.Path.GetFileName(strTMP).StartsWith(".") Then
                         CopyNow = False
                     End If
                     ' Ausnahme wenn "__" vorne dran ist - keine Sicherung
-                    If strJustFolderName.StartsWith("__") Then
+                    If IO.Path.GetFileName(strTMP).StartsWith("__") Then
                         CopyNow = False
                     End If
                     If CopyNow Then
