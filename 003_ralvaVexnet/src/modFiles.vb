@@ -156,16 +156,16 @@ Module modFiles
                     If OverWrite Then 'Wenn überschrieben werden soll, dann die alte Datei löschen
                         ' The target file name is the last "\" segment of the source: "C:\S\a.htm"
                         ' gives "a.htm".
-                        If File.Exists(NewPath & "\" & (strFiles(intCount).ToString.Split("\"))(strFiles(intCount).ToString.Split("\").Length - 1)) Then
+                        If File.Exists(NewPath & "\" & (strFiles(intCount).ToString.Split(IO.Path.DirectorySeparatorChar))(strFiles(intCount).ToString.Split(IO.Path.DirectorySeparatorChar).Length - 1)) Then
                             Try
                                 ' knueppel aus dem Sack - dies funktioniert wenn es die js.-Dateien sind!!!!!!
-                                File.Delete(NewPath & "\" & (strFiles(intCount).ToString.Split("\"))(strFiles(intCount).ToString.Split("\").Length - 1))
+                                File.Delete(NewPath & "\" & (strFiles(intCount).ToString.Split(IO.Path.DirectorySeparatorChar))(strFiles(intCount).ToString.Split(IO.Path.DirectorySeparatorChar).Length - 1))
                             Catch ex As Exception
                                 ' If the delete fails, attributes such as read-only are reset and
                                 ' the delete is tried once more; a second failure is only logged
                                 ' and the copy is still tried.
-                                File.SetAttributes(NewPath & "\" & (strFiles(intCount).ToString.Split("\"))(strFiles(intCount).ToString.Split("\").Length - 1), FileAttributes.Normal)
-                                File.Delete(NewPath & "\" & (strFiles(intCount).ToString.Split("\"))(strFiles(intCount).ToString.Split("\").Length - 1))
+                                File.SetAttributes(NewPath & "\" & (strFiles(intCount).ToString.Split(IO.Path.DirectorySeparatorChar))(strFiles(intCount).ToString.Split(IO.Path.DirectorySeparatorChar).Length - 1), FileAttributes.Normal)
+                                File.Delete(NewPath & "\" & (strFiles(intCount).ToString.Split(IO.Path.DirectorySeparatorChar))(strFiles(intCount).ToString.Split(IO.Path.DirectorySeparatorChar).Length - 1))
                             End Try
                         End If
                     End If
@@ -175,10 +175,10 @@ Module modFiles
                 Try
                     ' File.Copy is called without overwrite, so an existing target makes both
                     ' tries fail and the exception leaves CopyFolder.
-                    File.Copy(strFiles(intCount).ToString, NewPath & "\" & (strFiles(intCount).ToString.Split("\"))(strFiles(intCount).ToString.Split("\").Length - 1))
+                    File.Copy(strFiles(intCount).ToString, NewPath & "\" & (strFiles(intCount).ToString.Split(IO.Path.DirectorySeparatorChar))(strFiles(intCount).ToString.Split(IO.Path.DirectorySeparatorChar).Length - 1))
                 Catch ex As Exception
-                    File.SetAttributes(NewPath & "\" & (strFiles(intCount).ToString.Split("\"))(strFiles(intCount).ToString.Split("\").Length - 1), FileAttributes.Normal)
-                    File.Copy(strFiles(intCount).ToString, NewPath & "\" & (strFiles(intCount).ToString.Split("\"))(strFiles(intCount).ToString.Split("\").Length - 1))
+                    File.SetAttributes(NewPath & "\" & (strFiles(intCount).ToString.Split(IO.Path.DirectorySeparatorChar))(strFiles(intCount).ToString.Split(IO.Path.DirectorySeparatorChar).Length - 1), FileAttributes.Normal)
+                    File.Copy(strFiles(intCount).ToString, NewPath & "\" & (strFiles(intCount).ToString.Split(IO.Path.DirectorySeparatorChar))(strFiles(intCount).ToString.Split(IO.Path.DirectorySeparatorChar).Length - 1))
                 End Try
             End If
         Next intCount
@@ -191,7 +191,7 @@ Module modFiles
             If strDirectories(intCount) <> NewPath Then
                 'Wiederholt sich mittels Sub CopyFolder()
                 CopyFolder(strDirectories(intCount), NewPath & "\" & _
-                        (strDirectories(intCount).ToString.Split("\"))(strDirectories(intCount).ToString.Split("\").Length - 1), True)
+                        (strDirectories(intCount).ToString.Split(IO.Path.DirectorySeparatorChar))(strDirectories(intCount).ToString.Split(IO.Path.DirectorySeparatorChar).Length - 1), True)
             End If
         Next intCount
     End Sub
