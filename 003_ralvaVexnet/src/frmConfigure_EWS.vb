@@ -44,15 +44,18 @@ Public Class frmConfigure_EWS
     End Sub
 
     ''' <summary>
-    ''' Connects to the service mailbox. On success the values go into the settings (the password
-    ''' encrypted) and are written to the settings file.
+    ''' Connects to the service mailbox and reads its templates. On success the values go into the
+    ''' settings (the password encrypted) and are written to the settings file.
     ''' </summary>
     Private Sub bnTest_Click(sender As Object, e As EventArgs) Handles bnTest.Click
         Me.Cursor = Cursors.WaitCursor
         Try
             AddLog("Connect: " & tbEWSServer.Text & " / " & tbEWSMailbox.Text)
             Dim sm As New clsServiceMailbox(DebugMode, tbEWSServer.Text, cbUseSSL.Checked, tbEWSMailbox.Text, tbEWSUser.Text, tbEWSPassword.Text, String.Empty, mySettings.INI_FixExchangeVersion)
+            ' A fixed Exchange version makes InitServiceMailbox ask nothing of the server, so the
+            ' mailbox's template list is read as the proof that server and account answer.
             If sm.InitServiceMailbox() Then
+                AddLog("Templates: " & sm.Service_Template_List_All(String.Empty).Count.ToString)
                 mySettings.INI_EWSServerUrl = tbEWSServer.Text
                 mySettings.INI_EWSUseSSL = cbUseSSL.Checked
                 mySettings.INI_EWSMail = tbEWSMailbox.Text

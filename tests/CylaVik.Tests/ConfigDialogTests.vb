@@ -223,4 +223,41 @@ Public Class ConfigDialogTests
         ModUserXML.ResetUserVariables()
     End Sub
 
+    <Fact>
+    Public Sub ConfigureEWS_StoresOnlyAWorkingServiceMailbox()
+        Dim store As String = Path.Combine(dir, "exchange")
+        Directory.CreateDirectory(Path.Combine(store, "ews.example.test"))
+        File.WriteAllText(Path.Combine(store, "ews.example.test", "accounts.txt"), "svc@example.test;svc;pw-1;Service" & vbLf)
+        Dim before As String = Environment.GetEnvironmentVariable("EXCHANGE_STANDIN_DIR")
+        Environment.SetEnvironmentVariable("EXCHANGE_STANDIN_DIR", store)
+        Try
+            garbeLor.mySettings = ShippedSettings()
+            garbeLor.cWServiceMailbox = Nothing
+            Dim frm As New frmConfigure_EWS
+            frm.Show()
+            frm.tbEWSServer.Text = "ews.example.test"
+            frm.tbEWSUser.Text = "svc"
+            frm.tbEWSMailbox.Text = "svc@example.test"
+
+            frm.tbEWSPassword.Text = "wrong"
+            frm.bnTest.PerformClick()
+            Assert.False(garbeLor.mySettings.INI_EWSIsConfigured)
+            Assert.False(File.Exists(garbeLor.IniFile))
+
+            frm.tbEWSPassword.Text = "pw-1"
+            frm.bnTest.PerformClick()
+            Assert.True(garbeLor.mySettings.INI_EWSIsConfigured)
+            Assert.NotNull(garbeLor.cWServiceMailbox)
+            Dim saved As clsCylaVikSettings = clsCylaVikXML.XMLReaderCylaVik(garbeLor.IniFile)
+            Assert.True(saved.INI_EWSIsConfigured)
+            Assert.Equal("ews.example.test", saved.INI_EWSServerUrl)
+            Assert.Equal("svc@example.test", saved.INI_EWSMail)
+            Assert.Equal("pw-1", PassWordEnCrypt(saved.INI_EWSMailboxPassword))
+            frm.Close()
+        Finally
+            Environment.SetEnvironmentVariable("EXCHANGE_STANDIN_DIR", before)
+            garbeLor.cWServiceMailbox = Nothing
+        End Try
+    End Sub
+
 End Class
