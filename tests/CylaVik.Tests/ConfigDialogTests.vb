@@ -260,4 +260,38 @@ Public Class ConfigDialogTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub TestOWA_SavesTheMailboxSignatureOptions()
+        Dim store As String = Path.Combine(dir, "exchange")
+        Directory.CreateDirectory(Path.Combine(store, "owa.example.test"))
+        File.WriteAllText(Path.Combine(store, "owa.example.test", "accounts.txt"), "jdoe@example.test;jdoe;pw-2;John Doe" & vbLf)
+        Dim before As String = Environment.GetEnvironmentVariable("EXCHANGE_STANDIN_DIR")
+        Environment.SetEnvironmentVariable("EXCHANGE_STANDIN_DIR", store)
+        Try
+            garbeLor.mySettings = ShippedSettings()
+            Dim frm As New frmTest_OWA
+            frm.Show()
+            frm.tbServer.Text = "owa.example.test"
+            frm.cbUseSSL.Checked = True
+            frm.tbUser.Text = "jdoe"
+            frm.tbPassword.Text = "pw-2"
+            frm.tbMailbox.Text = "jdoe@example.test"
+            frm.rbUseFBADomainUser.Checked = True
+            frm.btLogin.PerformClick()
+            Assert.True(frm.btGet.Enabled)
+            frm.btGet.PerformClick()
+            frm.tbSignature.Text = "<p>John Doe<br>Sales</p>"
+            frm.cbAddSignature.Checked = True
+            frm.btSave.PerformClick()
+
+            Dim owa As String = File.ReadAllText(Path.Combine(store, "owa.example.test", "jdoe@example.test", "owa.xml"))
+            Assert.Contains("John Doe", owa)
+            Assert.Equal("<p>John Doe<br>Sales</p>", frm.tbSignature.Text)
+            frm.Close()
+        Finally
+            Environment.SetEnvironmentVariable("EXCHANGE_STANDIN_DIR", before)
+            garbeLor.cWS = Nothing
+        End Try
+    End Sub
+
 End Class
