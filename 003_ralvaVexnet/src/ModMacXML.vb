@@ -19,9 +19,9 @@ Module ModMacXML
             Dim jObjectTemplateSettings As JObject = New JObject()
             Dim UE = New Text.UnicodeEncoding()
 
-            ' MacIniFile must contain a backslash. Otherwise LastIndexOf gives -1, Substring
+            ' MacIniFile must contain a folder separator. Otherwise LastIndexOf gives -1, Substring
             ' throws, and the outer Catch skips both files.
-            Dim dpath As String = MacIniFile.Substring(0, MacIniFile.LastIndexOf("\"))
+            Dim dpath As String = MacIniFile.Substring(0, MacIniFile.LastIndexOf(Path.DirectorySeparatorChar))
             If Not Directory.Exists(dpath) Then Directory.CreateDirectory(dpath)
 
             ' UnicodeEncoding writes UTF-16 with a byte order mark, and the XML declaration states
