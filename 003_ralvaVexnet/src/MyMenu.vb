@@ -25,6 +25,10 @@ Public Class MyMenu
     Private m_ViewMode As myViewMode = myViewMode.DefaultView
     Private m_LabelsVisible As Boolean = True
     Private m_ShownButtons As Integer = 15
+    ''' <summary>
+    ''' The texts UpdateButtons gave, by button name.
+    ''' </summary>
+    Private m_Texts As New Dictionary(Of String, String)
 
     Public Property DefaultWidth As Integer
         Get
@@ -64,6 +68,7 @@ Public Class MyMenu
                 Me.Width = m_DefaultWidth
                 bnToggle.Text = "«"
             End If
+            ShowButtonTexts()
             ShowLabels()
             lblInfo.Visible = Not value
             If bChanged Then RaiseEvent MenuResized(value)
@@ -105,12 +110,26 @@ Public Class MyMenu
             If desc Is Nothing Then
                 bn.Visible = False
             Else
-                bn.Text = desc.Text
+                m_Texts(bn.Name) = desc.Text
                 bn.Visible = True
                 m_ShownButtons += 1
             End If
         Next
+        ShowButtonTexts()
         FitButtons()
+    End Sub
+
+    ''' <summary>
+    ''' The folded menu is too narrow for the texts: each button then shows its page number.
+    ''' </summary>
+    Private Sub ShowButtonTexts()
+        For Each bn As System.Windows.Forms.Button In MenuButtons()
+            If m_IsMinimized Then
+                bn.Text = bn.Name.Substring(6)
+            ElseIf m_Texts.ContainsKey(bn.Name) Then
+                bn.Text = m_Texts(bn.Name)
+            End If
+        Next
     End Sub
 
     Private Function MenuButtons() As List(Of System.Windows.Forms.Button)
