@@ -1,3 +1,4 @@
+Imports System.Drawing
 Imports System.IO
 Imports System.Reflection
 Imports System.Windows.Forms
@@ -292,6 +293,28 @@ Public Class ConfigDialogTests
             Environment.SetEnvironmentVariable("EXCHANGE_STANDIN_DIR", before)
             garbeLor.cWS = Nothing
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub QrCode_WritesTemplateAndSampleWithEitherGenerator()
+        garbeLor.mySettings = ShippedSettings()
+        Dim png As String = Path.Combine(dir, "qrcode.jpg")
+        For Each useNew As Boolean In {False, True}
+            If File.Exists(png) Then File.Delete(png)
+            Dim frm As New frm_QrCode
+            frm.Show()
+            frm.cbUseNew.Checked = useNew
+            frm.nudSize.Value = 10
+            frm.bnCreate.PerformClick()
+            Assert.True(File.Exists(Path.Combine(dir, "__qrcode.txt")))
+            Assert.Contains("@@mail", File.ReadAllText(Path.Combine(dir, "__qrcode.txt")))
+            Using img As Image = Image.FromStream(New MemoryStream(File.ReadAllBytes(png)))
+                Assert.True(img.Width > 20, "generator new=" & useNew)
+            End Using
+            Assert.Equal(10, garbeLor.mySettings.INI_QRImageZize)
+            Assert.Equal(useNew, garbeLor.mySettings.INI_QRUseNew)
+            frm.Close()
+        Next
     End Sub
 
 End Class
