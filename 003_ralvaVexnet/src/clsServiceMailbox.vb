@@ -195,7 +195,7 @@ Public Class clsServiceMailbox
                     If Not String.IsNullOrEmpty(mySettings.INI_ProxyPort) Then
                         defaultWebProxy = New WebProxy(mySettings.INI_ProxyProtocol & mySettings.INI_ProxyServer, Convert.ToInt32(mySettings.INI_ProxyPort))
                     Else
-                        defaultWebProxy = New WebProxy(mySettings.INI_ProxyProtocol, True)
+                        defaultWebProxy = New WebProxy(mySettings.INI_ProxyProtocol & mySettings.INI_ProxyServer, True)
                     End If
                     defaultWebProxy.Credentials = CredentialCache.DefaultCredentials
                     defaultWebProxy.BypassProxyOnLocal = True
