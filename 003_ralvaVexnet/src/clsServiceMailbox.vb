@@ -365,7 +365,7 @@ Public Class clsServiceMailbox
             Else
                 sumEQ = New Independentsoft.Exchange.IsEqualTo(Independentsoft.Exchange.ContactPropertyPath.AssistantName, sUserMail)
             End If
-            Dim response As Independentsoft.Exchange.FindItemResponse = myServiceService.FindItem(Independentsoft.Exchange.StandardFolder.Contacts, Independentsoft.Exchange.ContactPropertyPath.AllPropertyPaths, sumEQ)
+            Dim response As Independentsoft.Exchange.FindItemResponse = myServiceService.FindItem(New Independentsoft.Exchange.StandardFolderId(Independentsoft.Exchange.StandardFolder.Contacts, New Independentsoft.Exchange.Mailbox(EWSMail)), Independentsoft.Exchange.ContactPropertyPath.AllPropertyPaths, sumEQ)
             For i As Integer = 0 To response.Items.Count - 1
                 If TypeOf response.Items(i) Is Independentsoft.Exchange.Contact Then
                     Dim contact As Independentsoft.Exchange.Contact = myServiceService.GetContact(response.Items(i).ItemId)
@@ -1533,7 +1533,7 @@ Public Class clsServiceMailbox
 
         Try
             Dim sumEQ As New Independentsoft.Exchange.IsEqualTo(Independentsoft.Exchange.ContactPropertyPath.Email1Address, sTemplateMail)
-            Dim response As Independentsoft.Exchange.FindItemResponse = myServiceService.FindItem(Independentsoft.Exchange.StandardFolder.Contacts, Independentsoft.Exchange.ContactPropertyPath.AllPropertyPaths, sumEQ)
+            Dim response As Independentsoft.Exchange.FindItemResponse = myServiceService.FindItem(New Independentsoft.Exchange.StandardFolderId(Independentsoft.Exchange.StandardFolder.Contacts, New Independentsoft.Exchange.Mailbox(EWSMail)), Independentsoft.Exchange.ContactPropertyPath.AllPropertyPaths, sumEQ)
 
             For i As Integer = 0 To response.Items.Count - 1
                 If TypeOf response.Items(i) Is Independentsoft.Exchange.Contact Then
