@@ -317,4 +317,37 @@ Public Class ConfigDialogTests
         Next
     End Sub
 
+    <Fact>
+    Public Sub Word_FillsTheUsersVariablesIntoANewDocument()
+        garbeLor.mySettings = ShippedSettings()
+        garbeLor.CurrentUser = New CIUser("jdoe")
+        garbeLor.CurrentUser.sAMAccountName = "jdoe"
+        garbeLor.CurrentUser.givenName = "John"
+        garbeLor.CurrentUser.sn = "Doe"
+        Dim template As String = Path.Combine(dir, "Letter.dotx")
+        Using zip As New Ionic.Zip.ZipFile()
+            Dim utf8 As New System.Text.UTF8Encoding(False)
+            zip.AddEntry("[Content_Types].xml", "<Types/>", utf8)
+            zip.AddEntry("word/document.xml", "<w:document><w:t>Dear @@givenName @@sn</w:t></w:document>", utf8)
+            zip.AddEntry("word/footer1.xml", "<w:ftr><w:t>@@givenName</w:t></w:ftr>", utf8)
+            zip.Save(template)
+        End Using
+        Dim target As String = Path.Combine(dir, "Letter_jdoe.docx")
+
+        frm_Word.CreateDocument(template, target)
+
+        Using zip As Ionic.Zip.ZipFile = Ionic.Zip.ZipFile.Read(target)
+            Dim read = Function(name As String)
+                           Using ms As New MemoryStream()
+                               zip(name).Extract(ms)
+                               Return System.Text.Encoding.UTF8.GetString(ms.ToArray())
+                           End Using
+                       End Function
+            Assert.Equal("<w:document><w:t>Dear John Doe</w:t></w:document>", read("word/document.xml"))
+            Assert.Equal("<w:ftr><w:t>John</w:t></w:ftr>", read("word/footer1.xml"))
+            Assert.Equal("<Types/>", read("[Content_Types].xml"))
+        End Using
+        Assert.True(File.Exists(template))
+    End Sub
+
 End Class
