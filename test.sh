@@ -11,7 +11,7 @@ passed=0; failed=0
 for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
   name=$(basename "$dll" .dll)
   [ -x stubs/before-tests.sh ] && stubs/before-tests.sh
-  xvfb-run -a mono "$runner" "$dll" -noshadow -xml "testresults/$name.xml" 2>&1 | tail -40
+  timeout 1200 xvfb-run -a mono "$runner" "$dll" -noshadow -xml "testresults/$name.xml" 2>&1 | tail -40
   if [ -f "testresults/$name.xml" ]; then
     t=$(grep -o '<assembly [^>]*' "testresults/$name.xml" | head -1)
     p=$(echo "$t" | grep -o ' passed="[0-9]*"' | grep -o '[0-9]*'); f=$(echo "$t" | grep -o ' failed="[0-9]*"' | grep -o '[0-9]*')
