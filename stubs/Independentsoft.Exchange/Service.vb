@@ -279,6 +279,7 @@ Namespace Independentsoft.Exchange
         End Function
 
         Public Function GetOutOfOffice(mailbox As String) As OutOfOfficeResponse
+            If String.IsNullOrEmpty(mailbox) Then Throw New ServiceRequestException("ErrorInvalidSmtpAddress", "The out-of-office settings need a mailbox address.")
             Dim file As String = Path.Combine(MailboxDir(mailbox), "oof.xml")
             Dim oof As New OutOfOffice()
             If IO.File.Exists(file) Then
@@ -291,6 +292,7 @@ Namespace Independentsoft.Exchange
         End Function
 
         Public Function SetOutOfOffice(outOfOffice As OutOfOffice, mailbox As String) As Boolean
+            If String.IsNullOrEmpty(mailbox) Then Throw New ServiceRequestException("ErrorInvalidSmtpAddress", "The out-of-office settings need a mailbox address.")
             Dim x As New XElement("OutOfOffice", New XAttribute("State", outOfOffice.State.ToString()))
             If outOfOffice.InternalReply IsNot Nothing Then x.Add(New XElement("InternalReply", outOfOffice.InternalReply.Message))
             If outOfOffice.ExternalReply IsNot Nothing Then x.Add(New XElement("ExternalReply", outOfOffice.ExternalReply.Message))
