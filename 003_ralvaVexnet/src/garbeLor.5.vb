@@ -1217,7 +1217,7 @@ Partial Module garbeLor
                                                                 ' other extension is decoded and then dropped
                                                                 ' without a message.
                                                                 If Not iFormat Is Nothing Then
-                                                                    strImage.Save(newDirectoryForImage & "\" & arrTempStr(arrTempStr.Length - 1), iFormat)
+                                                                    strImage.Save(Path.Combine(newDirectoryForImage, arrTempStr(arrTempStr.Length - 1)), iFormat)
                                                                 End If
                                                                 Application.DoEvents()
                                                             End If
