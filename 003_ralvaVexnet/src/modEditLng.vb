@@ -9,7 +9,7 @@ Imports System.IO
 ''' </summary>
 Module modEditLng
 
-    Public LC As Dictionary(Of String, String)
+    Public LC As New Dictionary(Of String, String)
 
     Public Sub InitLC()
         LC = New Dictionary(Of String, String)
@@ -45,7 +45,7 @@ Module modEditLng
     ''' the first is selected.
     ''' </summary>
     Public Sub GetAvailableEditLanguages(ByVal cb As ComboBox, ByVal bSelectFirst As Boolean)
-        If LC Is Nothing Then InitLC()
+        If LC.Count = 0 Then InitLC()
         cb.Items.Clear()
         Dim files As New List(Of String)
         Try
