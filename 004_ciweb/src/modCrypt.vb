@@ -13,7 +13,7 @@ Module modCrypt
             Dim rm As New RijndaelManaged()
             Dim AKeyLngth As Integer = 16
             Dim md5 As New MD5CryptoServiceProvider()
-            Dim hash As Byte() = md5.ComputeHash(Encoding.UTF8.GetBytes("YOUR-ENCRYPTION-KEY"))
+            Dim hash As Byte() = md5.ComputeHash(Encoding.UTF8.GetBytes("cimb"))
             md5.Clear()
 
             Dim outBytes As Byte() = Convert.FromBase64String(PassCrypted)
@@ -39,7 +39,7 @@ Module modCrypt
         Dim retVal As String = ""
         Dim rm As New RijndaelManaged()
         Dim md5 As New MD5CryptoServiceProvider()
-        Dim hash As Byte() = md5.ComputeHash(Encoding.UTF8.GetBytes("YOUR-ENCRYPTION-KEY"))
+        Dim hash As Byte() = md5.ComputeHash(Encoding.UTF8.GetBytes("cimb"))
         md5.Clear()
         rm.Key = hash
         rm.GenerateIV()
