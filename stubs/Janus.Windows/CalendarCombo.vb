@@ -22,6 +22,10 @@ Namespace Janus.Windows.CalendarCombo
 
         Private ReadOnly mCalendar As New DropDownCalendarSettings()
 
+        Public Sub New()
+            Format = DateTimePickerFormat.Short
+        End Sub
+
         Public Property OfficeColorScheme As OfficeColorScheme
         Public Property VisualStyle As VisualStyle
         Public Property VisualStyleManager As Janus.Windows.Common.VisualStyleManager

@@ -26,8 +26,8 @@
 ' Rows: AddItem adds an empty row; cells are read and written by key or index (Value, and
 ' ImageIndex into ImageList). RowCount, GetRow(i), Row and SelectedItems count the rows the filter
 ' lets through, in the order shown. FormattingRow is raised for a row whose values changed, when
-' the row is next drawn. With FilterMode Automatic a filter row of text boxes stands above the
-' columns; a row passes when each non-empty box's text is contained in (or, with another
+' the row is next drawn or at its EndEdit. With FilterMode Automatic a filter row of text boxes
+' stands above the columns; a row passes when each non-empty box's text is contained in (or, with another
 ' DefaultFilterRowComparison, starts) the cell's text, ignoring case; DynamicFiltering filters
 ' while typing, otherwise on Enter. Styles and texts are kept and change nothing.
 Imports Janus.Windows.Common.Layouts
@@ -475,6 +475,7 @@ Namespace Janus.Windows.GridEX
         Private mFilterMode As FilterMode
         Private mSelectionMode As SelectionMode
         Private mImageList As ImageList
+        Private mCurrent As GridEXRow
 
         Public Event SelectionChanged As EventHandler
         Public Event FormattingRow As RowLoadEventHandler
@@ -499,6 +500,7 @@ Namespace Janus.Windows.GridEX
             AddHandler mGrid.CellFormatting, AddressOf Grid_CellFormatting
             AddHandler mGrid.CellPainting, AddressOf Grid_CellPainting
             AddHandler mGrid.CellValueChanged, AddressOf Grid_CellValueChanged
+            AddHandler mGrid.CurrentCellChanged, Sub(s, e) If mGrid.CurrentRow IsNot Nothing Then mCurrent = RowOf(mGrid.CurrentRow)
             AddHandler mGrid.Sorted, Sub(s, e) mView = Nothing
             AddHandler mGrid.ColumnWidthChanged, Sub(s, e) LayoutFilterRow()
             AddHandler mGrid.Scroll, Sub(s, e) LayoutFilterRow()
@@ -609,8 +611,8 @@ Namespace Janus.Windows.GridEX
         ''' <summary>Position of the current row among the rows shown; -1 for none.</summary>
         Public Property Row As Integer
             Get
-                If mGrid.CurrentRow Is Nothing Then Return -1
-                Return View.IndexOf(RowOf(mGrid.CurrentRow))
+                If mCurrent Is Nothing Then Return -1
+                Return View.IndexOf(mCurrent)
             End Get
             Set(ByVal value As Integer)
                 Dim v As List(Of GridEXRow) = View
@@ -622,6 +624,7 @@ Namespace Janus.Windows.GridEX
                     mGrid.ClearSelection()
                     If col IsNot Nothing Then mGrid.CurrentCell = r.Cells(col.Index)
                     r.Selected = True
+                    mCurrent = v(value)
                 Finally
                     mSuppressSelection -= 1
                 End Try
@@ -666,6 +669,7 @@ Namespace Janus.Windows.GridEX
             Try
                 mGrid.Rows.Clear()
                 mView = Nothing
+                mCurrent = Nothing
             Finally
                 mSuppressSelection -= 1
             End Try
@@ -710,8 +714,13 @@ Namespace Janus.Windows.GridEX
             Return View.IndexOf(r)
         End Function
 
+        ''' <summary>After EndEdit: raises FormattingRow for the row and re-applies the filter to it.</summary>
         Friend Sub RowChanged(ByVal r As GridEXRow)
             If r.DgvRow.Index < 0 Then Exit Sub
+            If r.NeedsFormatting Then
+                r.NeedsFormatting = False
+                RaiseEvent FormattingRow(Me, New RowLoadEventArgs(r))
+            End If
             Dim pass As Boolean = Passes(r)
             If r.DgvRow.Visible <> pass Then
                 SetRowVisible(r.DgvRow, pass)

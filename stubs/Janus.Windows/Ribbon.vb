@@ -106,6 +106,7 @@ Namespace Janus.Windows.Ribbon
         Inherits Component
 
         Friend ReadOnly ShownItems As New List(Of ToolStripItem)
+        Friend ReadOnly ShownKeys As New List(Of Object)
         Private mText As String = ""
         Private mEnabled As Boolean = True
         Private mVisible As Boolean = True
@@ -234,6 +235,7 @@ Namespace Janus.Windows.Ribbon
                 AddHandler item.Click, Sub(s, e) r.OnCommandClicked(Me)
             End If
             ShownItems.Add(item)
+            ShownKeys.Add(ribbon.BuildKey)
             AfterSetUp(item)
         End Sub
 
@@ -250,9 +252,14 @@ Namespace Janus.Windows.Ribbon
             Return ""
         End Function
 
-        ''' <summary>Forgets the items of a strip that is being rebuilt.</summary>
-        Friend Overridable Sub ReleaseItems()
-            ShownItems.Clear()
+        ''' <summary>Forgets the items made in one build (of the tab row, a tab or the backstage).</summary>
+        Friend Overridable Sub Forget(ByVal key As Object)
+            For i As Integer = ShownItems.Count - 1 To 0 Step -1
+                If ShownKeys(i) Is key Then
+                    ShownItems.RemoveAt(i)
+                    ShownKeys.RemoveAt(i)
+                End If
+            Next
         End Sub
 
         Friend Overridable Sub RaiseClick(ByVal e As CommandEventArgs)
@@ -416,6 +423,7 @@ Namespace Janus.Windows.Ribbon
             Dim s As New ToolStripSeparator()
             s.Visible = Visible
             ShownItems.Add(s)
+            ShownKeys.Add(ribbon.BuildKey)
             Return s
         End Function
 
@@ -430,7 +438,7 @@ Namespace Janus.Windows.Ribbon
     Public MustInherit Class HostCommandBase
         Inherits CommandBase
 
-        Private mHost As ToolStripControlHost
+        Private mHost As FixedWidthHost
         Private mHostedControl As Control
         Private mControlWidth As Integer
 
@@ -440,7 +448,11 @@ Namespace Janus.Windows.Ribbon
             End Get
             Set(ByVal value As Integer)
                 mControlWidth = value
-                If mHost IsNot Nothing AndAlso value > 0 Then mHost.Width = value
+                If mHost IsNot Nothing AndAlso value > 0 Then
+                    mHost.Control.Width = value
+                    mHost.FixedWidth = value
+                    If mHost.Owner IsNot Nothing Then mHost.Owner.PerformLayout()
+                End If
             End Set
         End Property
 
@@ -455,16 +467,17 @@ Namespace Janus.Windows.Ribbon
             End If
             Dim c As Control = HostedControl
             If c Is Nothing Then Return list
-            If mHost Is Nothing OrElse mHostedControl IsNot c Then
-                mHost = New ToolStripControlHost(c)
-                mHostedControl = c
-            End If
-            If mHost.Owner IsNot Nothing Then mHost.Owner.Items.Remove(mHost)
-            If mControlWidth > 0 Then mHost.Width = mControlWidth
+            ' A fresh host each time: the control moves to the new strip. The old host is left
+            ' undisposed, as disposing it would dispose the control.
+            If mHost IsNot Nothing AndAlso mHost.Owner IsNot Nothing Then mHost.Owner.Items.Remove(mHost)
+            If mControlWidth > 0 Then c.Width = mControlWidth
+            mHost = New FixedWidthHost(c, c.Width)
+            mHostedControl = c
             mHost.Enabled = Enabled
             mHost.Visible = Visible
             mHost.Tag = Me
             ShownItems.Add(mHost)
+            ShownKeys.Add(ribbon.BuildKey)
             list.Add(mHost)
             Return list
         End Function
@@ -473,10 +486,11 @@ Namespace Janus.Windows.Ribbon
             Return CreateItems(ribbon, False).Last()
         End Function
 
-        ''' <summary>Takes the hosted control off its strip before the strip is dropped.</summary>
-        Friend Overrides Sub ReleaseItems()
-            If mHost IsNot Nothing AndAlso mHost.Owner IsNot Nothing Then mHost.Owner.Items.Remove(mHost)
-            MyBase.ReleaseItems()
+        ''' <summary>Takes the hosted control off a strip that is dropped.</summary>
+        Friend Overrides Sub Forget(ByVal key As Object)
+            Dim i As Integer = ShownItems.IndexOf(mHost)
+            If i >= 0 AndAlso ShownKeys(i) Is key AndAlso mHost.Owner IsNot Nothing Then mHost.Owner.Items.Remove(mHost)
+            MyBase.Forget(key)
         End Sub
 
         Friend Overrides ReadOnly Property Clickable As Boolean
@@ -484,6 +498,23 @@ Namespace Janus.Windows.Ribbon
                 Return False
             End Get
         End Property
+    End Class
+
+    ''' <summary>Hosts a control on a strip at a fixed width (the control's own preferred width
+    ''' may follow its text).</summary>
+    Friend Class FixedWidthHost
+        Inherits ToolStripControlHost
+
+        Public FixedWidth As Integer
+
+        Public Sub New(ByVal c As Control, ByVal width As Integer)
+            MyBase.New(c)
+            FixedWidth = width
+        End Sub
+
+        Public Overrides Function GetPreferredSize(ByVal constrainingSize As Size) As Size
+            Return New Size(FixedWidth, Control.Height)
+        End Function
     End Class
 
     Public Class ContainerControlCommand
@@ -718,6 +749,9 @@ Namespace Janus.Windows.Ribbon
         Private mBackstage As Panel
         Private mBackstageContent As Panel
         Private mKeyForm As Form
+        Private mBackstageStrip As ToolStrip
+        ''' <summary>What the strip items made now belong to (tab row, a tab or the backstage).</summary>
+        Friend BuildKey As Object
 
         Public Event CommandClick As CommandEventHandler
 
@@ -732,16 +766,16 @@ Namespace Janus.Windows.Ribbon
             Controls.Add(mGroupArea)
             Controls.Add(mTabRow)
             mHelp.Key = "HelpButton"
-            Dim rebuild As Action = Sub() Rebuild()
-            mTabs.Changed = rebuild
+            Dim rebuildAll As Action = Sub() Rebuild()
+            mTabs.Changed = rebuildAll
             mContextual.Changed = Sub()
                                       For Each ct As RibbonContextualTab In mContextual
                                           ct.Owner = Me
                                       Next
                                       Rebuild()
                                   End Sub
-            mQuickAccess.Changed = rebuild
-            mBackstageCommands.Changed = rebuild
+            mQuickAccess.Changed = rebuildAll
+            mBackstageCommands.Changed = rebuildAll
             Rebuild()
         End Sub
 
@@ -889,21 +923,14 @@ Namespace Janus.Windows.Ribbon
             If mFileButton IsNot Nothing Then mFileButton.Text = mBackstageMenu.Text
         End Sub
 
-        ''' <summary>Builds the tab row and the groups of every shown tab anew.</summary>
+        ''' <summary>Builds the tab row anew and the groups of each shown tab not built yet.</summary>
         Friend Sub Rebuild()
             If mInit > 0 OrElse mBackstageMenu Is Nothing Then Exit Sub
             For Each c As CommandBase In AllCommands()
-                c.ReleaseItems()
+                c.Forget(mTabRow)
             Next
             mTabRow.Items.Clear()
-            mGroupArea.Controls.Clear()
-            mTabPanels.Clear()
-            For Each t As RibbonTab In AllTabs()
-                For Each g As RibbonGroup In t.Groups
-                    g.Box = Nothing
-                    g.Caption = Nothing
-                Next
-            Next
+            BuildKey = mTabRow
 
             mFileButton = New ToolStripButton(mBackstageMenu.Text)
             mFileButton.Font = New Font(mTabRow.Font, FontStyle.Bold)
@@ -937,18 +964,41 @@ Namespace Janus.Windows.Ribbon
                 Dim tab As RibbonTab = t
                 AddHandler tb.Click, Sub(s, e) SelectTab(tab)
                 mTabRow.Items.Add(tb)
-                mTabPanels(t) = BuildTabPanel(t)
-                mTabPanels(t).Visible = (t Is mSelectedTab)
-                mGroupArea.Controls.Add(mTabPanels(t))
             Next
 
             For Each item As ToolStripItem In mHelp.CreateItems(Me, False)
                 item.Alignment = ToolStripItemAlignment.Right
-                If item.Image IsNot Nothing Then item.DisplayStyle = ToolStripItemDisplayStyle.Image
-                If item.Image Is Nothing AndAlso item.Text = "" Then item.Text = "?"
+                If item.Text = "" Then item.Text = "?"
                 mTabRow.Items.Add(item)
             Next
+
+            For Each t As RibbonTab In shown
+                If Not mTabPanels.ContainsKey(t) Then
+                    Dim tab As RibbonTab = t
+                    t.Groups.Changed = Sub() InvalidateTab(tab)
+                    BuildKey = t
+                    mTabPanels(t) = BuildTabPanel(t)
+                    mGroupArea.Controls.Add(mTabPanels(t))
+                End If
+            Next
+            BuildKey = Nothing
+            For Each kv As KeyValuePair(Of RibbonTab, Control) In mTabPanels
+                kv.Value.Visible = (kv.Key Is mSelectedTab)
+            Next
             HookShortcuts()
+        End Sub
+
+        ''' <summary>Drops the built groups of a tab whose groups or commands changed, and rebuilds.</summary>
+        Private Sub InvalidateTab(ByVal t As RibbonTab)
+            Dim panel As Control = Nothing
+            If mTabPanels.TryGetValue(t, panel) Then
+                For Each c As CommandBase In AllCommands()
+                    c.Forget(t)
+                Next
+                mGroupArea.Controls.Remove(panel)
+                mTabPanels.Remove(t)
+            End If
+            Rebuild()
         End Sub
 
         Private Function BuildTabPanel(ByVal t As RibbonTab) As Control
@@ -958,6 +1008,8 @@ Namespace Janus.Windows.Ribbon
             flow.WrapContents = False
             flow.AutoScroll = True
             For Each g As RibbonGroup In t.Groups
+                Dim tab As RibbonTab = t
+                g.Commands.Changed = Sub() InvalidateTab(tab)
                 Dim box As New Panel()
                 box.BorderStyle = BorderStyle.FixedSingle
                 box.Margin = New Padding(2)
@@ -978,7 +1030,7 @@ Namespace Janus.Windows.Ribbon
                 Next
                 box.Controls.Add(strip)
                 box.Controls.Add(caption)
-                box.Height = Math.Max(40, mGroupArea.Height - 6)
+                box.Height = GroupHeight(mGroupArea.Height)
                 box.Width = Math.Max(strip.PreferredSize.Width + 4, TextRenderer.MeasureText(g.Text, caption.Font).Width + 10)
                 box.Visible = g.Visible
                 g.Box = box
@@ -987,10 +1039,15 @@ Namespace Janus.Windows.Ribbon
             Next
             AddHandler flow.Resize, Sub(s, e)
                                          For Each ctl As Control In flow.Controls
-                                             ctl.Height = Math.Max(40, flow.ClientSize.Height - 6)
+                                             ctl.Height = GroupHeight(flow.Height)
                                          Next
                                      End Sub
             Return flow
+        End Function
+
+        ''' <summary>Height of a group box: the area less the room of a horizontal scroll bar.</summary>
+        Private Shared Function GroupHeight(ByVal areaHeight As Integer) As Integer
+            Return Math.Max(40, areaHeight - SystemInformation.HorizontalScrollBarHeight - 6)
         End Function
 
         Private Sub SelectTab(ByVal t As RibbonTab)
@@ -1011,16 +1068,21 @@ Namespace Janus.Windows.Ribbon
             If mBackstageCommands.Count = 0 AndAlso mControlBox.LeftCommands.Count = 0 Then Exit Sub
             If mBackstage Is Nothing Then
                 mBackstage = New Panel()
-                mBackstage.Dock = DockStyle.Fill
+                mBackstage.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right Or AnchorStyles.Bottom
                 mBackstage.BackColor = SystemColors.Window
                 mBackstageContent = New Panel()
                 mBackstageContent.Dock = DockStyle.Fill
                 mBackstage.Controls.Add(mBackstageContent)
             End If
-            For Each c As Control In mBackstage.Controls.OfType(Of ToolStrip)().ToList()
-                mBackstage.Controls.Remove(c)
-            Next
+            If mBackstageStrip IsNot Nothing Then
+                For Each c As CommandBase In AllCommands()
+                    c.Forget(mBackstageStrip)
+                Next
+                mBackstage.Controls.Remove(mBackstageStrip)
+            End If
             Dim menu As New ToolStrip()
+            mBackstageStrip = menu
+            BuildKey = menu
             menu.Dock = DockStyle.Left
             menu.LayoutStyle = ToolStripLayoutStyle.VerticalStackWithOverflow
             menu.GripStyle = ToolStripGripStyle.Hidden
@@ -1048,8 +1110,10 @@ Namespace Janus.Windows.Ribbon
                 item.TextAlign = ContentAlignment.MiddleLeft
                 item.ImageAlign = ContentAlignment.MiddleLeft
             Next
+            BuildKey = Nothing
             mBackstage.Controls.Add(menu)
             If mBackstage.Parent IsNot f Then f.Controls.Add(mBackstage)
+            mBackstage.Bounds = f.ClientRectangle
             mBackstage.Visible = True
             mBackstage.BringToFront()
             ShowBackstageTab(firstTab)
