@@ -363,8 +363,8 @@ Partial Module garbeLor
                         ' PathForSave every time.
                         If CreateSignaturesInAzureAsService Then
                             ' Path.Combine returns imageFromSignature as it is when it is already
-                            ' rooted. Forward slashes become backslashes after combining.
-                            Dim fullPath As String = Path.Combine(PathForOpen, imageFromSignature).Replace("/", "\")
+                            ' rooted. Forward slashes become the folder separator after combining.
+                            Dim fullPath As String = Path.Combine(PathForOpen, imageFromSignature).Replace("/"c, Path.DirectorySeparatorChar)
 
                             If ImageCache.ContainsKey(fullPath) Then
                                 If ImageCache.TryGetValue(fullPath, bm) AndAlso DebugMode Then
@@ -378,7 +378,7 @@ Partial Module garbeLor
                                         ImageCache.Add(fullPath, bm)
                                     End If
                                 ElseIf PreviewMode Then
-                                    fullPath = Path.Combine(PathForSave, imageFromSignature).Replace("/", "\")
+                                    fullPath = Path.Combine(PathForSave, imageFromSignature).Replace("/"c, Path.DirectorySeparatorChar)
                                     If File.Exists(fullPath) Then
                                         bm = System.Drawing.Image.FromFile(fullPath)
                                         If bm IsNot Nothing AndAlso Not ImageCache.ContainsKey(fullPath) Then
@@ -392,7 +392,7 @@ Partial Module garbeLor
                                 End If
                             End If
                         Else
-                            Dim fullPath As String = Path.Combine(PathForSave, imageFromSignature).Replace("/", "\")
+                            Dim fullPath As String = Path.Combine(PathForSave, imageFromSignature).Replace("/"c, Path.DirectorySeparatorChar)
                             filename = fullPath
                             If File.Exists(fullPath) Then
                                 bm = System.Drawing.Image.FromFile(fullPath)
@@ -548,6 +548,10 @@ Partial Module garbeLor
         'Proxy
         If mySettings.INI_ProxyServer = "" Then
             mySettings.INI_ProxyPort = String.Empty
+        Else
+            ' This writes the joined "host:port" back into mySettings, so every later reader and
+            ' every later call sees the changed value.
+            mySettings.INI_ProxyServer = mySettings.INI_ProxyServer & ":" & mySettings.INI_ProxyPort
         End If
         If DebugMode Then WriteToEventLog("OWA2k10 Proxy: " & mySettings.INI_ProxyServer, EventLogEntryType.Information)
 
