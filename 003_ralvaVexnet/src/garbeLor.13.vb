@@ -548,10 +548,6 @@ Partial Module garbeLor
         'Proxy
         If mySettings.INI_ProxyServer = "" Then
             mySettings.INI_ProxyPort = String.Empty
-        Else
-            ' This writes the joined "host:port" back into mySettings, so every later reader and
-            ' every later call sees the changed value.
-            mySettings.INI_ProxyServer = mySettings.INI_ProxyServer & ":" & mySettings.INI_ProxyPort
         End If
         If DebugMode Then WriteToEventLog("OWA2k10 Proxy: " & mySettings.INI_ProxyServer, EventLogEntryType.Information)
 
