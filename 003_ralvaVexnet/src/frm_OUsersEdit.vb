@@ -275,13 +275,13 @@ Public Class frm_OUsersEdit
         Try
             If mySettings.INI_EWSIsConfigured AndAlso isEWSActive Then
                 'Daten speichern via EWS
-                Dim t As String = CurrentUser.sAMAccountName & ".txt"
+                Dim t As String = CurrentUser.sAMAccountName.Replace(" ", "-") & ".txt"
                 If EWSServiceInitComplete() Then
                     cWServiceMailbox.Service_Template_Create("_cylavik-otherusers_", t, sContent)
                 End If
             Else
                 'Daten speichern auf Fileserver
-                System.IO.File.WriteAllText(myPath & CurrentUser.sAMAccountName & ".txt", sContent, System.Text.Encoding.Unicode)
+                System.IO.File.WriteAllText(myPath & CurrentUser.sAMAccountName.Replace(" ", "-") & ".txt", sContent, System.Text.Encoding.Unicode)
             End If
         Catch ex As Exception
             If mySettings.INI_Language.ToLower.StartsWith("de") Then
