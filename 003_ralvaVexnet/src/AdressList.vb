@@ -603,7 +603,7 @@ Public Class AdressList
     End Function
 
     Private Sub lvDetails_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvDetails.DoubleClick
-        Me.Close()
+        Me.DialogResult = DialogResult.OK
     End Sub
 
     Private Sub lvDetails_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvDetails.SelectedIndexChanged
@@ -621,7 +621,7 @@ Public Class AdressList
     End Sub
 
     Private Sub bnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bnOK.Click
-        Me.Close()
+        Me.DialogResult = DialogResult.OK
     End Sub
 
 

@@ -305,7 +305,11 @@ Public Class frm_OUsersEdit
     Private Sub SelectOtherUser()
         Try
             Dim AdrMgr As New AdressList
-            AdrMgr.ShowDialog()
+            If AdrMgr.ShowDialog() = DialogResult.OK Then
+                For Each lvi As ListViewItem In AdrMgr.lvDetails.SelectedItems
+                    tbContent.AppendText(lvi.SubItems(1).Text & Environment.NewLine)
+                Next
+            End If
             Cursor = Windows.Forms.Cursors.WaitCursor
             System.Windows.Forms.Application.DoEvents()
         Catch ex As Exception
