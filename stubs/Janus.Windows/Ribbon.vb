@@ -352,6 +352,8 @@ Namespace Janus.Windows.Ribbon
 
         Private ReadOnly mCommands As New JanusCollection(Of CommandBase)
 
+        Public Event Click As CommandEventHandler
+
         Public ReadOnly Property Commands As JanusCollection(Of CommandBase)
             Get
                 Return mCommands
@@ -388,6 +390,10 @@ Namespace Janus.Windows.Ribbon
                 Return mCommands.Count = 0
             End Get
         End Property
+
+        Friend Overrides Sub RaiseClick(ByVal e As CommandEventArgs)
+            RaiseEvent Click(Me, e)
+        End Sub
     End Class
 
     Public Class LabelCommand
