@@ -343,7 +343,7 @@ Public Class ADController
 
             ' The settings file is reread on every call when it exists. Otherwise the
             ' previously loaded CylaVikSettings are used.
-            Dim XML_ManagerSetting As String = System.IO.Path.Combine(MyProjectPath, "cylavik.xml")
+            Dim XML_ManagerSetting As String = System.IO.Path.Combine(MyProjectPath, "CylaVik.xml")
             If System.IO.File.Exists(XML_ManagerSetting) Then
                 CylaVikSettings = clsCylaVikXML.XMLReaderCylaVik(XML_ManagerSetting)
             End If

@@ -22,7 +22,7 @@ Public Class Deploy
     ''' <summary>
     ''' Built once, when the form is created, from MyProjectPath as it stands then.
     ''' </summary>
-    Dim CylaVikConfigFile As String = IO.Path.Combine(MyProjectPath, "cylavik.xml")
+    Dim CylaVikConfigFile As String = IO.Path.Combine(MyProjectPath, "CylaVik.xml")
 
     Private Sub Deploy_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Init()
@@ -197,9 +197,9 @@ Public Class Deploy
 
                 ' Cleanup before copying happens only outside locked mode.
                 If UiCheckBox1.Checked = True Then
-                    Dim cylaVikExePath As String = Path.Combine(MyProjectPath, "CylaVik.exe")
+                    Dim cylaVikExePath As String = Path.Combine(MyProjectPath, "cylavik.exe")
 
-                    If File.Exists(Path.Combine(MyProjectPath, "CylaVik.exe")) = True Then
+                    If File.Exists(Path.Combine(MyProjectPath, "cylavik.exe")) = True Then
                         Dim oFversionInfo As System.Diagnostics.FileVersionInfo
                         oFversionInfo = System.Diagnostics.FileVersionInfo.GetVersionInfo(cylaVikExePath)
                         Dim iFversion As Integer = oFversionInfo.FileMajorPart
