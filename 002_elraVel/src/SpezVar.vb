@@ -98,7 +98,7 @@ Public Class SpezVar
             ' Each block runs from "{##" to the first later "{end...}", so blocks cannot nest.
             ' Singleline lets a block span line breaks.
             Dim mvar As MatchCollection = Regex.Matches(rtfText, _
-             "{\#\#.*?{end.*?}", CInt(RegexOptions.IgnoreCase & RegexOptions.Singleline))
+             "{\#\#.*?{end.*?}", CInt(RegexOptions.IgnoreCase Or RegexOptions.Singleline))
 
             For Each varMatch As Match In mvar
                 Dim visibility As Boolean = True
