@@ -452,7 +452,7 @@ Public Class SpezVar
                 If File.Exists(strFileReplaceConfig) Then
                     If Not replacements Is Nothing Then
                         If replacements.Length > 1 Then
-                            For i As Integer = 0 To replacements.Length - 1 Step 2
+                            For i As Integer = 0 To replacements.Length - 2 Step 2
                                 strValue = strValue.Replace(replacements(i), replacements(i + 1))
                             Next
                         End If
@@ -484,7 +484,7 @@ Public Class SpezVar
                 If File.Exists(strFileReplaceConfig) Then
                     If Not replacements Is Nothing Then
                         If replacements.Length > 1 Then
-                            For i As Integer = 0 To replacements.Length - 1 Step 2
+                            For i As Integer = 0 To replacements.Length - 2 Step 2
                                 strValue = strValue.Replace(replacements(i), replacements(i + 1))
                             Next
                         End If
