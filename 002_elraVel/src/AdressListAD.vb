@@ -316,7 +316,7 @@ Public Class AdressListAD
                 search.PropertiesToLoad.Add("mail") 'EMail-Adress
                 search.PropertiesToLoad.Add("title") 'Title of the Person..if available use it...
                 search.PropertiesToLoad.Add("telephoneNumber") 'BusinessphoneNumber ... if available.
-                search.PropertiesToLoad.Add("PhysicalDeliveryOffice") 'Office ... if available
+                search.PropertiesToLoad.Add("physicalDeliveryOfficeName") 'Office ... if available
                 search.PropertiesToLoad.Add("department") 'Department
                 search.PropertiesToLoad.Add("company") 'Company
                 search.PropertiesToLoad.Add("sAMAccountName") 'The username of the user ...so you can reproof if the email is correct
@@ -361,7 +361,7 @@ Public Class AdressListAD
 
                         If (result.Properties("title").Count > 0) Then SaveResult(2) = result.Properties("title")(0).ToString()
                         If (result.Properties("telephoneNumber").Count > 0) Then SaveResult(3) = result.Properties("telephoneNumber")(0).ToString()
-                        If (result.Properties("PhysicalDeliveryOffice").Count > 0) Then SaveResult(4) = result.Properties("PhysicalDeliveryOffice")(0).ToString()
+                        If (result.Properties("physicalDeliveryOfficeName").Count > 0) Then SaveResult(4) = result.Properties("physicalDeliveryOfficeName")(0).ToString()
                         If (result.Properties("department").Count > 0) Then SaveResult(5) = result.Properties("department")(0).ToString()
                         If (result.Properties("company").Count > 0) Then SaveResult(6) = result.Properties("company")(0).ToString()
                         If (result.Properties("sAMAccountName").Count > 0) Then SaveResult(7) = result.Properties("sAMAccountName")(0).ToString()
