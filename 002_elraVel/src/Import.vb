@@ -120,7 +120,7 @@ Public Class Import
         ' Reloads the templates so the main window shows the imported files. The editor is enabled
         ' only when at least one row exists.
         formAutotext.ReadHTMFiles(MyProjectPath)
-        formAutotext.ReadSpecialVariables(MyProjectPath)
+        formSpecialVar.ReadSpecialVariables(MyProjectPath)
         If formAutotext.GridEX2.RowCount > 0 Then
             htmlEd.Editor.Enabled = True
             formAutotext.GridEX2.Row = 0
