@@ -139,7 +139,7 @@ Public Class frm_UserEdit
         Next
 
         ' Update langzeitspeicher:
-        SelectedUserValue = SelectedUserNewValue
+        SelectedUserValue = _adController.GetUserBysAMAccountName(SelectedUserNewValue.Login)
 
     End Sub
 
