@@ -57,7 +57,6 @@ Public Class frm_Edit
     End Sub
 
     Private Sub frmEdit_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' SetLanguage resets txtValue to "...", so text assigned before Load is overwritten.
         SetLanguage()
         ' Cursor setzen und Inhalt markieren
         txtValue.Focus()
@@ -74,8 +73,6 @@ Public Class frm_Edit
         Me.Text = "Edit"
         cmdCancel.Text = "Cancel"
         cmdOK.Text = "OK"
-        lblDescription.Text = "..."
-        txtValue.Text = "..."
         ' Only languages beginning with "de" switch to German; all others keep English.
         If Not gSettings.UserLanguage.ToLower().StartsWith("en") AndAlso gSettings.UserLanguage.ToLower().StartsWith("de") Then
             ' "DE"
