@@ -345,7 +345,7 @@ Public Class frmLogin
 
             If CylaVikSettings IsNot Nothing Then
 
-                For iVar = 0 To CylaVikSettings.AdAttributeLength - 1
+                For iVar = 0 To CylaVikSettings.AdAttributeLength
                     If String.IsNullOrEmpty(CylaVikSettings.AdAttribute(iVar)) = False Then
                         ADSearch.PropertiesToLoad.Add(CylaVikSettings.AdAttribute(iVar))
                     End If
@@ -404,11 +404,11 @@ Public Class frmLogin
                 tmpUser.personalTitle = getADValue(result, "personalTitle")
                 tmpUser.extensionName = getADValue(result, "extensionName")
                 If CylaVikSettings IsNot Nothing Then
-                    For iVar = 0 To CylaVikSettings.AdAttributeLength - 1
+                    For iVar = 0 To CylaVikSettings.AdAttributeLength
                         CylaVikSettings.str_def(iVar) = String.Empty
                     Next
 
-                    For iVar = 0 To CylaVikSettings.AdAttributeLength - 1
+                    For iVar = 0 To CylaVikSettings.AdAttributeLength
                         If String.IsNullOrEmpty(CylaVikSettings.AdAttribute(iVar)) = False Then
                             CylaVikSettings.str_def(iVar) = getADValue(result, CylaVikSettings.AdAttribute(iVar))
                         End If
