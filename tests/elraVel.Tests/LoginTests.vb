@@ -23,6 +23,7 @@ Public Class LoginTests
         SetUpSession()
         modManagerXML.INI_ManagerAP = "Adm1n-pass"
         Using login As New frmLogin
+            login.Show()
             login.txtUserName.Text = "admin"
             login.txtPassword.Text = "Adm1n-pass"
             login.cmdOK.PerformClick()

@@ -30,11 +30,15 @@ Public Class StartTests
         Dim bin As String = CopyProgram()
         Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(bin, "elraVel.exe") & """")
         psi.UseShellExecute = False
+        psi.RedirectStandardOutput = True
+        psi.RedirectStandardError = True
         psi.EnvironmentVariables("MONO_IOMAP") = "all"
         psi.EnvironmentVariables("LANG") = "en_US.UTF-8"
         Dim settingsFile As String = Path.Combine(bin, "ElraVel.xml")
         Dim languageFile As String = Path.Combine(bin, "en-base.xml")
         Using p As Process = Process.Start(psi)
+            p.BeginOutputReadLine()
+            p.BeginErrorReadLine()
             Try
                 Dim until As Date = Now.AddSeconds(60)
                 Do While Now < until AndAlso Not (File.Exists(settingsFile) AndAlso File.Exists(languageFile))
@@ -42,7 +46,10 @@ Public Class StartTests
                 Loop
                 Threading.Thread.Sleep(500)
             Finally
-                If Not p.HasExited Then p.Kill()
+                If Not p.HasExited Then
+                    p.Kill()
+                    p.WaitForExit(10000)
+                End If
             End Try
         End Using
 
