@@ -464,11 +464,11 @@ Public Class Deploy
             End If
             If it = True Then
                 If OverWrite = True Then
-                    If File.Exists(IO.Path.Combine(NewPath, r(i).ToString.Split("\"c)(r(i).ToString.Split("\"c).Length - 1))) = True Then
-                        File.Delete(IO.Path.Combine(NewPath, r(i).ToString.Split("\"c)(r(i).ToString.Split("\"c).Length - 1)))
+                    If File.Exists(IO.Path.Combine(NewPath, r(i).ToString.Split("\"c, "/"c)(r(i).ToString.Split("\"c, "/"c).Length - 1))) = True Then
+                        File.Delete(IO.Path.Combine(NewPath, r(i).ToString.Split("\"c, "/"c)(r(i).ToString.Split("\"c, "/"c).Length - 1)))
                     End If
                 End If
-                File.Copy(r(i).ToString, IO.Path.Combine(NewPath, r(i).ToString.Split("\"c)(r(i).ToString.Split("\"c).Length - 1)))
+                File.Copy(r(i).ToString, IO.Path.Combine(NewPath, r(i).ToString.Split("\"c, "/"c)(r(i).ToString.Split("\"c, "/"c).Length - 1)))
             End If
         Next
 
@@ -482,15 +482,15 @@ Public Class Deploy
                 ' Skips the target when it lies inside the source, so it is not copied into
                 ' itself.
                 If r1(s) <> NewPath Then
-                    If Not r1(s).Substring((r1(s).LastIndexOf("\") + 1)).ToString.StartsWith(".") Then
-                        Import.CopyFolder(r1(s), IO.Path.Combine(NewPath, r1(s).ToString.Split("\"c)(r1(s).ToString.Split("\"c).Length - 1)), True)
+                    If Not r1(s).Substring((r1(s).LastIndexOfAny({"\"c, "/"c}) + 1)).ToString.StartsWith(".") Then
+                        Import.CopyFolder(r1(s), IO.Path.Combine(NewPath, r1(s).ToString.Split("\"c, "/"c)(r1(s).ToString.Split("\"c, "/"c).Length - 1)), True)
                     End If
                 End If
             Next
         Else
             For s = 0 To r1.Length - 1
                 If r1(s) <> NewPath Then
-                    CopyFolderInLockedMode(r1(s), IO.Path.Combine(NewPath, r1(s).ToString.Split("\"c)(r1(s).ToString.Split("\"c).Length - 1)), True)
+                    CopyFolderInLockedMode(r1(s), IO.Path.Combine(NewPath, r1(s).ToString.Split("\"c, "/"c)(r1(s).ToString.Split("\"c, "/"c).Length - 1)), True)
                 End If
             Next
         End If
