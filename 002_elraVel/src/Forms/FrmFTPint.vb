@@ -441,8 +441,8 @@ Public Class FrmFTPint
         sevZIP_SetTempPath(System.Windows.Forms.Application.StartupPath)
 
         strZipPath = ZipFileName
-        ' A path without "\" makes LastIndexOf return -1, and Substring then throws.
-        strRootDir = Files.Item(0).Substring(0, Files.Item(0).LastIndexOf("\"))
+        ' A path without a folder separator makes LastIndexOfAny return -1, and Substring then throws.
+        strRootDir = Files.Item(0).Substring(0, Files.Item(0).LastIndexOfAny({"\"c, "/"c}))
         sevZIP_SetRootDir(strRootDir) 'Soll der Rest der Dateipfade relative zu diesem Verzeichnis sein.
 
         strPass = webPassword            ' Passwort (optional)
