@@ -436,7 +436,7 @@ Public Class Deploy
 
     ''' <summary>
     ''' Top-level files are copied only when the name ends in gif, jpg or png, ignoring case. The
-    ''' target name is the last segment after "\". With OverWrite off, an existing target file makes
+    ''' target name is the last segment after "\" or "/". With OverWrite off, an existing target file makes
     ''' File.Copy throw.
     ''' </summary>
     Public Sub CopyFolderInLockedMode(ByVal sPath As String, ByVal NewPath As String, Optional ByVal OverWrite As Boolean = True)
