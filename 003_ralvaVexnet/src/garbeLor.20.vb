@@ -275,8 +275,8 @@ Partial Module garbeLor
             WriteToEventLog("Changed Path OtherPathForSignaturesMain: " & OtherPathForSignaturesMain, EventLogEntryType.Information)
             PathForSave = OtherPathForSignaturesMain 'Signatur für Outlook, normal im Profil
         Else
-            Dim strTemp As String = "\Microsoft\" & CommonGeneralSignatures
-            PathForSave = ProfileFolder & strTemp  'Signatur für Outlook, normal im Profil
+            Dim strTemp As String = Path.Combine("Microsoft", CommonGeneralSignatures)
+            PathForSave = Path.Combine(ProfileFolder, strTemp)  'Signatur für Outlook, normal im Profil
         End If
         Return PathForSave
     End Function
