@@ -1161,7 +1161,7 @@ Partial Module garbeLor
                                                             End If
                                                         Next
 
-                                                        Dim tempFile As String = Path.Combine(PathForOpen, "cylavik.xml")
+                                                        Dim tempFile As String = Path.Combine(PathForOpen, "CylaVik.xml")
                                                         If File.Exists(tempFile) Then
                                                             mySettings = clsCylaVikXML.XMLReaderCylaVik(tempFile)
 
@@ -1170,7 +1170,7 @@ Partial Module garbeLor
                                                                 ' next to the executable. A failed copy, for example
                                                                 ' because the folder is not writable, is ignored.
                                                                 ' The settings in memory are already replaced.
-                                                                File.Copy(Path.Combine(PathForOpen, "cylavik.xml"), Application.StartupPath & "\CylaVik.xml", True)
+                                                                File.Copy(Path.Combine(PathForOpen, "CylaVik.xml"), Application.StartupPath & "\CylaVik.xml", True)
                                                             Catch ex As Exception
 
                                                             End Try
