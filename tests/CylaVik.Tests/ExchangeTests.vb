@@ -1,0 +1,300 @@
+Imports System.Diagnostics
+Imports System.IO
+Imports System.Text
+Imports ralvaVex.net
+Imports Xunit
+
+' The Exchange jobs of cylavik.exe against the Exchange stand-in (stubs/Independentsoft.Exchange): each
+' test runs the built program in a folder of its own, with CylaVik.xml, templates and a mailbox store
+' (EXCHANGE_STANDIN_DIR) made beside it, as a logon script would, and reads what the store holds afterwards.
+Public Class ExchangeRun
+    Implements IDisposable
+
+    Private ReadOnly root As String
+    Public ReadOnly Dir As String
+    Public ReadOnly Store As String
+    Private ReadOnly home As String
+
+    ' The program's folder (templates beside it), the user's home and the store lie side by side.
+    Public Sub New()
+        root = Path.Combine(Path.GetTempPath(), "cvex_" & Guid.NewGuid().ToString("N"))
+        Dir = Path.Combine(root, "app")
+        Store = Path.Combine(root, "store")
+        home = Path.Combine(root, "home")
+        Directory.CreateDirectory(Dir)
+        Directory.CreateDirectory(home)
+        Dim bin = Path.GetDirectoryName(GetType(ExchangeRun).Assembly.Location)
+        For Each f In Directory.GetFiles(bin)
+            If f.EndsWith(".dll") OrElse Path.GetFileName(f).StartsWith("cylavik.exe") Then File.Copy(f, Path.Combine(Dir, Path.GetFileName(f)))
+        Next
+        File.WriteAllText(Path.Combine(Dir, "Standard.htm"), "<html><body><p>@@givenName @@sn</p><img src=""images/logo.png""></body></html>")
+        File.WriteAllText(Path.Combine(Dir, "Standard.txt"), "@@givenName @@sn" & vbCrLf)
+        Directory.CreateDirectory(Path.Combine(Dir, "images"))
+        File.WriteAllBytes(Path.Combine(Dir, "images", "logo.png"), Convert.FromBase64String("iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAAfFcSJAAAADUlEQVR42mNkYPhfDwAChwGA60e6kgAAAABJRU5ErkJggg=="))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Try
+            Directory.Delete(root, True)
+        Catch ex As IOException
+        End Try
+    End Sub
+
+    ' The accounts of a server host: "address;user name;password;display name" lines.
+    Public Sub Accounts(host As String, ParamArray lines() As String)
+        Directory.CreateDirectory(Path.Combine(Store, host))
+        File.WriteAllText(Path.Combine(Store, host, "accounts.txt"), String.Join(vbLf, lines) & vbLf)
+    End Sub
+
+    ' CylaVik.xml as the program reads it (UTF-16), with the given options.
+    Public Sub Settings(ParamArray options() As String)
+        Dim sb As New StringBuilder("<?xml version=""1.0"" encoding=""utf-16""?>" & vbCrLf & "<Optionen>" & vbCrLf)
+        For Each o In {"IniVersion=""6""", "Language=""English""", "Ioc=""True""", "NoCloudUpdate=""True""",
+                       "MaintenanceDate=""01.01.2024""", "MaintenanceDuration=""1""", "AccountData1=""*;Standard;Standard"""}.Concat(options)
+            sb.Append("  <Option " & o & " />" & vbCrLf)
+        Next
+        sb.Append("</Optionen>" & vbCrLf)
+        File.WriteAllText(Path.Combine(Dir, "CylaVik.xml"), sb.ToString(), Encoding.Unicode)
+    End Sub
+
+    ' The user record of /userxml (uxml_<account>.xml beside the templates).
+    Public Sub UserXml(account As String, ParamArray values() As String)
+        Dim sb As New StringBuilder("<?xml version=""1.0"" encoding=""utf-16""?>" & vbCrLf & "<Optionen>" & vbCrLf)
+        For Each v In {"sAMAccountName=""" & account & """"}.Concat(values)
+            sb.Append("  <Option " & v & " />" & vbCrLf)
+        Next
+        sb.Append("</Optionen>" & vbCrLf)
+        File.WriteAllText(Path.Combine(Dir, "uxml_" & account & ".xml"), sb.ToString(), Encoding.Unicode)
+    End Sub
+
+    ' Runs cylavik.exe as the logged-on user logonUser; returns the log.
+    Public Function Run(logonUser As String, ParamArray args() As String) As String
+        For Each l In Directory.GetFiles(Dir, "CylaVik_*.log")
+            File.Delete(l)
+        Next
+        Dim psi As New ProcessStartInfo("mono", "cylavik.exe " & String.Join(" ", args.Select(Function(a) """" & a & """")) & " /nosplash /debug ""/log:" & Dir & """")
+        psi.WorkingDirectory = Dir
+        psi.UseShellExecute = False
+        psi.RedirectStandardOutput = True
+        psi.RedirectStandardError = True
+        psi.EnvironmentVariables("MONO_IOMAP") = "all"
+        psi.EnvironmentVariables("HOME") = home
+        psi.EnvironmentVariables("USER") = logonUser
+        psi.EnvironmentVariables("EXCHANGE_STANDIN_DIR") = Store
+        Using p = Process.Start(psi)
+            p.BeginOutputReadLine()
+            p.BeginErrorReadLine()
+            Assert.True(p.WaitForExit(120000), "cylavik.exe did not end")
+        End Using
+        Return String.Join(vbLf, Directory.GetFiles(Dir, "CylaVik_*.log").Select(Function(l) File.ReadAllText(l)))
+    End Function
+
+    ' The signature folder of the run's user (%APPDATA%\Microsoft\Signatures under the run's HOME).
+    Public Function Signatures() As String
+        Return Path.Combine(home, ".config", "Microsoft", "Signatures")
+    End Function
+
+    Public Function MailboxFile(host As String, address As String, name As String) As String
+        Return Path.Combine(Store, host, address, name)
+    End Function
+
+    ' The contacts of a mailbox: Email1Address -> body.
+    Public Function Contacts(host As String, address As String) As Dictionary(Of String, String)
+        Dim result As New Dictionary(Of String, String)
+        Dim folder = Path.Combine(Store, host, address, "msgfolderroot", "contacts")
+        If Not Directory.Exists(folder) Then Return result
+        For Each f In Directory.GetFiles(folder, "*.xml").Where(Function(x) Path.GetFileName(x) <> "folder.xml")
+            Dim x = XElement.Load(f)
+            result(CStr(x.Element("Email1Address"))) = CStr(x.Element("Body"))
+        Next
+        Return result
+    End Function
+End Class
+
+' J5 web-mail signature, J6 out-of-office text and J7 mailbox templates: the user comes from /userxml,
+' the server is the stand-in's host owa.example.test, signed in as the Exchange admin account.
+Public Class ExchangeOwaTests
+    Implements IDisposable
+
+    Private Const Host As String = "owa.example.test"
+    Private ReadOnly r As New ExchangeRun()
+
+    Public Sub New()
+        r.Accounts(Host, "admin@example.test;exadmin;ExPass-1;Exchange Admin", "jdoe@example.test;jdoe;Jd-1;John Doe")
+        r.UserXml("jdoe", "givenName=""John""", "sn=""Doe""", "mail=""jdoe@example.test""", "memberOf=""Sales""")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        r.Dispose()
+    End Sub
+
+    Private Sub OwaSettings(password As String, ParamArray more() As String)
+        r.Settings({"UseActiveDirectory=""False""", "SetOWA=""True""", "ExchangeServer=""" & Host & """", "Protocol=""https://""",
+                    "ExchangeServerVersion=""2016""", "ExchangeServerUser=""exadmin""", "ExchangeServerPass=""" & PassWordCrypt(password) & """",
+                    "ExchangeServerDomain=""CORP""", "AuthenticationMode=""Basic""", "AutoAddSignature=""1"""}.Concat(more).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub SetOwa_WritesTheSignatureIntoTheUsersWebMailOptions()
+        OwaSettings("ExPass-1", "DeploySubFolders=""True""")
+        r.Run("jdoe", "/userxml")
+        Dim owa = XElement.Load(r.MailboxFile(Host, "jdoe@example.test", "owa.xml"))
+        Assert.Contains("<p>John Doe</p>", CStr(owa.Attribute("SignatureHtml")))
+        ' The picture goes into the web-mail signature as a data URI.
+        Assert.Contains("src=""data:image/png;base64,", CStr(owa.Attribute("SignatureHtml")))
+        Assert.StartsWith("John Doe", CStr(owa.Attribute("SignatureText")))
+        Assert.Equal("true", CStr(owa.Attribute("AutoAddSignature")))
+        Assert.False(File.Exists(r.MailboxFile(Host, "admin@example.test", "owa.xml")))
+    End Sub
+
+    <Fact>
+    Public Sub SetOwa_WrongPasswordIsRefused()
+        OwaSettings("wrong")
+        Dim log = r.Run("jdoe", "/userxml")
+        Assert.Contains("Unauthorized", log)
+        Assert.False(File.Exists(r.MailboxFile(Host, "jdoe@example.test", "owa.xml")))
+        Assert.True(File.Exists(Path.Combine(r.Signatures(), "Standard.htm")))
+    End Sub
+
+    <Fact>
+    Public Sub SetOwa_WebOnlyTemplateGoesToWebMailAndLeavesTheClientFolder()
+        File.WriteAllText(Path.Combine(r.Dir, "Web.htm"), "<html><body><p>Web @@sn</p></body></html>")
+        File.WriteAllText(Path.Combine(r.Dir, "Web.txt"), "Web @@sn" & vbCrLf)
+        OwaSettings("ExPass-1", "LSSTemplate=""Web""", "LSSTemplateForOwaOnly=""True""")
+        r.Run("jdoe", "/userxml")
+        Dim owa = XElement.Load(r.MailboxFile(Host, "jdoe@example.test", "owa.xml"))
+        Assert.Contains("<p>Web Doe</p>", CStr(owa.Attribute("SignatureHtml")))
+        Assert.True(File.Exists(Path.Combine(r.Signatures(), "Standard.htm")))
+        Assert.False(File.Exists(Path.Combine(r.Signatures(), "Web.htm")))
+    End Sub
+
+    <Fact>
+    Public Sub SetOwa_OnlyForMembersOfTheOwaGroup()
+        OwaSettings("ExPass-1", "OWAJustForGroup=""Marketing""")
+        Dim log = r.Run("jdoe", "/userxml")
+        Assert.Contains("Exit OWA Set, while User not in Group: Marketing", log)
+        Assert.False(File.Exists(r.MailboxFile(Host, "jdoe@example.test", "owa.xml")))
+    End Sub
+
+    <Fact>
+    Public Sub UpdateOoF_WritesBothRepliesWhileOofIsOff()
+        OwaSettings("ExPass-1", "UpdateOoF=""True""", "UpdateOoFHeader=""Away - """, "UserExchangeAccount=""@@mail""")
+        r.Run("jdoe", "/userxml")
+        Dim oof = XElement.Load(r.MailboxFile(Host, "jdoe@example.test", "oof.xml"))
+        Assert.Equal("Disabled", CStr(oof.Attribute("State")))
+        Assert.StartsWith("Away - ", oof.Element("InternalReply").Value)
+        Assert.Contains("<p>John Doe</p>", oof.Element("InternalReply").Value)
+        Assert.Equal(oof.Element("InternalReply").Value, oof.Element("ExternalReply").Value)
+    End Sub
+
+    <Fact>
+    Public Sub UpdateOoF_LeavesTheReplyOfAUserWhoIsAway()
+        Dim oofFile = r.MailboxFile(Host, "jdoe@example.test", "oof.xml")
+        Directory.CreateDirectory(Path.GetDirectoryName(oofFile))
+        File.WriteAllText(oofFile, "<OutOfOffice State=""1""><InternalReply>On holiday</InternalReply><ExternalReply>On holiday</ExternalReply></OutOfOffice>")
+        OwaSettings("ExPass-1", "UpdateOoF=""True""", "UpdateOoFHeader=""Away - """, "UserExchangeAccount=""@@mail""")
+        Dim log = r.Run("jdoe", "/userxml")
+        Assert.Contains("Ignore OOF-Set while user is out-of-office", log)
+        Assert.Equal("On holiday", XElement.Load(oofFile).Element("InternalReply").Value)
+    End Sub
+
+    <Fact>
+    Public Sub SetContact_UploadsTheSignaturesAsTemplatesAndDelContactRemovesThem()
+        OwaSettings("ExPass-1")
+        r.Run("jdoe", "/userxml", "/setcontact")
+        Dim templates = r.Contacts(Host, "jdoe@example.test")
+        Assert.Contains("<p>John Doe</p>", templates("Standard.htm@defaultdomain.com"))
+        Assert.StartsWith("John Doe", templates("Standard.txt@defaultdomain.com"))
+        Assert.Contains("settings.xml@defaultdomain.com", templates.Keys)
+
+        r.Run("jdoe", "/userxml", "/delcontact")
+        templates = r.Contacts(Host, "jdoe@example.test")
+        Assert.DoesNotContain("Standard.htm@defaultdomain.com", templates.Keys)
+        Assert.DoesNotContain("Standard.txt@defaultdomain.com", templates.Keys)
+    End Sub
+
+End Class
+
+' J9 the service mailbox signatures@example.test on ews.example.test. The EWS account CORP\svc-signature
+' is also the directory account of the AD stand-in; its own mailbox is admin@example.test, so what the
+' program keeps in the service mailbox is read from there and not from the account's own.
+<Collection("AD")>
+Public Class ExchangeServiceMailboxTests
+    Implements IDisposable
+
+    Private Const Host As String = "ews.example.test"
+    Private Const Mailbox As String = "signatures@example.test"
+    Private ReadOnly r As New ExchangeRun()
+
+    Public Sub New(ad As ADStandIn)
+        r.Accounts(Host, "signatures@example.test;signatures;Sig-1;Signature Service", "admin@example.test;svc-signature;" & ADStandIn.AdminPassword & ";Signature Admin")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        r.Dispose()
+    End Sub
+
+    Private Sub EwsSettings(password As String, ParamArray more() As String)
+        r.Settings({"EWSIsConfigured=""True""", "EWSServerUrl=""" & Host & """", "EWSUseSSL=""True""", "EWSMail=""" & Mailbox & """",
+                    "EWSMailboxUser=""CORP\svc-signature""", "EWSMailboxPassword=""" & PassWordCrypt(password) & """", "FixExchangeVersion=""-1""",
+                    "AdController=""" & PassWordCrypt("127.0.0.1") & """", "AD2ContactLastSyncDate=""01.04.2025"""}.Concat(more).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub EwsSyncTemplates_UploadsTemplatesImagesAndTheFileList()
+        EwsSettings(ADStandIn.AdminPassword)
+        r.Run("jdoe", "/ewsynctemplates")
+        Dim stored = r.Contacts(Host, Mailbox)
+        Assert.Contains("<p>@@givenName @@sn</p>", stored("_cylavik-mastertemplate_Standard.htm@defaultdomain.com"))
+        Assert.Contains("_cylavik-mastertemplate_Standard.txt@defaultdomain.com", stored.Keys)
+        Assert.Contains("_cylavik-mastertemplate_CylaVik.xml@defaultdomain.com", stored.Keys)
+        Assert.Equal("iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAAfFcSJAAAADUlEQVR42mNkYPhfDwAChwGA60e6kgAAAABJRU5ErkJggg==",
+                     stored("_cylavik_masterimage_/images/logo.png@defaultdomain.com"))
+        Assert.Contains("Standard.htm;", stored("_cylavik-settingfile___ewsfilelist.txt@defaultdomain.com"))
+        Assert.Empty(r.Contacts(Host, "admin@example.test"))
+    End Sub
+
+    <Fact>
+    Public Sub EwsSyncTemplates_WrongPasswordIsRefused()
+        EwsSettings("wrong")
+        Dim log = r.Run("jdoe", "/ewsynctemplates")
+        Assert.Contains("Unauthorized", log)
+        Assert.Empty(r.Contacts(Host, Mailbox))
+    End Sub
+
+    <Fact>
+    Public Sub ResetDateAndEwsSyncAd_StoreEveryDirectoryUserAsContact()
+        EwsSettings(ADStandIn.AdminPassword)
+        r.Run("jdoe", "/ewssyncad")
+        Assert.Equal({"asmith@corp.example"}, r.Contacts(Host, Mailbox).Keys.ToArray())
+        Dim saved = clsCylaVikXML.XMLReaderCylaVik(Path.Combine(r.Dir, "CylaVik.xml"))
+        Assert.Equal(Today.ToString("dd.MM.yyyy"), saved.INI_AD2ContactLastSyncDate)
+
+        r.Run("jdoe", "/resetdate", "/ewssyncad")
+        Dim users = r.Contacts(Host, Mailbox)
+        Assert.Contains("jdoe@corp.example", users.Keys)
+        Assert.Contains("mmuster@corp.example", users.Keys)
+        Assert.Single(users.Keys.Where(Function(k) k = "asmith@corp.example"))
+        Assert.StartsWith("CI-Out-of-Office Manager Service Element", users("jdoe@corp.example"))
+    End Sub
+
+    <Fact>
+    Public Sub EwsRunMode_TakesUserAndTemplatesFromTheServiceMailbox()
+        EwsSettings(ADStandIn.AdminPassword)
+        r.Run("jdoe", "/ewssyncall")
+        Assert.Contains("asmith@corp.example", r.Contacts(Host, Mailbox).Keys)
+
+        ' The logon finds no directory (port 1 refuses) and takes the user and the templates from the
+        ' service mailbox, as ci-web's /ews start does.
+        File.Delete(Path.Combine(r.Dir, "Standard.htm"))
+        File.Delete(Path.Combine(r.Dir, "Standard.txt"))
+        EwsSettings(ADStandIn.AdminPassword, "UseActiveDirectory=""True""", "EWSWhileUserNotinAD=""True""", "OtherDomain=""127.0.0.1:1/DC=corp,DC=example""")
+        r.Run("asmith", "/ews")
+        Dim ewsMode = Path.Combine(r.Dir, "__EWS-Mode")
+        Assert.True(File.Exists(Path.Combine(ewsMode, "Standard.htm")))
+        Assert.True(File.Exists(Path.Combine(ewsMode, "__ewsfilelist.txt")))
+        Assert.True(File.Exists(Path.Combine(ewsMode, "images", "logo.png")))
+        Assert.Contains("<p>Anna Smith</p>", File.ReadAllText(Path.Combine(r.Signatures(), "Standard.htm")))
+    End Sub
+
+End Class
