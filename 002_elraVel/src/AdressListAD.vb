@@ -336,7 +336,7 @@ Public Class AdressListAD
                         Next
 
 
-                        If (result.Properties("displayName").Count > 0) Then SaveResult(0) = CType(result.Properties("displayName")(0), String)
+                        If (result.Properties("displayName")?.Count > 0) Then SaveResult(0) = CType(result.Properties("displayName")(0), String)
   
                         If (String.IsNullOrEmpty(SaveResult(0)) = False) Then
                             ' ToLower makes these prefix checks case-insensitive. Entries whose
@@ -355,16 +355,16 @@ Public Class AdressListAD
                             End If
                         End If
 
-                        If (result.Properties("mail").Count > 0) Then SaveResult(1) = result.Properties("mail")(0).ToString()
+                        If (result.Properties("mail")?.Count > 0) Then SaveResult(1) = result.Properties("mail")(0).ToString()
                         ' Hier werden die Ergebnisse nach Email gefiltert, wenn keine Email, dann ist dies niemals ein Valider Benutzer
                         If String.IsNullOrEmpty(SaveResult(1)) Then IsValid = False
 
-                        If (result.Properties("title").Count > 0) Then SaveResult(2) = result.Properties("title")(0).ToString()
-                        If (result.Properties("telephoneNumber").Count > 0) Then SaveResult(3) = result.Properties("telephoneNumber")(0).ToString()
-                        If (result.Properties("physicalDeliveryOfficeName").Count > 0) Then SaveResult(4) = result.Properties("physicalDeliveryOfficeName")(0).ToString()
-                        If (result.Properties("department").Count > 0) Then SaveResult(5) = result.Properties("department")(0).ToString()
-                        If (result.Properties("company").Count > 0) Then SaveResult(6) = result.Properties("company")(0).ToString()
-                        If (result.Properties("sAMAccountName").Count > 0) Then SaveResult(7) = result.Properties("sAMAccountName")(0).ToString()
+                        If (result.Properties("title")?.Count > 0) Then SaveResult(2) = result.Properties("title")(0).ToString()
+                        If (result.Properties("telephoneNumber")?.Count > 0) Then SaveResult(3) = result.Properties("telephoneNumber")(0).ToString()
+                        If (result.Properties("physicalDeliveryOfficeName")?.Count > 0) Then SaveResult(4) = result.Properties("physicalDeliveryOfficeName")(0).ToString()
+                        If (result.Properties("department")?.Count > 0) Then SaveResult(5) = result.Properties("department")(0).ToString()
+                        If (result.Properties("company")?.Count > 0) Then SaveResult(6) = result.Properties("company")(0).ToString()
+                        If (result.Properties("sAMAccountName")?.Count > 0) Then SaveResult(7) = result.Properties("sAMAccountName")(0).ToString()
 
                         ' The same account can match several of the four filters. Only its first
                         ' hit is kept. Entries without an account name are not tracked here, but
