@@ -300,22 +300,22 @@ Public Class AdressList
                     result(i) = String.Empty
                 Next
 
-                If src.Properties("displayName").Count > 0 Then
+                If src.Properties("displayName")?.Count > 0 Then
                     result(0) = src.Properties("displayName")(0)
                 End If
-                If src.Properties("title").Count > 0 Then
+                If src.Properties("title")?.Count > 0 Then
                     result(1) = src.Properties("title")(0)
                 End If
-                If src.Properties("telephoneNumber").Count > 0 Then
+                If src.Properties("telephoneNumber")?.Count > 0 Then
                     result(2) = src.Properties("telephoneNumber")(0)
                 End If
-                If src.Properties("PhysicalDeliveryOfficeName").Count > 0 Then
+                If src.Properties("PhysicalDeliveryOfficeName")?.Count > 0 Then
                     result(3) = src.Properties("PhysicalDeliveryOfficeName")(0)
                 End If
-                If src.Properties("department").Count > 0 Then
+                If src.Properties("department")?.Count > 0 Then
                     result(4) = src.Properties("department")(0)
                 End If
-                If src.Properties("company").Count > 0 Then
+                If src.Properties("company")?.Count > 0 Then
                     result(5) = src.Properties("company")(0)
                 End If
                 result(6) = "LDAP://" & CStr(IIf(String.IsNullOrEmpty(s_adcontroller) = True, "", s_adcontroller & "/")) & src.Properties("distinguishedName")(0)
