@@ -1,6 +1,9 @@
 ' Stand-in for Pintexx.Components.Desktop.pinEdit (the commercial pinEdit HTML editor control, not
 ' served by any registry): a UserControl holding the document's HTML as text.
-' - Text gives back the HTML that was set or typed; EditInsertHtml inserts HTML at the caret.
+' - Text gives back the HTML that was set or typed. As the editor holds a whole document, a
+'   fragment (text without <html> or <body>) comes back inside an empty document:
+'   "<html><head></head><body>" & fragment & "</body></html>". EditInsertHtml inserts HTML at
+'   the caret.
 ' - Ready is raised once, after the control has loaded.
 ' - The toolbar has the custom entries the program handles; clicking one raises CustomAction with
 '   its key ("edit", "html", "preview", "otherfont", "insertlocalpicture"). Captions follow
@@ -166,12 +169,16 @@ Namespace Pintexx.Components.Desktop.pinEdit
 
         ' ---- the document --------------------------------------------------------------------
 
-        ''' <summary>The HTML of the document, as set or as typed.</summary>
+        ''' <summary>The HTML of the document, as set or as typed (a fragment inside an empty document).</summary>
         <Browsable(True), EditorBrowsable(EditorBrowsableState.Always)>
         Public Overrides Property Text As String
             Get
                 If mBox Is Nothing Then Return ""
-                Return mBox.Text
+                Dim html As String = mBox.Text
+                If html.IndexOf("<body", StringComparison.OrdinalIgnoreCase) < 0 AndAlso html.IndexOf("<html", StringComparison.OrdinalIgnoreCase) < 0 Then
+                    Return "<html><head></head><body>" & html & "</body></html>"
+                End If
+                Return html
             End Get
             Set(ByVal value As String)
                 If mBox Is Nothing Then Exit Property
