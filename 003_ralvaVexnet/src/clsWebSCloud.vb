@@ -230,6 +230,34 @@ Public Class clsWebSCloud
         Return ews
     End Function
 
+    ''' <summary>
+    ''' Opens the session for the mailbox: EWS at https://&lt;DNS&gt;/ews/Exchange.asmx, or the
+    ''' Office 365 autodiscover's URL when asked for and found; the user and password as given,
+    ''' impersonating the mailbox when Impersonate is set. The probe reads the server version.
+    ''' Errors reach the caller.
+    ''' </summary>
+    Public Function InitSession(ByVal mailbox As String, ByVal bUseAutodiscover As Boolean) As Boolean
+        System.Net.ServicePointManager.SecurityProtocol = Tls12
+        Dim credential As New NetworkCredential(User, Password)
+        Dim ewsUrl As String = "https://" & DNS & "/ews/Exchange.asmx"
+        If bUseAutodiscover Then
+            Dim autodiscovered As String = GetOffice365Server(credential, mailbox)
+            If Not String.IsNullOrEmpty(autodiscovered) Then ewsUrl = autodiscovered
+        End If
+        If DebugMode Then modEventLog.WriteToEventLog("Cloud URL Exchange: " & ewsUrl, EventLogEntryType.Information)
+        cwsService = New Service(ewsUrl, credential)
+        If Impersonate Then
+            cwsService.Headers("X-AnchorMailbox") = mailbox
+            cwsService.ExchangeImpersonation = New Identity(mailbox)
+        End If
+        Dim resp As FindFolderResponse = cwsService.FindFolder(StandardFolder.MailboxRoot)
+        cwsService.RequestServerVersion = HandleExchangeVersion(resp.ServerVersionInfo.MajorVersion, resp.ServerVersionInfo.MinorVersion, resp.ServerVersionInfo.MajorBuildNumber, resp.ServerVersionInfo.MinorBuildNumber)
+        cwsService.KeepAlive = False
+        cwsMailbox = New Mailbox(mailbox)
+        InitDone = True
+        Return True
+    End Function
+
     Public Function GetGALUsers(ByVal MaxCountOfResults As Integer, ByVal searchphrase As String) As List(Of String())
         'searchphrase -> the Begin Letter like -> "Ste" - only exact BEGIN of words!
 
