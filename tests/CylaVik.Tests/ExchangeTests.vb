@@ -298,3 +298,42 @@ Public Class ExchangeServiceMailboxTests
     End Sub
 
 End Class
+
+' The Office 365 test form of the config dialog's cloud page against the stand-in's host
+' cloud.example.test, in the program's process.
+Public Class ExchangeCloudFormTests
+
+    <Fact>
+    Public Sub TestCloud_LogsOnAndSavesTheMailboxSignatureOptions()
+        Using r As New ExchangeRun()
+            r.Accounts("cloud.example.test", "jdoe@example.test;jdoe@example.test;Cl-1;John Doe")
+            Dim before As String = Environment.GetEnvironmentVariable("EXCHANGE_STANDIN_DIR")
+            Environment.SetEnvironmentVariable("EXCHANGE_STANDIN_DIR", r.Store)
+            Try
+                garbeLor.mySettings = clsCylaVikXML.XMLReaderCylaVik(Path.Combine(Path.GetDirectoryName(GetType(ExchangeRun).Assembly.Location), "CylaVik.xml"))
+                Dim frm As New frmTest_Cloud
+                frm.Show()
+                frm.tbServer.Text = "cloud.example.test"
+                frm.tbUser.Text = "jdoe@example.test"
+                frm.tbPassword.Text = "Cl-1"
+                frm.tbMailbox.Text = "jdoe@example.test"
+                frm.btLogin.PerformClick()
+                Assert.True(frm.btGet.Enabled)
+                frm.btGet.PerformClick()
+                frm.tbSignature.Text = "<p>John Doe<br>Cloud</p>"
+                frm.cbAddSignature.Checked = True
+                frm.btSave.PerformClick()
+
+                Dim owa = XElement.Load(r.MailboxFile("cloud.example.test", "jdoe@example.test", "owa.xml"))
+                Assert.Equal("<p>John Doe<br>Cloud</p>", CStr(owa.Attribute("SignatureHtml")))
+                Assert.Contains("Cloud", CStr(owa.Attribute("SignatureText")))
+                Assert.Equal("true", CStr(owa.Attribute("AutoAddSignature")))
+                frm.Hide()
+            Finally
+                Environment.SetEnvironmentVariable("EXCHANGE_STANDIN_DIR", before)
+                garbeLor.cWC = Nothing
+            End Try
+        End Using
+    End Sub
+
+End Class
