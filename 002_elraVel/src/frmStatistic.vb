@@ -93,7 +93,7 @@ Public Class frmStatistic
 
         Dim lastGet As Date = Date.MinValue
         If Not String.IsNullOrEmpty(INI_ManagerStatisticLastGetFromMailbox) Then
-            Date.TryParse(INI_ManagerStatisticLastGetFromMailbox, Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, lastGet)
+            Date.TryParse(INI_ManagerStatisticLastGetFromMailbox, Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.RoundtripKind, lastGet)
         End If
         Dim newest As Date = lastGet
         Dim iTaken As Integer = 0
@@ -108,7 +108,7 @@ Public Class frmStatistic
         Next
         If iTaken > 0 Then
             SaveDatabase(DatabaseFile(), Entries)
-            INI_ManagerStatisticLastGetFromMailbox = newest.ToString("yyyy-MM-dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture)
+            INI_ManagerStatisticLastGetFromMailbox = newest.ToString("o", Globalization.CultureInfo.InvariantCulture)
             XMLManagerWriter(IniManagerFile)
         End If
         Return iTaken
@@ -156,7 +156,7 @@ Public Class frmStatistic
         doc.Load(sFile)
         For Each node As XmlElement In doc.DocumentElement.SelectNodes("Entry")
             Dim received As Date
-            Date.TryParse(node.GetAttribute("Received"), Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, received)
+            Date.TryParse(node.GetAttribute("Received"), Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.RoundtripKind, received)
             list.Add(New StatisticEntry With {.Account = node.GetAttribute("Account"), .UserName = node.GetAttribute("UserName"), .Computer = node.GetAttribute("Computer"), .Version = node.GetAttribute("Version"), .Status = node.GetAttribute("Status"), .Received = received})
         Next
         Return list
@@ -174,7 +174,7 @@ Public Class frmStatistic
                 xw.WriteAttributeString("Computer", entry.Computer)
                 xw.WriteAttributeString("Version", entry.Version)
                 xw.WriteAttributeString("Status", entry.Status)
-                xw.WriteAttributeString("Received", entry.Received.ToString("yyyy-MM-dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture))
+                xw.WriteAttributeString("Received", entry.Received.ToString("o", Globalization.CultureInfo.InvariantCulture))
                 xw.WriteEndElement()
             Next
             xw.WriteEndElement()
