@@ -1052,6 +1052,7 @@ Module StartMod
         Dim sr1 As StreamReader
         If IsUnicode(FileName) Then
             sr1 = New StreamReader(FileName, System.Text.Encoding.Unicode)
+            sr1.Close()
             Exit Sub
         End If
 
@@ -1109,6 +1110,7 @@ Module StartMod
             Dim sr1 As StreamReader
             If IsUnicode(FileName) Then
                 sr1 = New StreamReader(FileName, System.Text.Encoding.Unicode)
+                sr1.Close()
                 Exit Sub
             End If
 
