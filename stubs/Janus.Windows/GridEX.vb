@@ -476,6 +476,7 @@ Namespace Janus.Windows.GridEX
         Private mSelectionMode As SelectionMode
         Private mImageList As ImageList
         Private mCurrent As GridEXRow
+        Private mSelectionPending As Boolean
 
         Public Event SelectionChanged As EventHandler
         Public Event FormattingRow As RowLoadEventHandler
@@ -881,9 +882,19 @@ Namespace Janus.Windows.GridEX
             mView = Nothing
         End Sub
 
+        ''' <summary>A click makes the DataGridView change its selection several times (clear, then
+        ''' select); the grid raises SelectionChanged once, with the final selection.</summary>
         Private Sub Grid_SelectionChanged(ByVal sender As Object, ByVal e As EventArgs)
-            If mSuppressSelection > 0 Then Exit Sub
-            RaiseEvent SelectionChanged(Me, EventArgs.Empty)
+            If mSuppressSelection > 0 OrElse mSelectionPending Then Exit Sub
+            If IsHandleCreated Then
+                mSelectionPending = True
+                BeginInvoke(New MethodInvoker(Sub()
+                                                  mSelectionPending = False
+                                                  RaiseEvent SelectionChanged(Me, EventArgs.Empty)
+                                              End Sub))
+            Else
+                RaiseEvent SelectionChanged(Me, EventArgs.Empty)
+            End If
         End Sub
 
         Private Sub Grid_DoubleClick(ByVal sender As Object, ByVal e As EventArgs)
@@ -914,7 +925,10 @@ Namespace Janus.Windows.GridEX
             End If
             If img Is Nothing Then Exit Sub
             Dim selected As Boolean = (e.State And DataGridViewElementStates.Selected) <> 0
-            e.PaintBackground(e.ClipBounds, selected)
+            Using back As New SolidBrush(If(selected, e.CellStyle.SelectionBackColor, e.CellStyle.BackColor))
+                e.Graphics.FillRectangle(back, e.CellBounds)
+            End Using
+            e.Paint(e.ClipBounds, DataGridViewPaintParts.Border)
             Dim size As Integer = Math.Min(16, e.CellBounds.Height - 2)
             e.Graphics.DrawImage(img, New Rectangle(e.CellBounds.X + 2, e.CellBounds.Y + (e.CellBounds.Height - size) \ 2, size, size))
             Dim textRect As New Rectangle(e.CellBounds.X + size + 4, e.CellBounds.Y, Math.Max(0, e.CellBounds.Width - size - 6), e.CellBounds.Height)
