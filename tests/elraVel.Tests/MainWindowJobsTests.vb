@@ -108,6 +108,8 @@ Public Class MainWindowJobsTests
             modManagerXML.INI_ManagerUnicodeAuto = True
             OpenSpecialVariables("Odd.htm")
             StartMod.formSpecialVar.SaveSpecialVarsAndCreateRtfTxt()
+            ' A second save finds the files Unicode already.
+            StartMod.formSpecialVar.SaveSpecialVarsAndCreateRtfTxt()
             Dim bytes() As Byte = File.ReadAllBytes(Path.Combine(dir, "Odd.htm"))
             Assert.Equal(New Byte() {&HFF, &HFE}, bytes.Take(2).ToArray())
             Dim htm As String = File.ReadAllText(Path.Combine(dir, "Odd.htm"), Encoding.Unicode)
