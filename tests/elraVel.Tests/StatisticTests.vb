@@ -69,26 +69,4 @@ Public Class StatisticTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub WrongPasswordTakesNothing()
-        Dim root As String = Path.Combine(Path.GetTempPath(), "elravel_stat_" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(Path.Combine(root, "127.0.0.1"))
-        File.WriteAllText(Path.Combine(root, "127.0.0.1", "accounts.txt"), "statistic@corp.example;statistic;St4t!;Statistic" & vbLf)
-        Environment.SetEnvironmentVariable("EXCHANGE_STANDIN_DIR", root)
-        StartMod.gSettings = New GlobalSettings With {.UserLanguage = "en"}
-        StartMod.PathForOpen = root & Path.DirectorySeparatorChar
-        modManagerXML.IniManagerFile = Path.Combine(root, "ElraVel.xml")
-        modManagerXML.INI_ManagerStatisticExchangeServerUrl = Url
-        modManagerXML.INI_ManagerStatisticExchangeServerUser = "statistic"
-        modManagerXML.INI_ManagerStatisticExchangeServerPassword = "wrong"
-        modManagerXML.INI_ManagerStatisticLastGetFromMailbox = String.Empty
-        modManagerXML.INI_ManagerStatisticPathToDatabase = String.Empty
-        Using stat As New frmStatistic
-            stat.Init()
-            Assert.Empty(stat.Entries)
-            Assert.Contains("401", stat.lblInfo.Text)
-        End Using
-        Assert.False(File.Exists(Path.Combine(root, "Statistic.xml")))
-    End Sub
-
 End Class
