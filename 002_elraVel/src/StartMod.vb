@@ -325,28 +325,28 @@ Module StartMod
                         Directory.CreateDirectory(sBackaupPath)
                         For Each sVal As String In My.Computer.FileSystem.GetFiles(MyProjectPath, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly,
                                         "*.htm")
-                            Dim sFile As String = sVal.Substring(sVal.LastIndexOf("\") + 1)
+                            Dim sFile As String = Path.GetFileName(sVal)
                             My.Computer.FileSystem.CopyFile(sVal, Path.Combine(sBackaupPath, sFile))
 
                         Next
 
                         For Each sVal As String In My.Computer.FileSystem.GetFiles(MyProjectPath, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly,
                                         "*.rtf")
-                            Dim sFile As String = sVal.Substring(sVal.LastIndexOf("\") + 1)
+                            Dim sFile As String = Path.GetFileName(sVal)
                             My.Computer.FileSystem.CopyFile(sVal, Path.Combine(sBackaupPath, sFile))
 
                         Next
 
                         For Each sVal As String In My.Computer.FileSystem.GetFiles(MyProjectPath, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly,
                                       "*.txt")
-                            Dim sFile As String = sVal.Substring(sVal.LastIndexOf("\") + 1)
+                            Dim sFile As String = Path.GetFileName(sVal)
                             My.Computer.FileSystem.CopyFile(sVal, Path.Combine(sBackaupPath, sFile))
 
                         Next
 
                         For Each sVal As String In My.Computer.FileSystem.GetFiles(MyProjectPath, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly,
                                                           "*.xml")
-                            Dim sFile As String = sVal.Substring(sVal.LastIndexOf("\") + 1)
+                            Dim sFile As String = Path.GetFileName(sVal)
                             My.Computer.FileSystem.CopyFile(sVal, Path.Combine(sBackaupPath, sFile))
 
                         Next
@@ -354,7 +354,7 @@ Module StartMod
 
                         Dim subdirs() As String = System.IO.Directory.GetDirectories(MyProjectPath)
                         For index As Integer = 0 To subdirs.Length - 1
-                            Dim sFolder As String = subdirs(index).Substring(subdirs(index).LastIndexOf("\") + 1)
+                            Dim sFolder As String = Path.GetFileName(subdirs(index))
 
                             Import.CopyFolder(subdirs(index), Path.Combine(sBackaupPath, sFolder), True)
                         Next
