@@ -731,8 +731,16 @@ Namespace Janus.Windows.GridEX
 
         Friend Sub DeleteRow(ByVal r As GridEXRow)
             If r.DgvRow.Index < 0 Then Exit Sub
-            mGrid.Rows.Remove(r.DgvRow)
-            mView = Nothing
+            ' Deleting the selected row selects another at once, as the grid's SelectionChanged tells.
+            Dim wasSelected As Boolean = r.DgvRow.Selected
+            mSuppressSelection += 1
+            Try
+                mGrid.Rows.Remove(r.DgvRow)
+                mView = Nothing
+            Finally
+                mSuppressSelection -= 1
+            End Try
+            If wasSelected Then RaiseEvent SelectionChanged(Me, EventArgs.Empty)
         End Sub
 
         Friend Sub ShowValue(ByVal r As GridEXRow, ByVal column As Integer, ByVal value As Object)
