@@ -59,7 +59,7 @@ Partial Class frmStatistic
         Me.lblInfo.Name = "lblInfo"
         Me.lblInfo.Size = New System.Drawing.Size(40, 13)
         Me.lblInfo.TabIndex = 1
-        Me.lblInfo.Text = "lblInfo"
+        Me.lblInfo.Text = ""
         '
         'dgvStatistic
         '

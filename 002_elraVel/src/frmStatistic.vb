@@ -49,6 +49,17 @@ Public Class frmStatistic
         ShowEntries()
     End Sub
 
+    ''' <summary>
+    ''' Shown in the main window: the entries of the database; the mailbox is read by Init.
+    ''' </summary>
+    Private Sub frmStatistic_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        SetLanguage()
+        If Entries.Count = 0 AndAlso File.Exists(DatabaseFile()) Then
+            Entries.AddRange(LoadDatabase(DatabaseFile()))
+        End If
+        ShowEntries()
+    End Sub
+
     Private Sub SetLanguage()
         If StartMod.gSettings.UserLanguage.ToLower.StartsWith("de") Then
             btnGet.Text = "Aus Postfach holen"
@@ -187,7 +198,7 @@ Public Class frmStatistic
         For Each entry As StatisticEntry In Entries
             dgvStatistic.Rows.Add(entry.Account, entry.UserName, entry.Computer, entry.Version, entry.Status, entry.Received.ToString("g"))
         Next
-        If String.IsNullOrEmpty(lblInfo.Text) OrElse lblInfo.Text = "lblInfo" Then
+        If String.IsNullOrEmpty(lblInfo.Text) Then
             lblInfo.Text = Entries.Count.ToString & " / " & INI_ManagerStatisticExchangeMailbox & " / " & INI_ManagerStatisticLastGetFromMailbox
         End If
     End Sub
