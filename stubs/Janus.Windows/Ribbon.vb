@@ -9,8 +9,9 @@
 '   command and unchecks the other option commands of its group.
 ' - Text box, check box and container commands host their controls on the strip, after a label
 '   with the command's text.
-' - The File button shows the backstage over the form: its commands and tabs on the left (then the
-'   control-box menu's left commands), the selected tab's page on the right; "<" goes back.
+' - The File button shows the backstage over the form: its commands and tabs on the left, the
+'   selected tab's page on the right; "<" goes back. The control-box menu's left commands drop
+'   down from the button next to File.
 ' - Shortcut keys of button commands work while the form has focus.
 ' Styles (visual style, colour scheme, glass, super tips' look, the backstage menu data) are kept
 ' and change nothing; a command's super tip becomes its tool tip.
@@ -942,6 +943,13 @@ Namespace Janus.Windows.Ribbon
             mFileButton.Font = New Font(mTabRow.Font, FontStyle.Bold)
             AddHandler mFileButton.Click, Sub(s, e) ShowBackstage()
             mTabRow.Items.Add(mFileButton)
+            If mControlBox.LeftCommands.Count > 0 Then
+                Dim box As New ToolStripDropDownButton(ChrW(&H25BE))
+                For Each c As CommandBase In mControlBox.LeftCommands
+                    box.DropDownItems.Add(c.CreateMenuItem(Me))
+                Next
+                mTabRow.Items.Add(box)
+            End If
             For Each c As CommandBase In mQuickAccess
                 For Each item As ToolStripItem In c.CreateItems(Me, False)
                     If item.Image IsNot Nothing AndAlso Not TypeOf item Is ToolStripControlHost Then
@@ -1071,7 +1079,7 @@ Namespace Janus.Windows.Ribbon
         Private Sub ShowBackstage()
             Dim f As Form = FindForm()
             If f Is Nothing Then Exit Sub
-            If mBackstageCommands.Count = 0 AndAlso mControlBox.LeftCommands.Count = 0 Then Exit Sub
+            If mBackstageCommands.Count = 0 Then Exit Sub
             If mBackstage Is Nothing Then
                 mBackstage = New Panel()
                 mBackstage.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right Or AnchorStyles.Bottom
@@ -1099,8 +1107,7 @@ Namespace Janus.Windows.Ribbon
             menu.Items.Add(back)
             menu.Items.Add(New ToolStripSeparator())
             Dim firstTab As BackstageTab = Nothing
-            For Each c As CommandBase In mBackstageCommands.Concat(mControlBox.LeftCommands)
-                If c Is mControlBox.LeftCommands.FirstOrDefault() AndAlso mBackstageCommands.Count > 0 Then menu.Items.Add(New ToolStripSeparator())
+            For Each c As CommandBase In mBackstageCommands
                 Dim bt As BackstageTab = TryCast(c, BackstageTab)
                 If bt IsNot Nothing Then
                     Dim item As New ToolStripButton(bt.Text, bt.ImageFor(False))
