@@ -130,6 +130,7 @@ Public Class SoapService
                 Return Reply(context, envNs, Fault(envNs, "Client", "Unknown operation: " & op), 500)
         End Select
 
+        Program.Log(op & ": " & If(TypeOf result Is XElement, String.Join(" | ", CType(result, XElement).Elements().Where(Function(e) e.Name.LocalName <> "returnValue" OrElse e.Value.Length < 80).Select(Function(e) e.Value)), If(CStr(result).Length < 80, CStr(result), "(" & CStr(result).Length.ToString() & " characters)")))
         Dim resultElement As New XElement(XName.Get(op & "Result", Tns))
         If TypeOf result Is XElement Then
             For Each a As XAttribute In CType(result, XElement).Attributes()
