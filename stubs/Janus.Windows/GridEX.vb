@@ -23,13 +23,16 @@
 '   column N (0-based) without an Image attribute.
 ' - A string that is not such XML gives no columns.
 '
-' Rows: AddItem adds an empty row; cells are read and written by key or index (Value, and
-' ImageIndex into ImageList). RowCount, GetRow(i), Row and SelectedItems count the rows the filter
-' lets through, in the order shown. FormattingRow is raised for a row whose values changed, when
-' the row is next drawn or at its EndEdit. With FilterMode Automatic a filter row of text boxes
-' stands above the columns; a row passes when each non-empty box's text is contained in (or, with another
-' DefaultFilterRowComparison, starts) the cell's text, ignoring case; DynamicFiltering filters
-' while typing, otherwise on Enter. Styles and texts are kept and change nothing.
+' Rows: AddItem adds an empty row and leaves the selection as it was; cells are read and written
+' by key (exact) or index (Value, and ImageIndex into ImageList). RowCount, GetRow(i), Row and
+' SelectedItems count the rows the filter lets through, in the order shown. Setting Row selects
+' that row; a click raises SelectionChanged once. FormattingRow is raised for a row whose values
+' changed, at its EndEdit or when it is next drawn. AllowEdit False makes the grid read-only;
+' otherwise what the user types goes into the cell's Value. With FilterMode Automatic a filter
+' row of text boxes stands above the columns; a row passes when each non-empty box's text is
+' contained in (or, with another DefaultFilterRowComparison, starts) the cell's text, ignoring
+' case; DynamicFiltering filters while typing, otherwise on Enter. Styles and built-in texts are
+' kept and change nothing.
 Imports Janus.Windows.Common.Layouts
 
 Namespace Janus.Windows.GridEX
@@ -162,7 +165,7 @@ Namespace Janus.Windows.GridEX
             DgvColumn.SortMode = DataGridViewColumnSortMode.Automatic
         End Sub
 
-        Public ReadOnly Property Key As String
+        Friend ReadOnly Property Key As String
             Get
                 Return mKey
             End Get
@@ -212,7 +215,7 @@ Namespace Janus.Windows.GridEX
         Default Public ReadOnly Property Item(ByVal key As String) As GridEXColumn
             Get
                 For Each c As GridEXColumn In mList
-                    If String.Equals(c.Key, key, StringComparison.OrdinalIgnoreCase) Then Return c
+                    If String.Equals(c.Key, key, StringComparison.Ordinal) Then Return c
                 Next
                 Return Nothing
             End Get
@@ -236,7 +239,7 @@ Namespace Janus.Windows.GridEX
 
         Friend Function IndexOfKey(ByVal key As String) As Integer
             For i As Integer = 0 To mList.Count - 1
-                If String.Equals(mList(i).Key, key, StringComparison.OrdinalIgnoreCase) Then Return i
+                If String.Equals(mList(i).Key, key, StringComparison.Ordinal) Then Return i
             Next
             Return -1
         End Function
@@ -316,12 +319,6 @@ Namespace Janus.Windows.GridEX
             Get
                 If index < 0 OrElse index >= mRow.Grid.RootTable.Columns.Count Then Throw New ArgumentOutOfRangeException("index")
                 Return New GridEXCell(mRow, index)
-            End Get
-        End Property
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return mRow.Grid.RootTable.Columns.Count
             End Get
         End Property
     End Class
