@@ -297,6 +297,39 @@ Public Class ExchangeServiceMailboxTests
         Assert.Contains("<p>Anna Smith</p>", File.ReadAllText(Path.Combine(r.Signatures(), "Standard.htm")))
     End Sub
 
+    <Fact>
+    Public Sub OtherUsers_EditedInTheDialogAreSignedAtLogon()
+        EwsSettings(ADStandIn.AdminPassword, "UseActiveDirectory=""True""", "EWSOUser=""True""")
+        ' The config dialog's other-users page in EWS mode, in the program's process.
+        Dim before As String = Environment.GetEnvironmentVariable("EXCHANGE_STANDIN_DIR")
+        Environment.SetEnvironmentVariable("EXCHANGE_STANDIN_DIR", r.Store)
+        Try
+            garbeLor.mySettings = clsCylaVikXML.XMLReaderCylaVik(Path.Combine(r.Dir, "CylaVik.xml"))
+            garbeLor.cWServiceMailbox = Nothing
+            garbeLor.CurrentUser = New CIUser("asmith")
+            ' Not disposed: its Disposed handler hides the config dialog's panel, which this test has none of.
+            Dim f As New frm_OUsersEdit
+            f.Show()
+            f.Init("", True)
+            f.tbContent.Text = "jdoe"
+            GetType(frm_OUsersEdit).GetMethod("bnSave_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, {Nothing, EventArgs.Empty})
+            f.Init("", True)
+            Assert.Equal({"asmith"}, f.lvwFiles.Items.Cast(Of Windows.Forms.ListViewItem)().Select(Function(i) i.Text).ToArray())
+            f.tbContent.Text = ""
+            f.lvwFiles.Items(0).Selected = True
+            Assert.Equal("jdoe", f.tbContent.Text)
+        Finally
+            Environment.SetEnvironmentVariable("EXCHANGE_STANDIN_DIR", before)
+            garbeLor.cWServiceMailbox = Nothing
+        End Try
+        Assert.Equal("jdoe", r.Contacts(Host, Mailbox)("_cylavik-otherusers_asmith.txt@defaultdomain.com"))
+
+        ' asmith's logon signs for jdoe as well, from the list in the service mailbox.
+        r.Run("asmith")
+        Assert.Contains("<p>John Doe</p>", File.ReadAllText(Path.Combine(r.Signatures(), "Standard_jdoe.htm")))
+        Assert.Contains("<p>Anna Smith</p>", File.ReadAllText(Path.Combine(r.Signatures(), "Standard.htm")))
+    End Sub
+
 End Class
 
 ' The Office 365 test form of the config dialog's cloud page against the stand-in's host
