@@ -330,6 +330,36 @@ Public Class ExchangeServiceMailboxTests
         Assert.Contains("<p>Anna Smith</p>", File.ReadAllText(Path.Combine(r.Signatures(), "Standard.htm")))
     End Sub
 
+    <Fact>
+    Public Sub AddressList_FindsTheNamesInTheExchangeAddressList()
+        r.Accounts(Host, "signatures@example.test;signatures;Sig-1;Signature Service", "admin@example.test;svc-signature;" & ADStandIn.AdminPassword & ";Signature Admin",
+                   "asmith@corp.example;asmith;x;Anna Smith", "jdoe@corp.example;jdoe;x;John Doe")
+        EwsSettings(ADStandIn.AdminPassword)
+        Dim before As String = Environment.GetEnvironmentVariable("EXCHANGE_STANDIN_DIR")
+        Environment.SetEnvironmentVariable("EXCHANGE_STANDIN_DIR", r.Store)
+        Try
+            garbeLor.mySettings = clsCylaVikXML.XMLReaderCylaVik(Path.Combine(r.Dir, "CylaVik.xml"))
+            garbeLor.cWServiceMailbox = Nothing
+            Using a As New AdressList
+                a.Show()
+                a.tbSearchFor.Text = "Anna"
+                a.bnSearch.PerformClick()
+                While a.bgw1.IsBusy
+                    Windows.Forms.Application.DoEvents()
+                    Threading.Thread.Sleep(20)
+                End While
+                Windows.Forms.Application.DoEvents()
+                Dim rows = a.lvDetails.Items.Cast(Of Windows.Forms.ListViewItem)().ToList()
+                Assert.Equal({"asmith@corp.example"}, rows.Select(Function(i) i.SubItems(1).Text).ToArray())
+                Assert.Equal("Anna Smith", rows(0).Text)
+                Assert.True(a.bnOK.Enabled)
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("EXCHANGE_STANDIN_DIR", before)
+            garbeLor.cWServiceMailbox = Nothing
+        End Try
+    End Sub
+
 End Class
 
 ' The Office 365 test form of the config dialog's cloud page against the stand-in's host
