@@ -357,10 +357,14 @@ Namespace Janus.Windows.GridEX
             End Get
         End Property
 
+        Private mEditing As Boolean
+
         Public Sub BeginEdit()
+            mEditing = True
         End Sub
 
         Public Sub EndEdit()
+            mEditing = False
             Grid.RowChanged(Me)
         End Sub
 
@@ -385,6 +389,7 @@ Namespace Janus.Windows.GridEX
             mValues(column) = value
             NeedsFormatting = True
             Grid.ShowValue(Me, column, value)
+            If Not mEditing Then Grid.Refilter(Me)
         End Sub
 
         Friend Function GetImageIndex(ByVal column As Integer) As Integer
@@ -724,6 +729,13 @@ Namespace Janus.Windows.GridEX
                 SetRowVisible(r.DgvRow, pass)
             End If
             mGrid.InvalidateRow(r.DgvRow.Index)
+        End Sub
+
+        ''' <summary>Shows or hides a row after a value changed outside BeginEdit/EndEdit.</summary>
+        Friend Sub Refilter(ByVal r As GridEXRow)
+            If r.DgvRow.Index < 0 OrElse mFilterMode <> FilterMode.Automatic Then Exit Sub
+            Dim pass As Boolean = Passes(r)
+            If r.DgvRow.Visible <> pass Then SetRowVisible(r.DgvRow, pass)
         End Sub
 
         Friend Sub DeleteRow(ByVal r As GridEXRow)
