@@ -360,6 +360,41 @@ Public Class ExchangeServiceMailboxTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub EditLanguageFiles_AreReadFromAndSavedToTheServiceMailbox()
+        EwsSettings(ADStandIn.AdminPassword, "EWSXML=""True""")
+        File.WriteAllText(Path.Combine(r.Dir, "ci-edit-lng-en.xml"), "<Optionen><Option TxtTextHeader=""Local header"" /></Optionen>")
+        Dim before As String = Environment.GetEnvironmentVariable("EXCHANGE_STANDIN_DIR")
+        Environment.SetEnvironmentVariable("EXCHANGE_STANDIN_DIR", r.Store)
+        Try
+            garbeLor.mySettings = clsCylaVikXML.XMLReaderCylaVik(Path.Combine(r.Dir, "CylaVik.xml"))
+            garbeLor.PathForOpen = r.Dir
+            garbeLor.cWServiceMailbox = Nothing
+            ' The language file as the dialog's "new language" keeps it in the service mailbox.
+            Assert.True(EWSServiceInitComplete())
+            garbeLor.cWServiceMailbox.Service_Template_Create("_cylavik-settingfile_", "ci-edit-lng-en.xml", "<Optionen><Option TxtTextHeader=""Mailbox header"" /></Optionen>")
+            garbeLor.cWServiceMailbox = Nothing
+
+            ' /editc's dialog lists the mailbox's language files and shows the mailbox's copy.
+            Dim f As New frm_UserEditConfig
+            f.Show()
+            Windows.Forms.Application.DoEvents()
+            Assert.Equal("ci-edit-lng-en.xml", f.lblLng.Text)
+            Dim row = f.lvwLngValues.Items(0)
+            Assert.Equal({"TxtTextHeader", "Mailbox header"}, {row.Text, row.SubItems(1).Text})
+
+            ' Saving writes the local copy and puts it into the mailbox.
+            row.SubItems(1).Text = "New header"
+            GetType(frm_UserEditConfig).GetMethod("bnSave_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, {Nothing, EventArgs.Empty})
+            f.Hide()
+        Finally
+            Environment.SetEnvironmentVariable("EXCHANGE_STANDIN_DIR", before)
+            garbeLor.cWServiceMailbox = Nothing
+        End Try
+        Assert.Contains("TxtTextHeader=""New header""", r.Contacts(Host, Mailbox)("_cylavik-settingfile_ci-edit-lng-en.xml@defaultdomain.com"))
+        Assert.Contains("TxtTextHeader=""New header""", File.ReadAllText(Path.Combine(r.Dir, "ci-edit-lng-en.xml")))
+    End Sub
+
 End Class
 
 ' The Office 365 test form of the config dialog's cloud page against the stand-in's host
