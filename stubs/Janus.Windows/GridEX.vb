@@ -719,7 +719,8 @@ Namespace Janus.Windows.GridEX
 
         ''' <summary>After EndEdit: raises FormattingRow for the row and re-applies the filter to it.</summary>
         Friend Sub RowChanged(ByVal r As GridEXRow)
-            If r.DgvRow.Index < 0 Then Exit Sub
+            ' A deleted row keeps its old Index under Mono: EndEdit after Delete changes nothing.
+            If r.DgvRow.Index < 0 OrElse Not mGrid.Rows.Contains(r.DgvRow) Then Exit Sub
             If r.NeedsFormatting Then
                 r.NeedsFormatting = False
                 RaiseEvent FormattingRow(Me, New RowLoadEventArgs(r))

@@ -101,6 +101,9 @@ Namespace Janus.Windows.UI.StatusBar
         Public Sub New()
             mPanels = New UIStatusBarPanelCollection(Me)
             SizingGrip = False
+            ' A fixed height: with empty panels an auto-sized strip would shrink to nothing.
+            AutoSize = False
+            Height = 23
         End Sub
 
         Public Property OfficeColorScheme As Janus.Windows.UI.OfficeColorScheme
