@@ -6,8 +6,9 @@
 '   the caret.
 ' - Ready is raised once, after the control has loaded.
 ' - The toolbar has the custom entries the program handles; clicking one raises CustomAction with
-'   its key ("edit", "html", "preview", "otherfont", "insertlocalpicture"). Captions follow
-'   Language ("DE" German, otherwise English).
+'   its key ("edit", "html", "preview", "otherfont", "insertlocalpicture"). "edit", "html" and
+'   "preview" first switch Mode to 0 (design), 1 (HTML source) and 2 (preview, read-only); the
+'   text shown is the HTML in each. Captions follow Language ("DE" German, otherwise English).
 ' - Key presses in the text are raised as the control's KeyDown; a handled Ctrl+V pastes nothing.
 ' - Display, toolbar, PDF, spell-check and licence-key settings are kept and change nothing; the
 '   editor files under EditorDirectory and the toolbar XML are not read (the maker's editor files
@@ -107,6 +108,7 @@ Namespace Pintexx.Components.Desktop.pinEdit
             AddHandler mBox.KeyPress, Sub(s, e) OnKeyPress(e)
             AddHandler mBox.KeyUp, Sub(s, e) OnKeyUp(e)
             ShowCaptions()
+            Mode = 0
         End Sub
 
         ' ---- settings that are kept only -----------------------------------------------------
@@ -145,8 +147,27 @@ Namespace Pintexx.Components.Desktop.pinEdit
         Public Property PdfMarginRight As Single
         Public Property PdfMarginTop As Single
         Public Property SpellDelay As Long
-        ''' <summary>Editing mode; 0 is the design (WYSIWYG) mode.</summary>
+        Private mMode As Integer
+
+        ''' <summary>View: 0 design, 1 HTML source, 2 preview (read-only).</summary>
         Public Property Mode As Integer
+            Get
+                Return mMode
+            End Get
+            Set(ByVal value As Integer)
+                mMode = value
+                mBox.ReadOnly = (value = 2)
+                For Each item As ToolStripItem In mToolbar.Items
+                    Dim b As ToolStripButton = TryCast(item, ToolStripButton)
+                    If b Is Nothing Then Continue For
+                    Select Case CStr(b.Tag)
+                        Case "edit" : b.Checked = (value = 0)
+                        Case "html" : b.Checked = (value = 1)
+                        Case "preview" : b.Checked = (value = 2)
+                    End Select
+                Next
+            End Set
+        End Property
         Public Property Design As enStyle
         Public Property HtmlMode As enHtmlMode
         Public Property ModeToolbar As enToolbarConfiguration
@@ -202,7 +223,13 @@ Namespace Pintexx.Components.Desktop.pinEdit
         End Sub
 
         Private Sub ToolbarButton_Click(ByVal sender As Object, ByVal e As EventArgs)
-            RaiseEvent CustomAction(Me, CStr(DirectCast(sender, ToolStripItem).Tag))
+            Dim key As String = CStr(DirectCast(sender, ToolStripItem).Tag)
+            Select Case key
+                Case "edit" : Mode = 0
+                Case "html" : Mode = 1
+                Case "preview" : Mode = 2
+            End Select
+            RaiseEvent CustomAction(Me, key)
         End Sub
 
         ''' <summary>Hands a key press in the text on as the control's KeyDown.</summary>
