@@ -633,7 +633,7 @@ Public Class clsServiceMailbox
             Return True
         Catch ex As Exception
             WriteToEventLog(String.Format("ERROR in SyncAD2ContactFromSpecDate: {0}", ex.ToString()))
-            myADcontroller.ReadDelegateBL = False
+            If myADcontroller IsNot Nothing Then myADcontroller.ReadDelegateBL = False
 
             Return False
         End Try
