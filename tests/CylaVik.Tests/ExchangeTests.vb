@@ -279,6 +279,17 @@ Public Class ExchangeServiceMailboxTests
     End Sub
 
     <Fact>
+    Public Sub EwsSyncAll_WithoutTheDirectoryStillUploadsTheTemplates()
+        ' Nothing answers on 127.0.0.2.
+        EwsSettings(ADStandIn.AdminPassword, "AdController=""" & PassWordCrypt("127.0.0.2") & """")
+        r.Run("jdoe", "/ewssyncall")
+        Dim stored = r.Contacts(Host, Mailbox)
+        Assert.Contains("_cylavik-mastertemplate_Standard.htm@defaultdomain.com", stored.Keys)
+        Assert.DoesNotContain("asmith@corp.example", stored.Keys)
+        Assert.Equal("01.04.2025", clsCylaVikXML.XMLReaderCylaVik(Path.Combine(r.Dir, "CylaVik.xml")).INI_AD2ContactLastSyncDate)
+    End Sub
+
+    <Fact>
     Public Sub EwsRunMode_TakesUserAndTemplatesFromTheServiceMailbox()
         EwsSettings(ADStandIn.AdminPassword)
         r.Run("jdoe", "/ewssyncall")
