@@ -668,11 +668,22 @@ Namespace Janus.Windows.Ribbon
         Inherits Component
 
         Private ReadOnly mGroups As New JanusCollection(Of RibbonGroup)
+        Private mText As String = ""
+        Friend Button As ToolStripItem
 
         Public Property Key As String = ""
         Public Property Name As String = ""
-        Public Property Text As String = ""
         Public Property Image As Image
+
+        Public Property Text As String
+            Get
+                Return mText
+            End Get
+            Set(ByVal value As String)
+                mText = If(value, "")
+                If Button IsNot Nothing Then Button.Text = mText
+            End Set
+        End Property
         Public Property ImageKey As String
 
         Public ReadOnly Property Groups As JanusCollection(Of RibbonGroup)
@@ -783,6 +794,7 @@ Namespace Janus.Windows.Ribbon
                                   End Sub
             mQuickAccess.Changed = rebuildAll
             mBackstageCommands.Changed = rebuildAll
+            mControlBox.LeftCommands.Changed = rebuildAll
             Rebuild()
         End Sub
 
@@ -977,6 +989,7 @@ Namespace Janus.Windows.Ribbon
                 Next
                 Dim tab As RibbonTab = t
                 AddHandler tb.Click, Sub(s, e) SelectTab(tab)
+                t.Button = tb
                 mTabRow.Items.Add(tb)
             Next
 
@@ -1045,7 +1058,17 @@ Namespace Janus.Windows.Ribbon
                 box.Controls.Add(strip)
                 box.Controls.Add(caption)
                 box.Height = GroupHeight(mGroupArea.Height)
-                box.Width = Math.Max(strip.PreferredSize.Width + 4, TextRenderer.MeasureText(g.Text, caption.Font).Width + 10)
+                Dim fit As Action = Sub()
+                                        Dim w As Integer = Math.Max(strip.PreferredSize.Width + 4, TextRenderer.MeasureText(caption.Text, caption.Font).Width + 10)
+                                        If box.Width <> w Then box.Width = w
+                                    End Sub
+                fit()
+                ' Texts set later (e.g. the language switch) widen or narrow the group.
+                AddHandler caption.TextChanged, Sub(s, e) fit()
+                AddHandler strip.ItemAdded, Sub(s, e) fit()
+                For Each item As ToolStripItem In strip.Items
+                    AddHandler item.TextChanged, Sub(s, e) fit()
+                Next
                 box.Visible = g.Visible
                 g.Box = box
                 g.Caption = caption
