@@ -230,6 +230,7 @@ Namespace Janus.Windows.Ribbon
             End If
             item.Image = ImageFor(large)
             item.DisplayStyle = If(item.Image Is Nothing, ToolStripItemDisplayStyle.Text, ToolStripItemDisplayStyle.ImageAndText)
+            item.AutoToolTip = False
             item.ToolTipText = ToolTip()
             Dim r As Ribbon = ribbon
             If Not TypeOf item Is ToolStripDropDownButton OrElse Not HasSubCommands Then
@@ -979,6 +980,7 @@ Namespace Janus.Windows.Ribbon
             End If
             For Each t As RibbonTab In shown
                 Dim tb As New ToolStripButton(t.Text)
+                tb.AutoToolTip = False
                 tb.Tag = t
                 tb.Checked = (t Is mSelectedTab)
                 For Each ct As RibbonContextualTab In mContextual

@@ -326,6 +326,7 @@ Namespace Janus.Windows.UI.Dock
                 For Each p As UIPanelBase In mPanels
                     If p.Closed Then Continue For
                     Dim b As New ToolStripButton(p.Text, p.Image)
+                    b.AutoToolTip = False
                     b.Tag = p
                     b.Enabled = p.Enabled
                     b.Checked = (p Is mSelected)
