@@ -18,7 +18,8 @@ Public Class Splasher
     Public Shared Property MySplashForm As frm_Information
 
     ''' <summary>
-    ''' Starts the splash thread and returns at once; the caller waits for MySplashForm.
+    ''' Starts the splash thread and returns once its form is on screen (at most 5 seconds), so the
+    ''' form's first painting is not drawn at the same time as the caller's work.
     ''' </summary>
     Public Shared Sub Show()
         If _thread IsNot Nothing AndAlso _thread.IsAlive Then Return
@@ -26,6 +27,11 @@ Public Class Splasher
         _thread.IsBackground = True
         _thread.SetApartmentState(ApartmentState.STA)
         _thread.Start()
+        Dim waited As Integer = 0
+        Do While MySplashForm Is Nothing AndAlso _thread.IsAlive AndAlso waited < 5000
+            Thread.Sleep(10)
+            waited += 10
+        Loop
     End Sub
 
     Private Shared Sub ShowThread()
