@@ -254,6 +254,29 @@ Public Class MainWindowJobsTests
     End Sub
 
     <Fact>
+    Public Sub Ribbon_UnicodeAutoAndRtfTxtAutoAreStoredInElraVelXml()
+        Dim ini As String = Path.Combine(dir, "ElraVel.xml")
+        Dim oldIni As String = modManagerXML.IniManagerFile
+        modManagerXML.IniManagerFile = ini
+        Try
+            Dim m = StartMod.myMainForm
+            modManagerXML.INI_ManagerUnicodeAuto = True
+            m.cbUnicodeAuto.Checked = False
+            CallPrivate(m, "Ribbon1_CommandClick", m.Ribbon1, New Janus.Windows.Ribbon.CommandEventArgs(m.cbUnicodeAuto))
+            m.cbRtfTxtAuto.Checked = True
+            CallPrivate(m, "cbRtfTxtAuto_Click", m.cbRtfTxtAuto, New Janus.Windows.Ribbon.CommandEventArgs(m.cbRtfTxtAuto))
+            modManagerXML.INI_ManagerUnicodeAuto = True
+            modManagerXML.INI_ManagerRTFTextAuto = False
+            modManagerXML.XMLManagerReader(ini)
+            Assert.False(modManagerXML.INI_ManagerUnicodeAuto)
+            Assert.True(modManagerXML.INI_ManagerRTFTextAuto)
+        Finally
+            modManagerXML.IniManagerFile = oldIni
+            modManagerXML.INI_ManagerRTFTextAuto = False
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Language_SwitchIsStoredAsStartupLanguage()
         Dim ini As String = Path.Combine(dir, "ElraVel.xml")
         Dim oldIni As String = modManagerXML.IniManagerFile
