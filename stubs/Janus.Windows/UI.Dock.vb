@@ -468,9 +468,6 @@ Namespace Janus.Windows.UI.Dock
                         If mDock.TryGetValue(child.Id, ci) AndAlso ci.HasParent Then child.Weight = ci.ChildSize
                     Next
                 End If
-                If ContainerControl IsNot Nothing AndAlso p.Parent Is Nothing Then
-                    ContainerControl.Controls.Add(p)
-                End If
                 If p.Closed Then p.Visible = False
             Next
         End Sub
