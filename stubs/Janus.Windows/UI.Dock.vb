@@ -7,6 +7,8 @@
 ' - UIPanelGroup shows one panel at a time: an Outlook-style navigation group has one button per
 '   open panel at its bottom and the selected panel's caption on top; a standard group shows its
 '   open panels as tabs on top. Closed panels have no button/tab; disabled panels a disabled one.
+' - Activate() opens a panel and selects it in its group; Closed hides a stand-alone panel. The
+'   form's designer puts the top-level panels on the form itself.
 Namespace Janus.Windows.UI
 
     Public Enum InheritableBoolean
