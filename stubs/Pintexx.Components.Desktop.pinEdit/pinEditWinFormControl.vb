@@ -249,7 +249,9 @@ Namespace Pintexx.Components.Desktop.pinEdit
             MyBase.OnLoad(e)
             If Not mReadyRaised Then
                 mReadyRaised = True
-                BeginInvoke(New MethodInvoker(Sub() RaiseEvent Ready(Me)))
+                BeginInvoke(New MethodInvoker(Sub()
+                                                  If Not IsDisposed Then RaiseEvent Ready(Me)
+                                              End Sub))
             End If
         End Sub
 
