@@ -908,7 +908,7 @@ Namespace Janus.Windows.GridEX
                 mSelectionPending = True
                 BeginInvoke(New MethodInvoker(Sub()
                                                   mSelectionPending = False
-                                                  RaiseEvent SelectionChanged(Me, EventArgs.Empty)
+                                                  If Not IsDisposed Then RaiseEvent SelectionChanged(Me, EventArgs.Empty)
                                               End Sub))
             Else
                 RaiseEvent SelectionChanged(Me, EventArgs.Empty)
