@@ -213,6 +213,44 @@ Public Class ExchangeOwaTests
         Assert.DoesNotContain("Standard.txt@defaultdomain.com", templates.Keys)
     End Sub
 
+    <Fact>
+    Public Sub OwaExtendAndProxyPages_AreTakenByTheWebMailRun()
+        OwaSettings("ExPass-1")
+        ' The config dialog's OWA page opens its extended and proxy settings in its panel.
+        garbeLor.PathForOpen = r.Dir
+        garbeLor.IniFile = Path.Combine(r.Dir, "CylaVik.xml")
+        garbeLor.mySettings = clsCylaVikXML.XMLReaderCylaVik(garbeLor.IniFile)
+        garbeLor.Date_MaintenanceDate = New Date(2024, 1, 1)
+        garbeLor.cf = New frm_Config6
+        Try
+            garbeLor.cf.Init()
+            garbeLor.cf.Show()
+            Dim click = Sub(name As String) GetType(frm_Config6).GetMethod(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(garbeLor.cf, {Nothing, EventArgs.Empty})
+            click("bnOwaExtended_Click")
+            Dim ext As frm_OWAExtend = garbeLor.cf.pf_OWAExtend
+            ext.txtExAccount.Text = "@@mail"
+            ext.cbUpdateOOF.Checked = True
+            ext.tbOoFHeader.Text = "Away - "
+            ext.bnApply.PerformClick()
+            ext.bnBack.PerformClick()
+            click("bnProxy_Click")
+            Dim proxy As frm_Proxy = garbeLor.cf.pf_ProxySettings
+            proxy.cboProxyProtocol.Text = "http://"
+            proxy.txtProxy.Text = "proxy.example.test"
+            proxy.txtProxyPort.Text = "3128"
+            proxy.bnApply.PerformClick()
+            proxy.bnBack.PerformClick()
+        Finally
+            garbeLor.cf.Dispose()
+            garbeLor.cf = Nothing
+        End Try
+
+        Dim log = r.Run("jdoe", "/userxml")
+        Dim oof = XElement.Load(r.MailboxFile(Host, "jdoe@example.test", "oof.xml"))
+        Assert.StartsWith("Away - ", oof.Element("ExternalReply").Value)
+        Assert.Contains("Settings.Instance.Proxy: proxy.example.test:3128" & vbLf, log.Replace(vbCr, ""))
+    End Sub
+
 End Class
 
 ' J9 the service mailbox signatures@example.test on ews.example.test. The EWS account CORP\svc-signature
