@@ -380,6 +380,37 @@ Public Class ExchangeServiceMailboxTests
     End Sub
 
     <Fact>
+    Public Sub PersonalData_EditedIntoTheServiceMailboxIsUsedAtLogon()
+        File.WriteAllText(Path.Combine(r.Dir, "Standard.htm"), "<html><body><p>@@givenName @@initials @@sn</p></body></html>")
+        r.UserXml("jdoe", "givenName=""John""", "sn=""Doe""", "mail=""jdoe@corp.example""")
+        EwsSettings(ADStandIn.AdminPassword, "AllowUserData=""True""", "EWSXML=""True""")
+        ' /edit's form with the files kept in the service mailbox, in the program's process.
+        Dim before As String = Environment.GetEnvironmentVariable("EXCHANGE_STANDIN_DIR")
+        Environment.SetEnvironmentVariable("EXCHANGE_STANDIN_DIR", r.Store)
+        Try
+            garbeLor.mySettings = clsCylaVikXML.XMLReaderCylaVik(Path.Combine(r.Dir, "CylaVik.xml"))
+            garbeLor.cWServiceMailbox = Nothing
+            garbeLor.CurrentUser = New CIUser("jdoe")
+            ModUserXML.ResetUserVariables()
+            Dim frm As New frm_UserEdit6
+            frm.Show()
+            Windows.Forms.Application.DoEvents()
+            frm.lvwValues.Items.Cast(Of Windows.Forms.ListViewItem)().First(Function(i) i.Text = "initials").Selected = True
+            frm.tbValue.Text = "Q."
+            frm.bnSet.PerformClick()
+            frm.bnOK.PerformClick()
+        Finally
+            Environment.SetEnvironmentVariable("EXCHANGE_STANDIN_DIR", before)
+            garbeLor.cWServiceMailbox = Nothing
+            ModUserXML.ResetUserVariables()
+        End Try
+        Assert.Contains("USER_initials=""Q.""", r.Contacts(Host, Mailbox)("_cylavik-uxml_jdoe.xml@defaultdomain.com"))
+
+        r.Run("jdoe", "/userxml")
+        Assert.Contains("<p>John Q. Doe</p>", File.ReadAllText(Path.Combine(r.Signatures(), "Standard.htm")))
+    End Sub
+
+    <Fact>
     Public Sub AddressList_FindsTheNamesInTheExchangeAddressList()
         r.Accounts(Host, "signatures@example.test;signatures;Sig-1;Signature Service", "admin@example.test;svc-signature;" & ADStandIn.AdminPassword & ";Signature Admin",
                    "asmith@corp.example;asmith;x;Anna Smith", "jdoe@corp.example;jdoe;x;John Doe")
