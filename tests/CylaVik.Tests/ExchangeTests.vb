@@ -148,6 +148,20 @@ Public Class ExchangeOwaTests
     End Sub
 
     <Fact>
+    Public Sub OwaOnly_SetsTheTextSignatureWithoutOutlook()
+        OwaSettings("ExPass-1", "Ioc=""False""", "UseTxtforOWA=""True""", "UseTxtforOWAStartTag=""&lt;div class=&quot;sig&quot;&gt;""", "UseTxtforOWAEndTag=""&lt;/div&gt;""")
+        ' Without Outlook on the machine a plain run ends at the Outlook check.
+        Assert.Contains("CylaVik end while MSOutlook is not installed", r.Run("jdoe", "/userxml"))
+        Assert.False(File.Exists(r.MailboxFile(Host, "jdoe@example.test", "owa.xml")))
+
+        r.Run("jdoe", "/userxml", "/owaonly")
+        Dim html = CStr(XElement.Load(r.MailboxFile(Host, "jdoe@example.test", "owa.xml")).Attribute("SignatureHtml"))
+        Assert.StartsWith("<div class=""sig"">John Doe", html)
+        Assert.EndsWith("</div>", html)
+        Assert.Contains("<br>", html)
+    End Sub
+
+    <Fact>
     Public Sub SetOwa_WrongPasswordIsRefused()
         OwaSettings("wrong")
         Dim log = r.Run("jdoe", "/userxml")
