@@ -193,7 +193,7 @@ Public Class clsServiceMailbox
                 If Not String.IsNullOrEmpty(mySettings.INI_ProxyServer) Or Not String.IsNullOrEmpty(mySettings.INI_ProxyProtocol) Then
                     Dim defaultWebProxy As WebProxy = Nothing
                     If Not String.IsNullOrEmpty(mySettings.INI_ProxyPort) Then
-                        defaultWebProxy = New WebProxy(mySettings.INI_ProxyProtocol & mySettings.INI_ProxyServer, Convert.ToInt32(mySettings.INI_ProxyPort))
+                        defaultWebProxy = New WebProxy(mySettings.INI_ProxyServer, Convert.ToInt32(mySettings.INI_ProxyPort))
                     Else
                         defaultWebProxy = New WebProxy(mySettings.INI_ProxyProtocol & mySettings.INI_ProxyServer, True)
                     End If
