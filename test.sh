@@ -12,6 +12,11 @@ for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
   name=$(basename "$dll" .dll)
   [ -x stubs/before-tests.sh ] && stubs/before-tests.sh
   timeout 1200 xvfb-run -a mono "$runner" "$dll" -noshadow -xml "testresults/$name.xml" 2>&1 | tail -40
+  # Mono itself sometimes aborts (a native crash, no result file): such an assembly runs once more.
+  if [ ! -f "testresults/$name.xml" ]; then
+    echo "$name: the runner ended without results; running it once more"
+    timeout 1200 xvfb-run -a mono "$runner" "$dll" -noshadow -xml "testresults/$name.xml" 2>&1 | tail -40
+  fi
   if [ -f "testresults/$name.xml" ]; then
     t=$(grep -o '<assembly [^>]*' "testresults/$name.xml" | head -1)
     p=$(echo "$t" | grep -o ' passed="[0-9]*"' | grep -o '[0-9]*'); f=$(echo "$t" | grep -o ' failed="[0-9]*"' | grep -o '[0-9]*')
