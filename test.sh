@@ -10,7 +10,6 @@ mkdir -p testresults
 passed=0; failed=0
 for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
   name=$(basename "$dll" .dll)
-  [ -x stubs/before-tests.sh ] && stubs/before-tests.sh
   timeout 1200 xvfb-run -a mono "$runner" "$dll" -noshadow -xml "testresults/$name.xml" 2>&1 | tail -40
   rc=${PIPESTATUS[0]}
   # Mono itself sometimes aborts (a native crash, no result file): such an assembly runs once more.
