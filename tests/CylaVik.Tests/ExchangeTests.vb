@@ -162,6 +162,14 @@ Public Class ExchangeOwaTests
     End Sub
 
     <Fact>
+    Public Sub SetOwa_FindsTheWebServiceByAutodiscover()
+        OwaSettings("ExPass-1", "UseAutoDiscover=""True""")
+        Dim log = r.Run("jdoe", "/userxml")
+        Assert.Contains("Url autodiscover: https://owa.example.test/ews/Exchange.asmx", log)
+        Assert.True(File.Exists(r.MailboxFile(Host, "jdoe@example.test", "owa.xml")))
+    End Sub
+
+    <Fact>
     Public Sub SetOwa_WrongPasswordIsRefused()
         OwaSettings("wrong")
         Dim log = r.Run("jdoe", "/userxml")
