@@ -442,6 +442,8 @@ Public Class ExchangeServiceMailboxTests
         Try
             garbeLor.mySettings = clsCylaVikXML.XMLReaderCylaVik(Path.Combine(r.Dir, "CylaVik.xml"))
             garbeLor.cWServiceMailbox = Nothing
+            ' As in the program, which has no console: GetGALUsers' Console.Read must not wait on a terminal.
+            Console.SetIn(New StringReader(String.Empty))
             Using a As New AdressList
                 a.Show()
                 a.tbSearchFor.Text = "Anna"
