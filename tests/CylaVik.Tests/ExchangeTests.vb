@@ -112,11 +112,11 @@ Public Class ExchangeRun
 End Class
 
 ' J5 web-mail signature, J6 out-of-office text and J7 mailbox templates: the user comes from /userxml,
-' the server is the stand-in's host owa.example.test, signed in as the Exchange admin account.
+' the server (ExchangeServer) is the stand-in's host 127.0.0.1, signed in as the Exchange admin account.
 Public Class ExchangeOwaTests
     Implements IDisposable
 
-    Private Const Host As String = "owa.example.test"
+    Private Const Host As String = "127.0.0.1"
     Private ReadOnly r As New ExchangeRun()
 
     Public Sub New()
@@ -165,7 +165,7 @@ Public Class ExchangeOwaTests
     Public Sub SetOwa_FindsTheWebServiceByAutodiscover()
         OwaSettings("ExPass-1", "UseAutoDiscover=""True""")
         Dim log = r.Run("jdoe", "/userxml")
-        Assert.Contains("Url autodiscover: https://owa.example.test/ews/Exchange.asmx", log)
+        Assert.Contains("Url autodiscover: https://127.0.0.1/ews/Exchange.asmx", log)
         Assert.True(File.Exists(r.MailboxFile(Host, "jdoe@example.test", "owa.xml")))
     End Sub
 
@@ -275,14 +275,14 @@ Public Class ExchangeOwaTests
 
 End Class
 
-' J9 the service mailbox signatures@example.test on ews.example.test. The EWS account CORP\svc-signature
+' J9 the service mailbox signatures@example.test on 127.0.0.1 (EWSServerUrl). The EWS account CORP\svc-signature
 ' is also the directory account of the AD stand-in; its own mailbox is admin@example.test, so what the
 ' program keeps in the service mailbox is read from there and not from the account's own.
 <Collection("AD")>
 Public Class ExchangeServiceMailboxTests
     Implements IDisposable
 
-    Private Const Host As String = "ews.example.test"
+    Private Const Host As String = "127.0.0.1"
     Private Const Mailbox As String = "signatures@example.test"
     Private ReadOnly r As New ExchangeRun()
 
@@ -502,20 +502,20 @@ Public Class ExchangeServiceMailboxTests
 End Class
 
 ' The Office 365 test form of the config dialog's cloud page against the stand-in's host
-' cloud.example.test, in the program's process.
+' 127.0.0.1, in the program's process.
 Public Class ExchangeCloudFormTests
 
     <Fact>
     Public Sub TestCloud_LogsOnAndSavesTheMailboxSignatureOptions()
         Using r As New ExchangeRun()
-            r.Accounts("cloud.example.test", "jdoe@example.test;jdoe@example.test;Cl-1;John Doe")
+            r.Accounts("127.0.0.1", "jdoe@example.test;jdoe@example.test;Cl-1;John Doe")
             Dim before As String = Environment.GetEnvironmentVariable("EXCHANGE_STANDIN_DIR")
             Environment.SetEnvironmentVariable("EXCHANGE_STANDIN_DIR", r.Store)
             Try
                 garbeLor.mySettings = clsCylaVikXML.XMLReaderCylaVik(Path.Combine(Path.GetDirectoryName(GetType(ExchangeRun).Assembly.Location), "CylaVik.xml"))
                 Dim frm As New frmTest_Cloud
                 frm.Show()
-                frm.tbServer.Text = "cloud.example.test"
+                frm.tbServer.Text = "127.0.0.1"
                 frm.tbUser.Text = "jdoe@example.test"
                 frm.tbPassword.Text = "Cl-1"
                 frm.tbMailbox.Text = "jdoe@example.test"
@@ -526,7 +526,7 @@ Public Class ExchangeCloudFormTests
                 frm.cbAddSignature.Checked = True
                 frm.btSave.PerformClick()
 
-                Dim owa = XElement.Load(r.MailboxFile("cloud.example.test", "jdoe@example.test", "owa.xml"))
+                Dim owa = XElement.Load(r.MailboxFile("127.0.0.1", "jdoe@example.test", "owa.xml"))
                 Assert.Equal("<p>John Doe<br>Cloud</p>", CStr(owa.Attribute("SignatureHtml")))
                 Assert.Contains("Cloud", CStr(owa.Attribute("SignatureText")))
                 Assert.Equal("true", CStr(owa.Attribute("AutoAddSignature")))
