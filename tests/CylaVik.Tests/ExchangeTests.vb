@@ -136,8 +136,9 @@ Public Class ExchangeOwaTests
 
     <Fact>
     Public Sub SetOwa_WritesTheSignatureIntoTheUsersWebMailOptions()
-        OwaSettings("ExPass-1", "DeploySubFolders=""True""")
-        r.Run("jdoe", "/userxml")
+        ' Web mail switched on by the start's /setowa rather than the setting.
+        OwaSettings("ExPass-1", "DeploySubFolders=""True""", "SetOWA=""False""")
+        r.Run("jdoe", "/userxml", "/setowa")
         Dim owa = XElement.Load(r.MailboxFile(Host, "jdoe@example.test", "owa.xml"))
         Assert.Contains("<p>John Doe</p>", CStr(owa.Attribute("SignatureHtml")))
         ' The picture goes into the web-mail signature as a data URI.
