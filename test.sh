@@ -10,12 +10,12 @@ mkdir -p testresults
 passed=0; failed=0
 for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
   name=$(basename "$dll" .dll)
-  timeout 1200 xvfb-run -a mono "$runner" "$dll" -noshadow -xml "testresults/$name.xml" 2>&1 | tail -40
+  timeout 600 xvfb-run -a mono "$runner" "$dll" -noshadow -xml "testresults/$name.xml" 2>&1 | tail -40
   rc=${PIPESTATUS[0]}
   # Mono itself sometimes aborts (a native crash, no result file): such an assembly runs once more.
   if [ ! -f "testresults/$name.xml" ] && [ "$rc" != 124 ]; then
     echo "$name: the runner ended without results; running it once more"
-    timeout 1200 xvfb-run -a mono "$runner" "$dll" -noshadow -xml "testresults/$name.xml" 2>&1 | tail -40
+    timeout 600 xvfb-run -a mono "$runner" "$dll" -noshadow -xml "testresults/$name.xml" 2>&1 | tail -40
   fi
   if [ -f "testresults/$name.xml" ]; then
     t=$(grep -o '<assembly [^>]*' "testresults/$name.xml" | head -1)
