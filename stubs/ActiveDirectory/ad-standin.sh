@@ -23,6 +23,8 @@ HERE="$(cd "$(dirname "$0")" && pwd)"
 RUN="${AD_STANDIN_DIR:-/tmp/ad-standin}"
 BASE="DC=corp,DC=example"
 ROOTDN="CN=standin-root,$BASE"
+PORT="${AD_STANDIN_PORT:-389}"             # where the programs reach it (the serverless paths need 389)
+SLAPD_PORT="${AD_STANDIN_SLAPD_PORT:-3890}"
 MARK="# ad-standin"
 HOSTNAMES="RootDSE $BASE corp.example dc01.corp.example CORP"
 NETBIOS="CORP"
@@ -64,6 +66,12 @@ start() {
     if running; then echo "AD stand-in already runs (pid $(cat "$RUN/slapd.pid"))"; return 0; fi
     command -v slapd >/dev/null || [ -x /usr/sbin/slapd ] || { echo "slapd missing: apt-get install slapd ldap-utils" >&2; return 1; }
     system_slapd_off
+    # One stand-in per machine (fixed ports): one started elsewhere is left alone.
+    for port in "$PORT" "$SLAPD_PORT"; do
+        if (echo > "/dev/tcp/127.0.0.1/$port") 2>/dev/null; then
+            echo "port $port on 127.0.0.1 is in use (a stand-in with another AD_STANDIN_DIR?)" >&2; return 1
+        fi
+    done
     rm -rf "$RUN"; mkdir -p "$RUN/db"; chmod 700 "$RUN"
     sed "s|@BASE@|$BASE|g" > "$RUN/rootdse.ldif" <<'EOF'
 dn:
@@ -73,6 +81,7 @@ rootDomainNamingContext: @BASE@
 dnsHostName: dc01.corp.example
 serverName: CN=DC01,CN=Servers,CN=Configuration,@BASE@
 EOF
+    # AD_STANDIN_IDLETIMEOUT=<s>: slapd closes connections idle that long (default never)
     # AD names the street attribute streetAddress; core.schema's first name for it is street, and slapd
     # answers with the first name, so the copy in the run folder lists streetAddress first.
     sed "s/NAME ( 'street' 'streetAddress' )/NAME ( 'streetAddress' 'street' )/" /etc/ldap/schema/core.schema > "$RUN/core.schema"
@@ -90,6 +99,7 @@ argsfile $RUN/slapd.args
 rootDSE $RUN/rootdse.ldif
 defaultsearchbase "$BASE"
 sizelimit 1000
+idletimeout ${AD_STANDIN_IDLETIMEOUT:-0}
 authz-regexp "gidNumber=0\\\\+uidNumber=0,cn=peercred,cn=external,cn=auth" "$ROOTDN"
 
 database mdb
@@ -119,13 +129,13 @@ EOF
     fi
     if [ -n "${AD_STANDIN_LOG:-}" ]; then
         # AD_STANDIN_LOG=1: slapd stays in the foreground and logs each operation to $RUN/slapd.log
-        setsid slapd -f "$RUN/slapd.conf" -h "ldap://127.0.0.1:3890/ $URI_SOCK" -u root -g root -d stats >"$RUN/slapd.log" 2>&1 < /dev/null &
+        setsid slapd -f "$RUN/slapd.conf" -h "ldap://127.0.0.1:$SLAPD_PORT/ $URI_SOCK" -u root -g root -d stats >"$RUN/slapd.log" 2>&1 < /dev/null &
     else
-        slapd -f "$RUN/slapd.conf" -h "ldap://127.0.0.1:3890/ $URI_SOCK" -u root -g root
+        slapd -f "$RUN/slapd.conf" -h "ldap://127.0.0.1:$SLAPD_PORT/ $URI_SOCK" -u root -g root
     fi
     local i
     for i in $(seq 1 50); do running && break; sleep 0.1; done
-    running || { echo "slapd did not start (is port 3890 in use?)" >&2; return 1; }
+    running || { echo "slapd did not start (is port $SLAPD_PORT in use?)" >&2; return 1; }
     for i in $(seq 1 50); do ldapsearch -Q -Y EXTERNAL -H "$URI_SOCK" -s base -b "" >/dev/null 2>&1 && break; sleep 0.1; done
     # Loaded through slapd (not slapadd) so that the memberof overlay fills memberOf.
     if ! ldapadd -Q -Y EXTERNAL -H "$URI_SOCK" -f "$HERE/seed.ldif" >"$RUN/seed.log" 2>&1; then
@@ -137,12 +147,12 @@ EOF
             /^dn: / { dn = substr($0, 5) }
             /^sAMAccountName: / { s = substr($0, 17); print s "\t" dn; print nb "\\" s "\t" dn; print dom "\\" s "\t" dn }
             /^userPrincipalName: / { print substr($0, 20) "\t" dn }' > "$RUN/bindnames.txt"
-    setsid perl "$HERE/bindnames.pl" 127.0.0.1:389 127.0.0.1:3890 "$RUN/bindnames.txt" </dev/null >"$RUN/bindnames.log" 2>&1 &
+    setsid perl "$HERE/bindnames.pl" "127.0.0.1:$PORT" "127.0.0.1:$SLAPD_PORT" "$RUN/bindnames.txt" </dev/null >"$RUN/bindnames.log" 2>&1 &
     echo $! > "$RUN/bindnames.pid"
-    for i in $(seq 1 50); do ldapsearch -x -H ldap://127.0.0.1:389 -s base -b "" >/dev/null 2>&1 && break; sleep 0.1; done
-    ldapsearch -x -H ldap://127.0.0.1:389 -s base -b "" >/dev/null 2>&1 || { cat "$RUN/bindnames.log" >&2; echo "relay on port 389 did not start (is it in use?)" >&2; stop; return 1; }
-    hosts_add
-    echo "AD stand-in runs on ldap://127.0.0.1:389 (pid $(cat "$RUN/slapd.pid")), base $BASE"
+    for i in $(seq 1 50); do ldapsearch -x -H "ldap://127.0.0.1:$PORT" -s base -b "" >/dev/null 2>&1 && break; sleep 0.1; done
+    ldapsearch -x -H "ldap://127.0.0.1:$PORT" -s base -b "" >/dev/null 2>&1 || { cat "$RUN/bindnames.log" >&2; echo "relay on port $PORT did not start (is it in use?)" >&2; stop; return 1; }
+    [ "$PORT" = 389 ] && hosts_add
+    echo "AD stand-in runs on ldap://127.0.0.1:$PORT (pid $(cat "$RUN/slapd.pid")), base $BASE"
 }
 
 stop() {
@@ -159,7 +169,7 @@ stop() {
         for i in $(seq 1 50); do [ -d "/proc/$pid" ] || break; sleep 0.1; done
         [ -d "/proc/$pid" ] && kill -9 "$pid"
     fi
-    hosts_remove
+    [ "$PORT" = 389 ] && hosts_remove
     rm -rf "$RUN"
     echo "AD stand-in stopped"
 }

@@ -88,6 +88,16 @@ sub rewrite {
     return "\x30" . ber_enc_len(length $body) . $body;
 }
 
+sub is_unbind {
+    my ($msg) = @_;
+    my ($len, $used) = ber_len(\$msg, 1);
+    my $p = 1 + $used;
+    return 0 unless ord(substr($msg, $p, 1)) == 0x02;
+    my ($idlen, $idused) = ber_len(\$msg, $p + 1);
+    $p += 1 + $idused + $idlen;
+    return ord(substr($msg, $p, 1)) == 0x42;
+}
+
 sub relay {
     my ($client) = @_;
     my $upstream = IO::Socket::INET->new(PeerAddr => $target, Proto => 'tcp') or return;
@@ -110,6 +120,8 @@ sub relay {
                 last if length $inbuf < $total;
                 my $msg = substr($inbuf, 0, $total, '');
                 syswrite($upstream, rewrite($msg));
+                # An unbind ends the connection at once, as slapd ends it.
+                return if is_unbind($msg);
             }
         }
     }
