@@ -2,8 +2,8 @@ Imports System.Diagnostics
 Imports System.IO
 Imports Xunit
 
-' Brings up the Active Directory stand-in (stubs/ActiveDirectory/ad-standin.sh: slapd on 127.0.0.1:389,
-' domain corp.example) for the tests of the "AD" collection with its seed data afresh. If it already ran
+' Brings up the Active Directory stand-in (stubs/ActiveDirectory/ad-standin.sh: slapd behind 127.0.0.1:389,
+' domain corp.example, seed data of seed.ldif) for the tests of the "AD" collection. If it already ran
 ' (started by .ci/run) it is left running afterwards; otherwise it is stopped again.
 Public Class ADStandIn
     Implements IDisposable
@@ -16,10 +16,23 @@ Public Class ADStandIn
     Private ReadOnly ranBefore As Boolean
 
     Public Sub New()
-        ranBefore = Script("status") = 0
-        Dim rc = Script("restart")
-        If rc <> 0 Then Throw New InvalidOperationException("AD stand-in did not start (" & rc & ")")
+        ranBefore = Answers()
+        If Not ranBefore Then
+            Dim rc = Script("start")
+            If rc <> 0 Then Throw New InvalidOperationException("AD stand-in did not start (" & rc & ")")
+        End If
     End Sub
+
+    ' Whether something answers on the stand-in's port (127.0.0.1:389).
+    Private Shared Function Answers() As Boolean
+        Try
+            Using c As New Net.Sockets.TcpClient("127.0.0.1", 389)
+                Return True
+            End Using
+        Catch ex As Net.Sockets.SocketException
+            Return False
+        End Try
+    End Function
 
     Public Shared Function RootFolder() As String
         Dim dir = Path.GetDirectoryName(GetType(ADStandIn).Assembly.Location)
