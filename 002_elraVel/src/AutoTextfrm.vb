@@ -30,23 +30,31 @@ Public Class AutoTextfrm
     Public Sub ReadHTMFiles(ByVal sPath As String)
         _readingFiles = True
         Try
-            GridEX2.BoundMode = Janus.Windows.GridEX.BoundMode.Unbound
-            GridEX2.ClearItems()
-            If String.IsNullOrEmpty(sPath) OrElse Not Directory.Exists(sPath) Then Exit Sub
-            Dim files As New List(Of String)(Directory.GetFiles(sPath, "*.htm"))
-            files.Sort(StringComparer.OrdinalIgnoreCase)
-            For Each sFile As String In files
-                ' GetFiles("*.htm") also matches ".html"; the list holds the .htm files only.
-                If Not Path.GetExtension(sFile).Equals(".htm", StringComparison.OrdinalIgnoreCase) Then Continue For
-                Dim row = GridEX2.AddItem()
-                row.BeginEdit()
-                row.Cells("FileName").Value = Path.GetFileName(sFile)
-                row.Cells("FullPath").Value = sFile
-                row.EndEdit()
-            Next
+            ListHtmFiles(GridEX2, sPath)
         Finally
             _readingFiles = False
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Fills a file list (columns FileName, FullPath) with the .htm files of sPath, by name; the
+    ''' template list uses it too.
+    ''' </summary>
+    Friend Shared Sub ListHtmFiles(ByVal grid As Janus.Windows.GridEX.GridEX, ByVal sPath As String)
+        grid.BoundMode = Janus.Windows.GridEX.BoundMode.Unbound
+        grid.ClearItems()
+        If String.IsNullOrEmpty(sPath) OrElse Not Directory.Exists(sPath) Then Exit Sub
+        Dim files As New List(Of String)(Directory.GetFiles(sPath, "*.htm"))
+        files.Sort(StringComparer.OrdinalIgnoreCase)
+        For Each sFile As String In files
+            ' GetFiles("*.htm") also matches ".html"; the list holds the .htm files only.
+            If Not Path.GetExtension(sFile).Equals(".htm", StringComparison.OrdinalIgnoreCase) Then Continue For
+            Dim row = grid.AddItem()
+            row.BeginEdit()
+            row.Cells("FileName").Value = Path.GetFileName(sFile)
+            row.Cells("FullPath").Value = sFile
+            row.EndEdit()
+        Next
     End Sub
 
     ''' <summary>

@@ -29,19 +29,7 @@ Public Class TemplateAutoTextfrm
     Public Sub ReadHTMFiles(ByVal sPath As String)
         _readingFiles = True
         Try
-            GridEX2.BoundMode = Janus.Windows.GridEX.BoundMode.Unbound
-            GridEX2.ClearItems()
-            If String.IsNullOrEmpty(sPath) OrElse Not Directory.Exists(sPath) Then Exit Sub
-            Dim files As New List(Of String)(Directory.GetFiles(sPath, "*.htm"))
-            files.Sort(StringComparer.OrdinalIgnoreCase)
-            For Each sFile As String In files
-                If Not Path.GetExtension(sFile).Equals(".htm", StringComparison.OrdinalIgnoreCase) Then Continue For
-                Dim row = GridEX2.AddItem()
-                row.BeginEdit()
-                row.Cells("FileName").Value = Path.GetFileName(sFile)
-                row.Cells("FullPath").Value = sFile
-                row.EndEdit()
-            Next
+            AutoTextfrm.ListHtmFiles(GridEX2, sPath)
         Finally
             _readingFiles = False
         End Try
