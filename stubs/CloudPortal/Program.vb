@@ -65,6 +65,8 @@ Module Program
         Dim context As HttpListenerContext = CType(state, HttpListenerContext)
         Dim status As Integer = 0
         Try
+            ' One request a connection: Mono's client now and then waits in vain for a larger reply on a reused one.
+            context.Response.KeepAlive = False
             If context.Request.Url.Port = SoapPort Then
                 status = Soap.Handle(context)
             Else
