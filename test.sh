@@ -2,6 +2,8 @@
 # Builds every project of all.sln and runs every test project under Mono; ends with "N passed, N failed".
 set -u
 cd "$(dirname "$0")"
+# One X server for the whole run (an X server started per assembly now and then is not up in time).
+[ -n "${TEST_XVFB:-}" ] || TEST_XVFB=1 exec xvfb-run -a bash "$0" "$@"
 export MONO_IOMAP=all
 dotnet build all.sln -nologo -v q 2>&1 | grep -E "error|Build succeeded|Warn.*\(s\)|Error\(s\)" | grep -v "warning" ; build=${PIPESTATUS[0]}
 [ "$build" = 0 ] || { echo "build failed"; echo "0 passed, 1 failed"; exit 1; }
@@ -10,12 +12,12 @@ mkdir -p testresults
 passed=0; failed=0
 for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
   name=$(basename "$dll" .dll)
-  timeout 600 xvfb-run -a mono "$runner" "$dll" -noshadow -xml "testresults/$name.xml" 2>&1 | tail -40
+  timeout 600 mono "$runner" "$dll" -noshadow -xml "testresults/$name.xml" 2>&1 | tail -40
   rc=${PIPESTATUS[0]}
   # Mono itself sometimes aborts (a native crash, no result file): such an assembly runs once more.
   if [ ! -f "testresults/$name.xml" ] && [ "$rc" != 124 ]; then
     echo "$name: the runner ended without results; running it once more"
-    timeout 600 xvfb-run -a mono "$runner" "$dll" -noshadow -xml "testresults/$name.xml" 2>&1 | tail -40
+    timeout 600 mono "$runner" "$dll" -noshadow -xml "testresults/$name.xml" 2>&1 | tail -40
   fi
   if [ -f "testresults/$name.xml" ]; then
     t=$(grep -o '<assembly [^>]*' "testresults/$name.xml" | head -1)
