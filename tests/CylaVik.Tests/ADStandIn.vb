@@ -56,6 +56,34 @@ Public Class ADStandIn
     Public Sub Dispose() Implements IDisposable.Dispose
         If Not ranBefore Then Script("stop")
     End Sub
+
+    ' Runs the program of psi (2 minutes at most) and returns its exit code. Mono's LDAP library
+    ' (Novell.Directory.Ldap under System.DirectoryServices) now and then throws from its reader thread or
+    ' a connection's finalizer when a connection closes, which ends the process; such a run is started
+    ' again (three runs at most), after beforeRetry.
+    Public Shared Function RunProgram(psi As ProcessStartInfo, Optional beforeRetry As Action = Nothing) As Integer
+        For attempt = 1 To 3
+            Dim errors As New Text.StringBuilder
+            Using p = Process.Start(psi)
+                AddHandler p.ErrorDataReceived, Sub(sender, e)
+                                                    SyncLock errors
+                                                        errors.AppendLine(e.Data)
+                                                    End SyncLock
+                                                End Sub
+                p.BeginOutputReadLine()
+                p.BeginErrorReadLine()
+                Assert.True(p.WaitForExit(120000), Path.GetFileName(psi.Arguments.Split(" "c)(0)) & " did not end")
+                p.WaitForExit()
+                Dim ldapCrash As Boolean
+                SyncLock errors
+                    ldapCrash = errors.ToString().Contains("FATAL UNHANDLED EXCEPTION") AndAlso errors.ToString().Contains("Novell.Directory.Ldap.Connection")
+                End SyncLock
+                If attempt = 3 OrElse Not ldapCrash Then Return p.ExitCode
+            End Using
+            If beforeRetry IsNot Nothing Then beforeRetry()
+        Next
+        Return -1
+    End Function
 End Class
 
 ' Not run beside other test classes: the runs here share the directory and the program's module state.

@@ -53,11 +53,7 @@ Public Class ADTests
         psi.EnvironmentVariables("MONO_IOMAP") = "all"
         psi.EnvironmentVariables("HOME") = Path.Combine(dir, "home")
         psi.EnvironmentVariables("USER") = logonUser
-        Using p = Process.Start(psi)
-            p.BeginOutputReadLine()
-            p.BeginErrorReadLine()
-            Assert.True(p.WaitForExit(120000), "cylavik.exe did not end")
-        End Using
+        ADStandIn.RunProgram(psi, Sub() Array.ForEach(Directory.GetFiles(dir, "CylaVik_*.log"), AddressOf File.Delete))
         Dim logs = Directory.GetFiles(dir, "CylaVik_*.log")
         Return If(logs.Length = 0, "", String.Join(vbLf, logs.Select(Function(l) File.ReadAllText(l))))
     End Function

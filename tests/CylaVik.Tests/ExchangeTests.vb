@@ -69,9 +69,7 @@ Public Class ExchangeRun
 
     ' Runs cylavik.exe as the logged-on user logonUser; returns the log.
     Public Function Run(logonUser As String, ParamArray args() As String) As String
-        For Each l In Directory.GetFiles(Dir, "CylaVik_*.log")
-            File.Delete(l)
-        Next
+        DeleteLogs()
         Dim psi As New ProcessStartInfo("mono", "cylavik.exe " & String.Join(" ", args.Select(Function(a) """" & a & """")) & " /nosplash /debug ""/log:" & Dir & """")
         psi.WorkingDirectory = Dir
         psi.UseShellExecute = False
@@ -81,13 +79,15 @@ Public Class ExchangeRun
         psi.EnvironmentVariables("HOME") = home
         psi.EnvironmentVariables("USER") = logonUser
         psi.EnvironmentVariables("EXCHANGE_STANDIN_DIR") = Store
-        Using p = Process.Start(psi)
-            p.BeginOutputReadLine()
-            p.BeginErrorReadLine()
-            Assert.True(p.WaitForExit(120000), "cylavik.exe did not end")
-        End Using
+        ADStandIn.RunProgram(psi, AddressOf DeleteLogs)
         Return String.Join(vbLf, Directory.GetFiles(Dir, "CylaVik_*.log").Select(Function(l) File.ReadAllText(l)))
     End Function
+
+    Private Sub DeleteLogs()
+        For Each l In Directory.GetFiles(Dir, "CylaVik_*.log")
+            File.Delete(l)
+        Next
+    End Sub
 
     ' The signature folder of the run's user (%APPDATA%\Microsoft\Signatures under the run's HOME).
     Public Function Signatures() As String

@@ -97,12 +97,7 @@ Public MustInherit Class CylaVikRun
                 psi.EnvironmentVariables(kv.Key) = kv.Value
             Next
         End If
-        Using p = Process.Start(psi)
-            p.BeginOutputReadLine()
-            p.BeginErrorReadLine()
-            Assert.True(p.WaitForExit(120000), "cylavik.exe did not end")
-            Return p.ExitCode
-        End Using
+        Return ADStandIn.RunProgram(psi)
     End Function
 
     Protected Function Out(name As String) As String
