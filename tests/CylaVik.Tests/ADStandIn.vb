@@ -57,31 +57,30 @@ Public Class ADStandIn
         If Not ranBefore Then Script("stop")
     End Sub
 
-    ' Runs the program of psi (2 minutes at most) and returns its exit code. Mono's LDAP library
-    ' (Novell.Directory.Ldap under System.DirectoryServices) now and then throws from its reader thread or
-    ' a connection's finalizer when a connection closes, which ends the process; such a run is started
-    ' again (three runs at most), after beforeRetry.
+    ' Runs the program of psi (one minute at most) and returns its exit code. Mono's LDAP library
+    ' (Novell.Directory.Ldap under System.DirectoryServices) now and then throws from its reader thread or a
+    ' connection's finalizer when a connection closes, which ends the process: the program's config in the
+    ' run's folder gets Mono's legacyUnhandledExceptionPolicy, under which such an exception ends that
+    ' thread only. The library may then block the runtime's finalizers at exit: a run that does not end is
+    ' stopped and started again (three runs at most), after beforeRetry.
     Public Shared Function RunProgram(psi As ProcessStartInfo, Optional beforeRetry As Action = Nothing) As Integer
+        Dim config = Path.Combine(psi.WorkingDirectory, psi.Arguments.Split(" "c)(0) & ".config")
+        If File.Exists(config) AndAlso Not File.ReadAllText(config).Contains("legacyUnhandledExceptionPolicy") Then
+            File.WriteAllText(config, File.ReadAllText(config).Replace("<runtime>", "<runtime><legacyUnhandledExceptionPolicy enabled=""1"" />"))
+        End If
         For attempt = 1 To 3
-            Dim errors As New Text.StringBuilder
             Using p = Process.Start(psi)
-                AddHandler p.ErrorDataReceived, Sub(sender, e)
-                                                    SyncLock errors
-                                                        errors.AppendLine(e.Data)
-                                                    End SyncLock
-                                                End Sub
                 p.BeginOutputReadLine()
                 p.BeginErrorReadLine()
-                Assert.True(p.WaitForExit(120000), Path.GetFileName(psi.Arguments.Split(" "c)(0)) & " did not end")
-                p.WaitForExit()
-                Dim ldapCrash As Boolean
-                SyncLock errors
-                    ldapCrash = errors.ToString().Contains("FATAL UNHANDLED EXCEPTION") AndAlso errors.ToString().Contains("Novell.Directory.Ldap.Connection")
-                End SyncLock
-                If attempt = 3 OrElse Not ldapCrash Then Return p.ExitCode
+                If p.WaitForExit(60000) Then
+                    p.WaitForExit()
+                    Return p.ExitCode
+                End If
+                p.Kill()
             End Using
             If beforeRetry IsNot Nothing Then beforeRetry()
         Next
+        Assert.True(False, psi.Arguments.Split(" "c)(0) & " did not end")
         Return -1
     End Function
 End Class
