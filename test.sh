@@ -2,8 +2,9 @@
 # Builds every project of all.sln and runs every test project under Mono; ends with "N passed, N failed".
 set -u
 cd "$(dirname "$0")"
-# One X server for the whole run (an X server started per assembly now and then is not up in time).
-[ -n "${TEST_XVFB:-}" ] || TEST_XVFB=1 exec xvfb-run -a bash "$0" "$@"
+# One X server for the whole run, never reset between clients (a program that connected while the server
+# reset after its last client had left, or while a fresh server was starting, found no display).
+[ -n "${TEST_XVFB:-}" ] || TEST_XVFB=1 exec xvfb-run -a -s "-screen 0 1280x1024x24 -noreset" bash "$0" "$@"
 export MONO_IOMAP=all
 dotnet build all.sln -nologo -v q 2>&1 | grep -E "error|Build succeeded|Warn.*\(s\)|Error\(s\)" | grep -v "warning" ; build=${PIPESTATUS[0]}
 [ "$build" = 0 ] || { echo "build failed"; echo "0 passed, 1 failed"; exit 1; }
