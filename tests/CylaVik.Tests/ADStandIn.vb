@@ -64,7 +64,8 @@ Public Class ADStandIn
     ' thread only. The library may then block the runtime's finalizers at exit: a run that does not end is
     ' stopped and started again (three runs at most), after beforeRetry.
     Public Shared Function RunProgram(psi As ProcessStartInfo, Optional beforeRetry As Action = Nothing) As Integer
-        Dim config = Path.Combine(psi.WorkingDirectory, psi.Arguments.Split(" "c)(0) & ".config")
+        Dim program = psi.Arguments.Split(" "c)(0)
+        Dim config = Path.Combine(psi.WorkingDirectory, program & ".config")
         If File.Exists(config) AndAlso Not File.ReadAllText(config).Contains("legacyUnhandledExceptionPolicy") Then
             File.WriteAllText(config, File.ReadAllText(config).Replace("<runtime>", "<runtime><legacyUnhandledExceptionPolicy enabled=""1"" />"))
         End If
@@ -80,7 +81,7 @@ Public Class ADStandIn
             End Using
             If beforeRetry IsNot Nothing Then beforeRetry()
         Next
-        Assert.True(False, psi.Arguments.Split(" "c)(0) & " did not end")
+        Assert.True(False, program & " did not end")
         Return -1
     End Function
 End Class
