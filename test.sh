@@ -15,9 +15,11 @@ for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
   name=$(basename "$dll" .dll)
   timeout 600 mono "$runner" "$dll" -noshadow -xml "testresults/$name.xml" 2>&1 | tail -40
   rc=${PIPESTATUS[0]}
-  # Mono itself sometimes aborts (a native crash, no result file): such an assembly runs once more.
-  if [ ! -f "testresults/$name.xml" ] && [ "$rc" != 124 ]; then
+  # Mono itself sometimes aborts (a native crash, no result file or one without counts): such an assembly
+  # runs once more.
+  if ! grep -qs '<assembly [^>]* passed="' "testresults/$name.xml" && [ "$rc" != 124 ]; then
     echo "$name: the runner ended without results; running it once more"
+    rm -f "testresults/$name.xml"
     timeout 600 mono "$runner" "$dll" -noshadow -xml "testresults/$name.xml" 2>&1 | tail -40
   fi
   if [ -f "testresults/$name.xml" ]; then
