@@ -122,6 +122,7 @@ Public Class AutoTextfrm
             If INI_ManagerUnicodeAuto OrElse (File.Exists(sFile) AndAlso IsUnicode(sFile)) Then enc = System.Text.Encoding.Unicode
             File.WriteAllText(sFile, htmlEd.Editor.Text, enc)
             htmlEd.ChangesDone = False
+            If INI_ManagerRTFTextAuto Then myMainForm.CreateRtfTxt(sFile, True, True)
         Catch ex As Exception
             MessageBox.Show(clr(gSettings.UserLanguage).ReturnLngString(clsLanguageStringContainer.LngString.ErrorCreateFile) & " " & sFile & Environment.NewLine & ex.Message, clr(gSettings.UserLanguage).ReturnLngString(clsLanguageStringContainer.LngString.MsgError), MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

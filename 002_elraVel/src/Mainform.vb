@@ -106,6 +106,9 @@ Partial Public Class Mainform
         cbNeverShowCloud.Checked = CBool(GetSetting(Application.ProductName, Application.ProductName, "NeverShowCloud", False))
         uiPanelCloud.Closed = cbNeverShowCloud.Checked
         uiPError.Closed = True
+        ' The Groups panels (navigation and group manager) open when ElraVel.xml says so.
+        uipnGroups.Closed = Not INI_ManagerGroupPanelVisible
+        uipGroups.Closed = Not INI_ManagerGroupPanelVisible
         ctUpdate.Visible = False
         If INI_UpdateCheckAuto AndAlso Not String.IsNullOrEmpty(INI_ManagerWebServerUrl) AndAlso Not BackgroundWorker1.IsBusy Then
             BackgroundWorker1.RunWorkerAsync()
@@ -174,6 +177,7 @@ Partial Public Class Mainform
             WriteToEventLog("Languages: " & ex.Message, EventLogEntryType.Information)
         End Try
         gbLanguages.Enabled = cboLanguages.Items.Count > 0
+        gbLanguages.Visible = gbLanguages.Enabled
         If cboLanguages.Items.Count > 0 Then cboLanguages.SelectedIndex = 0
     End Sub
 
@@ -481,7 +485,8 @@ Partial Public Class Mainform
     ''' folder is opened.
     ''' </summary>
     Private Sub PreviewCylaVik(ByVal sParameter As String, ByVal sExtension As String)
-        Dim sPrevPath As String = Path.Combine(PathForOpen, "Preview")
+        ' cylavik.exe writes to its /output: path lower-cased.
+        Dim sPrevPath As String = Path.Combine(PathForOpen, "Preview").ToLower
         Try
             If Directory.Exists(sPrevPath) Then Directory.Delete(sPrevPath, True)
             Directory.CreateDirectory(sPrevPath)

@@ -228,7 +228,7 @@ Module StartMod
                 If Directory.Exists(INI_ManagerStartUpDir) Then
                     MyProjectPath = INI_ManagerStartUpDir
                 End If
-            ElseIf INI_ManagerStartUpDir.Contains(":\") Then
+            ElseIf INI_ManagerStartUpDir.Contains(":\") OrElse Path.IsPathRooted(INI_ManagerStartUpDir) Then
                 If Directory.Exists(INI_ManagerStartUpDir) Then
                     MyProjectPath = INI_ManagerStartUpDir
                 End If
@@ -490,7 +490,7 @@ Module StartMod
 
         ' Preview Inhalte löschen
         Try
-            Dim sPrevPath As String = Path.Combine(PathForOpen, "Preview")
+            Dim sPrevPath As String = Path.Combine(PathForOpen, "Preview").ToLower
             If Directory.Exists(sPrevPath) Then
                 Directory.Delete(sPrevPath, True)
             End If

@@ -144,6 +144,20 @@ Public Class MainWindowJobsTests
         Assert.Contains("Jane Doe", txt)
         Assert.Contains("Logo", txt)
         Assert.False(File.Exists(sFile & "1"))
+
+        ' With RTF/TXT auto on, saving the template in the editor writes both again.
+        File.Delete(Path.Combine(dir, "Standard.rtf"))
+        File.Delete(Path.Combine(dir, "Standard.txt"))
+        StartMod.htmlEd = New Editor_frm
+        StartMod.htmlEd.Init(sFile, dir)
+        modManagerXML.INI_ManagerRTFTextAuto = True
+        Try
+            Call New AutoTextfrm().SaveFile()
+        Finally
+            modManagerXML.INI_ManagerRTFTextAuto = False
+        End Try
+        Assert.True(File.Exists(Path.Combine(dir, "Standard.rtf")))
+        Assert.True(File.Exists(Path.Combine(dir, "Standard.txt")))
     End Sub
 
     <Fact>
@@ -294,6 +308,14 @@ Public Class MainWindowJobsTests
 
             CallPrivate(StartMod.myMainForm, "uibEnglish_Click", Nothing, EventArgs.Empty)
             Assert.Equal("Exit", StartMod.myMainForm.bcExit.Text)
+
+            ' A further language: its texts come from its own file.
+            File.WriteAllText(Path.Combine(dir, "fr-base.xml"), "<language><MsgError>Erreur</MsgError></language>")
+            StartMod.myMainForm.cboLanguages.Text = "fr"
+            CallPrivate(StartMod.myMainForm, "uibAcceptOther_Click", Nothing, EventArgs.Empty)
+            modManagerXML.XMLManagerReader(ini)
+            Assert.Equal("fr", modManagerXML.INI_ManagerStartUp_Language)
+            Assert.Equal("Erreur", StartMod.clr("fr").ReturnLngString(clsLanguageStringContainer.LngString.MsgError))
         Finally
             modManagerXML.IniManagerFile = oldIni
             StartMod.PathForOpen = oldPath
