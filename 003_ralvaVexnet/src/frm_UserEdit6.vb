@@ -170,6 +170,13 @@ Public Class frm_UserEdit6
         CheckButtonState()
     End Sub
 
+    ''' <summary>
+    ''' Enter in the value box is the box's own key, not the form's AcceptButton (OK).
+    ''' </summary>
+    Private Sub tbValue_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles tbValue.PreviewKeyDown
+        If e.KeyCode = Keys.Enter Then e.IsInputKey = True
+    End Sub
+
     Private Sub tbValue_KeyDown(sender As Object, e As KeyEventArgs) Handles tbValue.KeyDown
         If e.KeyCode = Keys.Enter Then
             bnSet.PerformClick()

@@ -211,7 +211,12 @@ Public Class ConfigDialogTests
         Assert.Equal("+49 170 2000", mobile.SubItems(2).Text)
         phone.Selected = True
         frm.tbValue.Text = "+49 30 1234"
-        frm.bnSet.PerformClick()
+        ' Enter in the value box, as the message loop hands it on: the box keeps the key (the
+        ' form's AcceptButton, OK, does not take it) and sets the value.
+        Dim enter As Message = Message.Create(frm.tbValue.Handle, &H100, New IntPtr(Keys.Enter), IntPtr.Zero)
+        Assert.NotEqual(PreProcessControlState.MessageProcessed, frm.tbValue.PreProcessControlMessage(enter))
+        GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm.tbValue, New Object() {enter})
+        Assert.Equal("+49 30 1234", phone.SubItems(2).Text)
         phone.Selected = False
         mobile.Selected = True
         frm.bnReset.PerformClick()
