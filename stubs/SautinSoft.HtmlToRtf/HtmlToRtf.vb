@@ -56,7 +56,7 @@ Namespace SautinSoft
                 outputFile = Path.Combine(outputFile, Path.GetFileNameWithoutExtension(inputFile) & ".rtf")
             End If
             Dim doc As New HtmlDocument()
-            doc.Load(inputFile, True)
+            doc.Load(inputFile, If(doc.DetectEncodingHtml(File.ReadAllText(inputFile)), Encoding.UTF8))
             Dim result = ConvertDocument(doc)
             If OutputFormat = eOutputFormat.Unicode Then
                 File.WriteAllText(outputFile, result, Encoding.Unicode)
@@ -137,7 +137,7 @@ Namespace SautinSoft
             If (name = "td" OrElse name = "th") AndAlso Not lineStart Then Emit(If(plain, vbTab, "\tab "))
 
             If name = "a" AndAlso el.GetAttributeValue("href", "") <> "" AndAlso PreserveHyperlinks AndAlso Not plain Then
-                body.Append("{\field{\*\fldinst{HYPERLINK """ & Escape(el.GetAttributeValue("href", "")) & """}}{\fldrslt ")
+                body.Append("{\field{\*\fldinst{HYPERLINK """ & Escape(HtmlEntity.DeEntitize(el.GetAttributeValue("href", ""))) & """}}{\fldrslt ")
                 Walk(el, st)
                 body.Append("}}")
             Else

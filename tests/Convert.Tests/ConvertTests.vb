@@ -24,10 +24,13 @@ Public Class ConvertTests
         Return dir
     End Function
 
+    ' Saved in windows-1252, as its meta says (as Outlook saves signatures).
     Private Shared Sub WriteSignature(dir As String, name As String, person As String)
         File.WriteAllText(Path.Combine(dir, name),
-            "<html><body><p>" & person & "<br><b>Head of Sales</b><br>" &
-            "<a href=""mailto:" & person.ToLower().Replace(" ", ".") & "@example.com"">Mail me</a></p></body></html>")
+            "<html><head><meta http-equiv=Content-Type content=""text/html; charset=windows-1252""></head><body><p>" &
+            person & "<br><b>Head of Sales</b><br>Jürgenstraße 1, Öhringen<br>" &
+            "<a href=""mailto:" & person.ToLower().Replace(" ", ".") & "@example.com?subject=Hi&amp;cc=sales@example.com"">Mail me</a></p></body></html>",
+            Text.Encoding.GetEncoding(1252))
     End Sub
 
     <Fact>
@@ -41,7 +44,8 @@ Public Class ConvertTests
         Assert.StartsWith("{\rtf1", a)
         Assert.Contains("Anna Berg", a)
         Assert.Matches("\\b[ \\]?.*Head of Sales", a)
-        Assert.Contains("HYPERLINK ""mailto:anna.berg@example.com""", a)
+        Assert.Contains("J\u252?rgenstra\u223?e 1, \u214?hringen", a)
+        Assert.Contains("HYPERLINK ""mailto:anna.berg@example.com?subject=Hi&cc=sales@example.com""", a)
         Assert.Contains("Carl Dorn", b)
     End Sub
 
