@@ -24,8 +24,9 @@ Public MustInherit Class CylaVikRun
         outDir = Path.Combine(dir, "out")
         Directory.CreateDirectory(Path.Combine(dir, "home"))
         Dim bin = Path.GetDirectoryName(GetType(CylaVikRun).Assembly.Location)
+        ' Without AbcnetqrLib.dll and SautinSoft.HtmlToRtf.dll, as 002's Deploy leaves them out: cylavik.exe carries them.
         For Each f In Directory.GetFiles(bin)
-            If f.EndsWith(".dll") OrElse Path.GetFileName(f).StartsWith("cylavik.exe") Then File.Copy(f, Path.Combine(dir, Path.GetFileName(f)))
+            If f.EndsWith(".dll") AndAlso Not {"AbcnetqrLib.dll", "SautinSoft.HtmlToRtf.dll"}.Contains(Path.GetFileName(f)) OrElse Path.GetFileName(f).StartsWith("cylavik.exe") Then File.Copy(f, Path.Combine(dir, Path.GetFileName(f)))
         Next
         Template("Standard.htm", "<html><body><p>@@givenName @@sn<br>@@title<br>Tel. @@telephoneNumber<br>@@mail</p>{##disclaimer}<img src=""logo.png""></body></html>")
         Template("Standard.txt", "@@givenName @@sn" & vbCrLf & "@@title" & vbCrLf & "Tel. @@telephoneNumber" & vbCrLf)
