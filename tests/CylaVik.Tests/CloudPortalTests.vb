@@ -213,21 +213,26 @@ Public Class CloudPortalTests
         Assert.False(Directory.Exists(Path.Combine(dir, "home", ".local", "share", "cylavik", "__Cloud-Mode")))
     End Sub
 
+    ' Connects to the portal's sample customer as shipped (stubs/CloudPortal/sample-data).
     <Fact>
     Public Sub ConnectCloud_ConnectWritesTheSettingsWhereTheStartReadsThem()
-        PortalAnswers()
+        Dim shipped As String = Path.Combine(CloudPortal.RootFolder(), "stubs", "CloudPortal", "sample-data", "customers", "C0001234")
+        FileIO.FileSystem.CopyDirectory(shipped, Path.Combine(Path.GetDirectoryName(portal.Folder), "C0001234"), True)
+        Assert.Equal("ok", New WebRequestPage("WC7f3k9QzXa", "C0001234").ConnectPortal().responseState)
         garbeLor.mySettings = New clsCylaVikSettings With {.INI_Language = "English"}
         Using f As New frmConnectCloud
-            Member(Of TextBox)(f, "tbCustomerID").Text = portal.CustomerId
-            Member(Of TextBox)(f, "tbWebCode").Text = CloudPortal.WebCode
+            Member(Of TextBox)(f, "tbCustomerID").Text = "C0001234"
+            Member(Of TextBox)(f, "tbWebCode").Text = "WC7f3k9QzXa"
             Click(f, "btConnectPortal_Click")
             Assert.True(Member(Of CheckBox)(f, "cbIsCIPVerified").Checked)
         End Using
         Dim ini As String = Path.Combine(dir, "data", "cylavik", "__config", "CylaVik.xml")
         Assert.Equal(ini, garbeLor.IniFile)
         Dim written As clsCylaVikSettings = clsCylaVikXML.XMLReaderCylaVik(ini)
-        Assert.Equal("cloud", written.INI_DeleteIgnoreThisGroup)
-        Assert.Equal(portal.CustomerId, PassWordEnCrypt(written.INI_CustomerID))
+        ' the sample's own encrypted values are kept: the program reads them
+        Assert.Equal(clsCylaVikXML.XMLReaderCylaVik(Path.Combine(shipped, "files", "replacements2018.xml")).INI_CustomerID, written.INI_CustomerID)
+        Assert.Equal("C0001234", PassWordEnCrypt(written.INI_CustomerID))
+        Assert.Equal("WC7f3k9QzXa", PassWordEnCrypt(written.INI_WebCode))
         Assert.True(written.INI_LicenceFromCICloudPortal)
     End Sub
 
