@@ -44,7 +44,7 @@ hosts_add() {
 
 hosts_remove() {
     grep -q "$MARK" /etc/hosts || return 0
-    local tmp; tmp=$(mktemp)
+    local tmp; tmp=$(mktemp) || return 1    # no temporary copy: /etc/hosts stays as it is
     grep -v "$MARK" /etc/hosts > "$tmp"
     cat "$tmp" > /etc/hosts    # written in place: /etc/hosts may be a bind mount
     rm -f "$tmp"
