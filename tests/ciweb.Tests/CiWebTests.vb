@@ -10,8 +10,8 @@ Imports ci_web
 
 ' Starts the built ci-web.exe as users do: from another folder, with ci-web.xml beside it and a web
 ' folder served on 127.0.0.1 that holds the info file and the password-protected packages.
-' ArgRecorder.exe stands in for the signature program (cylavik.exe) and autoupdate.exe and
-' records how it was started in started.txt beside itself.
+' ArgRecorder.exe stands in for the signature program (cylavik.exe) and for the newer ci-web.exe of
+' a ciw.zip, and records how it was started in started.txt beside itself.
 Public Class CiWebRunTests
     Implements IDisposable
 
@@ -174,15 +174,19 @@ Public Class CiWebRunTests
         Assert.Empty(web.Requests)
     End Sub
 
+    ' The package's autoupdate.exe is the one the build puts into 002's Ressource (stubs/autoupdate).
     <Fact>
     Public Sub NewerCiWeb_IsUnzippedAndHandedToAutoupdate()
-        web.AddZip("ciw.zip", New String() {"ci-web.exe", "autoupdate.exe"}, New Byte()() {File.ReadAllBytes(Path.Combine(client, "ci-web.exe")), RecorderBytes()})
+        Dim autoupdate As String = Path.Combine(Path.GetDirectoryName(GetType(CiWebRunTests).Assembly.Location), "autoupdate.exe")
+        web.AddZip("ciw.zip", New String() {"ci-web.exe", "autoupdate.exe"}, New Byte()() {RecorderBytes(), File.ReadAllBytes(autoupdate)})
         WriteInfo("1.2.3.4", "1.0.0.0", "1.0.0.0", "1.0.0.10")
         RunCiWeb()
         Assert.Contains("/ciw.zip", web.Requests)
-        Dim update As String = Path.Combine(client, "webupdate")
-        Dim started = Starts(update, 1)
-        Assert.Equal(New String() {update, client, Path.Combine(client, "ci-web.exe")}, started(0).Skip(1).ToArray())
+        ' Once ci-web has ended, the package's ci-web.exe replaces it and is started again.
+        Dim started = Starts(client, 1)
+        Assert.Single(started)
+        Assert.Single(started(0))
+        Assert.Equal(RecorderBytes(), File.ReadAllBytes(Path.Combine(client, "ci-web.exe")))
         Assert.False(File.Exists(Path.Combine(Runtime(), "started.txt")))
     End Sub
 

@@ -1,6 +1,6 @@
-' Test-only stand-in for the programs ci-web starts (the signature program cylavik.exe and
-' autoupdate.exe): it appends one line to started.txt beside itself, holding its working folder
-' and its arguments, separated by tabs.
+' Test-only stand-in for the programs ci-web starts (the signature program cylavik.exe) and for the
+' newer ci-web.exe that autoupdate.exe starts: it appends one line to started.txt beside itself,
+' holding its working folder and its arguments, separated by tabs.
 Imports System
 Imports System.IO
 
