@@ -1091,7 +1091,7 @@ Partial Module garbeLor
                                                         sw.Close()
 
 
-                                                        Dim sWEB As String = myFiles.Find(Function(value As String) (value.Trim.StartsWith("CylaVik.exe;")))
+                                                        Dim sWEB As String = myFiles.Find(Function(value As String) (value.Trim.StartsWith("CylaVik.exe;", StringComparison.OrdinalIgnoreCase)))
                                                         If NoEWSUpdate = False Then
                                                             'Nach dem Update muss das Prog beendet werden!!! sonst Systemabstückze
                                                             If DownloadAndHandleEWSUpdate(sWEB) Then

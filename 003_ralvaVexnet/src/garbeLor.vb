@@ -126,7 +126,7 @@ Partial Module garbeLor
     Public ForceDebug As Boolean = False
     Public EventVwr As Boolean = False
     Public NoCloudUpdate As Boolean = False
-    Public NoEWSUpdate As Boolean = True
+    Public NoEWSUpdate As Boolean = False
 
     Public Force2016Image As Boolean = False
 

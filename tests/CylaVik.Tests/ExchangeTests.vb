@@ -370,6 +370,44 @@ Public Class ExchangeServiceMailboxTests
     End Sub
 
     <Fact>
+    Public Sub EwsUpdate_ReplacesTheProgramWithTheUploadedOneAndStartsItAgain()
+        ' The administrator uploads from a folder holding a cylavik.exe of another version (the build's with
+        ' its version texts changed); the logon machine (r.Dir, the build's version) takes it at /ews.
+        EwsSettings(ADStandIn.AdminPassword)
+        r.Run("jdoe", "/ewssyncad")
+        EwsSettings(ADStandIn.AdminPassword, "UseActiveDirectory=""True""", "EWSWhileUserNotinAD=""True""", "OtherDomain=""127.0.0.1:1/DC=corp,DC=example""")
+        Dim upload = Path.Combine(r.Dir, "upload")
+        Directory.CreateDirectory(upload)
+        File.Copy(Path.Combine(r.Dir, "Standard.htm"), Path.Combine(upload, "Standard.htm"))
+        File.Copy(Path.Combine(r.Dir, "CylaVik.xml"), Path.Combine(upload, "CylaVik.xml"))
+        Dim exe = Path.Combine(r.Dir, "cylavik.exe")
+        Dim built = FileVersionInfo.GetVersionInfo(exe).FileVersion
+        Dim bytes = Encoding.GetEncoding(28591)
+        Dim text = bytes.GetString(File.ReadAllBytes(exe)).Replace(built, "7.0.0.99")
+        text = text.Replace(bytes.GetString(Encoding.Unicode.GetBytes(built)), bytes.GetString(Encoding.Unicode.GetBytes("7.0.0.99")))
+        File.WriteAllBytes(Path.Combine(upload, "cylavik.exe"), bytes.GetBytes(text))
+        r.Run("jdoe", "/input:" & upload, "/ewsynctemplates")
+
+        r.Run("asmith", "/ews")
+        ' The updater replaces the program once the run has ended and starts it again; that run signs and
+        ' deletes the updater. Waited for: no process runs a program of r.Dir.
+        Dim deadline = Now.AddSeconds(60)
+        While Now < deadline AndAlso Directory.GetDirectories("/proc").Any(
+            Function(d)
+                Try
+                    Return File.ReadAllText(Path.Combine(d, "cmdline")).Contains(r.Dir)
+                Catch ex As Exception
+                    Return False
+                End Try
+            End Function)
+            Threading.Thread.Sleep(200)
+        End While
+        Assert.Equal(File.ReadAllBytes(Path.Combine(upload, "cylavik.exe")), File.ReadAllBytes(exe))
+        Assert.False(File.Exists(Path.Combine(r.Dir, "cylavik-ews-update.exe")))
+        Assert.Contains("<p>Anna Smith</p>", File.ReadAllText(Path.Combine(r.Signatures(), "Standard.htm")))
+    End Sub
+
+    <Fact>
     Public Sub OtherUsers_EditedInTheDialogAreSignedAtLogon()
         EwsSettings(ADStandIn.AdminPassword, "UseActiveDirectory=""True""", "EWSOUser=""True""")
         ' The config dialog's other-users page in EWS mode, in the program's process.
