@@ -13,14 +13,14 @@ mkdir -p testresults
 passed=0; failed=0
 for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
   name=$(basename "$dll" .dll)
-  timeout 600 mono "$runner" "$dll" -noshadow -xml "testresults/$name.xml" 2>&1 | tail -40
+  timeout 300 mono "$runner" "$dll" -noshadow -xml "testresults/$name.xml" 2>&1 | tee "testresults/$name.out" | tail -40
   rc=${PIPESTATUS[0]}
-  # Mono itself sometimes aborts (a native crash, no result file or one without counts): such an assembly
-  # runs once more.
-  if ! grep -qs '<assembly [^>]* passed="' "testresults/$name.xml" && [ "$rc" != 124 ]; then
+  # Mono itself sometimes aborts (a native crash, no result file or one without counts), or hangs unloading
+  # the tests' domain after they have finished (time-out after "Finished:"): such an assembly runs once more.
+  if ! grep -qs '<assembly [^>]* passed="' "testresults/$name.xml" && { [ "$rc" != 124 ] || grep -q "Finished: *$name\$" "testresults/$name.out"; }; then
     echo "$name: the runner ended without results; running it once more"
     rm -f "testresults/$name.xml"
-    timeout 600 mono "$runner" "$dll" -noshadow -xml "testresults/$name.xml" 2>&1 | tail -40
+    timeout 300 mono "$runner" "$dll" -noshadow -xml "testresults/$name.xml" 2>&1 | tail -40
   fi
   if [ -f "testresults/$name.xml" ]; then
     t=$(grep -o '<assembly [^>]*' "testresults/$name.xml" | head -1)
@@ -28,7 +28,7 @@ for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
     passed=$((passed + ${p:-0})); failed=$((failed + ${f:-0}))
     [ -n "$p" ] || failed=$((failed + 1))
   else failed=$((failed + 1)); fi
-  rm -f "testresults/$name.xml"
+  rm -f "testresults/$name.xml" "testresults/$name.out"
 done
 echo "$passed passed, $failed failed"
 [ "$failed" = 0 ]
