@@ -81,6 +81,7 @@ Public Class GoogleController
             Dim parameters As New OAuth2Parameters()
             ' The Data API client takes the token as plain strings, copied from the credential at
             ' this moment.
+            _credential.RequestAccessTokenAsync(Threading.CancellationToken.None).Wait()
             parameters.AccessToken = _credential.Token.AccessToken
             parameters.TokenType = _credential.Token.TokenType
 
@@ -231,6 +232,7 @@ Public Class GoogleController
             user = user.Split("@"c)(0)
 
             Dim parameters As New OAuth2Parameters()
+            _credential.RequestAccessTokenAsync(Threading.CancellationToken.None).Wait()
             parameters.AccessToken = _credential.Token.AccessToken
             parameters.TokenType = _credential.Token.TokenType
 
@@ -321,7 +323,7 @@ Public Class GoogleController
 
             End If
         Catch ex As AggregateException
-            clsmodEventLog.WriteToEventLog("ERROR GetCredential for " & userEmail & " --- " & ex.InnerException.Message, Application.ProductName, EventLogEntryType.Information, "Application")
+            clsmodEventLog.WriteToEventLog("ERROR GetCredential for " & userEmail & " --- " & ex.InnerException.Message, Application.ProductName, EventLogEntryType.Error, "Application")
             Return Nothing
         End Try
 
