@@ -62,6 +62,7 @@ Module ModXML
 		Dim m_xmlNodeName As String
 		Dim m_xmlAttributeName As String
 		Dim m_xmlAttributeWert As Object
+		Try
 		With m_xmltr
 			While .Read
 				Select Case .NodeType
@@ -130,5 +131,8 @@ Module ModXML
 			End While
 			.Close()
 		End With
+		Finally
+			m_xmltr.Close()
+		End Try
 	End Sub
 End Module
