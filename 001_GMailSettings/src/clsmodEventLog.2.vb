@@ -96,11 +96,12 @@ Module clsmodEventLog
                             ' there is done nothing if Logfilepath is not constructed
                             Try
                                 Dim logFile1 As New FileInfo(InternLogFile)
-                                Dim textWritter1 As StreamWriter = logFile1.AppendText()
+                                Using textWritter1 As StreamWriter = logFile1.AppendText()
                                 ' Write to the file:
                                 textWritter1.Write(EventType.ToString & " | " & Now & " | " & Environment.UserName & " | " & Entry)
                                 textWritter1.Write(Environment.NewLine)
                                 textWritter1.Close()
+                                End Using
                             Catch ex4 As Exception
                                 ' wenn nicht, ist auch kein Problem
                             End Try
@@ -113,18 +114,19 @@ Module clsmodEventLog
                             ' there is done nothing if Logfilepath is not constructed
                             Try
                                 Dim logFileInfo As New FileInfo(LogFile)
-                                Dim textWritter As StreamWriter = logFileInfo.AppendText()
+                                Using textWritter As StreamWriter = logFileInfo.AppendText()
                                 ' Write to the file:
                                 textWritter.Write(EventType.ToString & " --- " & Now & " --- " & Environment.UserName & " --- " & Entry)
                                 textWritter.Write(Environment.NewLine)
                                 textWritter.Close()
+                                End Using
                                 Exit Function
                             Catch ex4 As Exception
                                 ' wenn nicht, ist auch kein Problem
                             End Try
                         End If
                         ' nothing shown, but added to eventlog
-                        Dim eventLogObject As New EventLog()
+                        Using eventLogObject As New EventLog()
                         ' Creating a source can fail without administrator rights; that failure
                         ' returns False.
                         Try
@@ -144,6 +146,7 @@ Module clsmodEventLog
                             ' access error, e.g. not current user allowed to create source
                             WriteToEventLog = False
                         End Try
+                        End Using
                     End If
                 End If
             End If
