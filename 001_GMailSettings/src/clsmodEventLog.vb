@@ -13,9 +13,10 @@ Module clsmodEventLog
             EventLog.CreateEventSource(sSource, LogName)
         End If
 
-        Dim myEventLog As New EventLog()
-        myEventLog.Source = sSource
-        myEventLog.WriteEntry(sMessage, eType)
+        Using myEventLog As New EventLog()
+            myEventLog.Source = sSource
+            myEventLog.WriteEntry(sMessage, eType)
+        End Using
 
     End Sub
 
