@@ -105,7 +105,7 @@ Public Class ControlAnimationHelper
         Dim newSize As Size
         Dim newLoc As Point
         Dim currTime As DateTime = DateTime.Now
-        If currTime.Subtract(_startTime) <= _time Then
+        If currTime.Subtract(_startTime) < _time Then
             ' E.g. 150 ms of 300 ms gives 0.5, so a width going from 100 to 200 becomes 150.
             Dim frac As Double = currTime.Subtract(_startTime).TotalMilliseconds / _time.TotalMilliseconds
             newSize = New Size(CInt(_startSize.Width + (frac * (_endSize.Width - _startSize.Width))), CInt(_startSize.Height + (frac * (_endSize.Height - _startSize.Height))))
