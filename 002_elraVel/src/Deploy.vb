@@ -206,7 +206,7 @@ Public Class Deploy
                         Dim iPart As Integer = oFversionInfo.FilePrivatePart
                         Dim sVBS As String
                         If iFversion >= 6 Then
-                            If iPart >= 3 Then
+                            If iFversion > 6 OrElse iPart >= 3 Then
                                 Dim CylaVikNetVBS As String = Path.Combine(MyProjectPath, "CylaVik-Net.VBS")
                                 If File.Exists(CylaVikNetVBS) = True Then
                                     sVBS = File.ReadAllText(CylaVikNetVBS)
@@ -354,6 +354,7 @@ Public Class Deploy
                                 processWebService.StartInfo.RedirectStandardOutput = True
                                 processWebService.StartInfo.CreateNoWindow = True
                                 processWebService.Start()
+                                processWebService.StandardOutput.ReadToEnd()
                                 processWebService.WaitForExit()
 
                                 ' Any non-zero exit code counts as failure; the success message is
@@ -376,6 +377,7 @@ Public Class Deploy
                         Catch ex As Exception
                             Splasher.Hide()
                             MessageBox.Show(ex.Message, clr(gSettings.UserLanguage).ReturnLngString(clsLanguageStringContainer.LngString.MsgError), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                            Exit Sub
                         End Try
                     End If
                 Else
@@ -384,6 +386,7 @@ Public Class Deploy
                 Splasher.Hide()
             Catch ex As Exception
                 MessageBox.Show(ex.Message, clr(gSettings.UserLanguage).ReturnLngString(clsLanguageStringContainer.LngString.MsgError), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Exit Sub
             End Try
 
             MessageBox.Show(clr(gSettings.UserLanguage).ReturnLngString(clsLanguageStringContainer.LngString.OperationSuccessfull), clr(gSettings.UserLanguage).ReturnLngString(clsLanguageStringContainer.LngString.MsgInformation), MessageBoxButtons.OK, MessageBoxIcon.Information)
