@@ -28,8 +28,9 @@ Public Class Editor_frm
     ''' baseReferencePath.
     ''' </summary>
     Public Sub Init(ByVal filename As String, ByVal baseReferencePath As String)
+        Dim m_sr As System.IO.StreamReader = Nothing
         Try
-            Dim m_sr As New System.IO.StreamReader(filename)
+            m_sr = New System.IO.StreamReader(filename)
             Dim s_FileText As String = m_sr.ReadToEnd
             Dim BasePath As String = "file:///" + baseReferencePath.Replace("\", "/") + "/"
             Editor.BaseReferenceImage = BasePath
@@ -39,7 +40,7 @@ Public Class Editor_frm
                 Editor.DocumentView = False
             End If
             If Not String.IsNullOrEmpty(s_FileText) Then
-                Editor.Text = s_FileText
+                Editor.Text = s_FileText.Replace("<?xml version=""1.0""?><!", "<!")
             Else
                 Editor.Text = String.Empty
                 Editor.Text = Editor.Text.Replace("<?xml version=""1.0""?><!", "<!")
@@ -68,6 +69,8 @@ Public Class Editor_frm
             Else
                 MessageBox.Show(ex.ToString, clr(gSettings.UserLanguage).ReturnLngString(clsLanguageStringContainer.LngString.MsgError), MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
+        Finally
+            If m_sr IsNot Nothing Then m_sr.Close()
         End Try
     End Sub
 
@@ -134,6 +137,7 @@ Public Class Editor_frm
             ' is inserted, so pasted formatting is dropped.
             e.Handled = True
             Dim str2 As String = System.Windows.Forms.Clipboard.GetText
+            str2 = str2.Replace("&", "&amp;").Replace("<", "&lt;").Replace(">", "&gt;")
             ' Line breaks become HTML breaks, so "a" CRLF "b" is inserted as "a<br>b".
             str2 = str2.Replace(Environment.NewLine, "<br>")
             Editor.EditInsertHtml(str2)
