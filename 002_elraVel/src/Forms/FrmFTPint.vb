@@ -453,7 +453,7 @@ Public Class FrmFTPint
         lTmp = sevZIP_ZipAddFileEx(strZipPath, Files.Item(0), strPass, iCompression, txtstatus.Handle.ToInt32)
 
         If lTmp < 0 Then
-            MsgBox("Fehler beim Erstellen des Zip-Files!", MsgBoxStyle.Critical)
+            Throw New Exception("Fehler beim Erstellen des Zip-Files!")
         Else
 
             For ix = 1 To Files.Count - 1
@@ -481,8 +481,8 @@ RetryFile:
 
     End Sub
     ''' <summary>
-    ''' Errors are only shown in a message. The caller goes on to write the info file even if this
-    ''' archive failed.
+    ''' Errors are raised as an exception, so the caller stops before writing the info file when
+    ''' this archive failed.
     ''' </summary>
     Private Sub Zip_Folder(ByVal FolderToZip As String, ByVal ZipFileName As String, ByVal ZipSubfolders As Boolean)
         Dim strZipPath As String
@@ -515,7 +515,7 @@ RetryFile:
         lTmp = sevZIP_ZipFolderEx(strZipPath, strOrdner, "*.*", CInt(IIf(ZipSubfolders, 1, 0)), strPass, iCompression, txtstatus.Handle.ToInt32)
 
         If lTmp < 0 Then
-            MsgBox("Beim Erstellen des Zip-Files ist ein Fehler aufgetreten!", MsgBoxStyle.Critical)
+            Throw New Exception("Beim Erstellen des Zip-Files ist ein Fehler aufgetreten!")
         End If
     End Sub
 
