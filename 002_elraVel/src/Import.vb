@@ -8,6 +8,7 @@ Imports Binarymission.Windows
 
 Public Class Import
     Dim fpath As String = System.IO.Path.Combine(Application.StartupPath, "path.txt")
+    Dim copyError As Exception = Nothing
 
     Private Sub Import_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
         Init()
@@ -91,6 +92,7 @@ Public Class Import
         End If
 
         Me.UiButton2.Enabled = False
+        Try
 
         ' Only these five extensions are removed. Subfolders of the working folder stay and are
         ' overwritten by CopyFolder.
@@ -102,6 +104,7 @@ Public Class Import
             DeleteFilesByType(MyProjectPath, "*.vbs")
         End If
 
+        copyError = Nothing
         CopyFilesByType(Me.Label2.Text, MyProjectPath, "*.htm")
         CopyFilesByType(Me.Label2.Text, MyProjectPath, "*.rtf")
         CopyFilesByType(Me.Label2.Text, MyProjectPath, "*.txt")
@@ -127,8 +130,13 @@ Public Class Import
         Else
             htmlEd.Editor.Enabled = False
         End If
+        If copyError IsNot Nothing Then Throw copyError
         MessageBox.Show(clr(gSettings.UserLanguage).ReturnLngString(clsLanguageStringContainer.LngString.OperationSuccessfull), clr(gSettings.UserLanguage).ReturnLngString(clsLanguageStringContainer.LngString.MsgInformation), MessageBoxButtons.OK, MessageBoxIcon.Information)
-        Me.UiButton2.Enabled = True
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, clr(gSettings.UserLanguage).ReturnLngString(clsLanguageStringContainer.LngString.MsgError), MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            Me.UiButton2.Enabled = True
+        End Try
     End Sub
 
     Public Sub DeleteFilesByType(ByVal myPath As String, ByVal FileType As String)
@@ -152,9 +160,14 @@ Public Class Import
             Dim Filez As Integer
             Dim PngFiles() As System.IO.FileInfo = fiFILE.GetFiles(FileType)
             For Filez = 0 To PngFiles.GetUpperBound(0)
-                System.IO.File.Copy(System.IO.Path.Combine(FormPath, PngFiles(Filez).Name), System.IO.Path.Combine(ToPath, PngFiles(Filez).Name), True)
+                Try
+                    System.IO.File.Copy(System.IO.Path.Combine(FormPath, PngFiles(Filez).Name), System.IO.Path.Combine(ToPath, PngFiles(Filez).Name), True)
+                Catch copyEx As Exception
+                    copyError = copyEx
+                End Try
             Next Filez
         Catch ex As Exception
+            copyError = ex
         End Try
     End Sub
 
