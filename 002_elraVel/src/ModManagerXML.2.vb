@@ -295,9 +295,11 @@ Module modManagerXML
     Public Sub XMLManagerReader(filepath As String)
 
 
+        Dim reader As XmlTextReader = Nothing
         Try
-            Dim reader As New XmlTextReader(filepath)
+            reader = New XmlTextReader(filepath)
             reader.XmlResolver = Nothing
+            Dim inWhiteSpaceInFileNames As Boolean = False
             While (reader.Read())
 
                 Select Case reader.NodeType
@@ -491,7 +493,7 @@ Module modManagerXML
                         End If
 
                         ' *************************** SpecialCharsInDesc     ****************************************
-                        If reader.Name = "ViewMember" Then
+                        If reader.Name = "ViewMember" AndAlso Not inWhiteSpaceInFileNames Then
                             list_SpecialCharsInDesc.Add(New SpecialCharInDesc())
                             list_SpecialCharsInDesc(list_SpecialCharsInDesc.Count - 1).ViewMember = Boolean.Parse(StartMod.auslesen(reader.ReadString()))
 
@@ -505,6 +507,7 @@ Module modManagerXML
 
                         ' *************************** ReplaceList    ****************************************
                         If reader.Name = "WhiteSpaceInFileNames" Then
+                            inWhiteSpaceInFileNames = True
                             reader.Read() '  EndElement
                             list_UseWhiteChars = Nothing
                             list_UseWhiteChars = New List(Of UseWhiteSpaceToAvoidReplaceInWordlists)
@@ -515,7 +518,7 @@ Module modManagerXML
                             list_UseWhiteChars.Add(New UseWhiteSpaceToAvoidReplaceInWordlists())
                         End If
 
-                        If reader.Name = "ViewMember" Then
+                        If reader.Name = "ViewMember" AndAlso inWhiteSpaceInFileNames Then
                             list_UseWhiteChars(list_UseWhiteChars.Count - 1).Member = Boolean.Parse(StartMod.auslesen(reader.ReadString()))
 
                         End If
@@ -530,6 +533,8 @@ Module modManagerXML
         Catch ex As Exception
             MessageBox.Show(ex.Message, clr(gSettings.userLanguage).ReturnLngString(clsLanguageStringContainer.LngString.MsgError), MessageBoxButtons.OK,
                               MessageBoxIcon.Error)
+        Finally
+            If reader IsNot Nothing Then reader.Close()
         End Try
 
     End Sub
