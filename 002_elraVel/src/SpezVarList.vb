@@ -91,7 +91,11 @@ Public Class SpezVarList
             ' zeige den content der selektierten Position im Editor an
             Dim html As String = CStr(Me.GridEX2.SelectedItems(0).GetRow.Cells("Value").Value)
 
-            If html Is Nothing Then Exit Sub
+            If html Is Nothing Then
+                formSpecialVar.mylastSelIndex = -1
+                formSpecialVar.Editor.Enabled = False
+                Exit Sub
+            End If
 
 
             formSpecialVar.lblVarDesc.Text = Me.GridEX2.SelectedItems(0).GetRow.Cells("Variable").Value
@@ -139,6 +143,7 @@ Public Class SpezVarList
 
                 formSpecialVar.Editor.Text = i
             Else
+                formSpecialVar.mylastSelIndex = -1
                 formSpecialVar.Editor.Enabled = False
             End If
 
@@ -235,10 +240,11 @@ Public Class SpezVarList
                 Dim newDescription As String = String.Empty
                 If gSettings.UserLanguage.ToLower.StartsWith("de") Then
                     newDescription = InputBox("Beschreibung:", "Beschreibung" & " (" & myVar & ")", myDescription)
-                ElseIf gSettings.UserLanguage.ToLower.StartsWith("en") Then
+                Else
                     newDescription = InputBox("Description:", "Description" & " (" & myVar & ")", myDescription)
                 End If
 
+                If newDescription = String.Empty Then Exit Sub
                 newDescription = newDescription.Replace(";", "-")
                 ' The returned list replaces every row's description, not only this one.
                 Dim actualList As List(Of Description) = cDescription.SaveDescription("##" & myVar, newDescription)
