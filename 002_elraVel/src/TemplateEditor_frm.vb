@@ -12,13 +12,14 @@ Public Class TemplateEditor_frm
     Public ChangesDone As Boolean = False
 
     Public Sub init(ByVal filename As String, ByVal BaseReferencePath As String)
+        Dim fi As IO.StreamReader = Nothing
         Try
-            Dim fi As IO.StreamReader = New IO.StreamReader(filename)
+            fi = New IO.StreamReader(filename)
             Dim sHTML As String = fi.ReadToEnd()
 
             Me.Editor.Tag = filename
             If Not String.IsNullOrEmpty(sHTML) Then
-                Editor.Text = sHTML
+                Editor.Text = sHTML.Replace("<?xml version=""1.0""?><!", "<!")
             Else
                 Editor.Text = String.Empty
                 Editor.Text = Editor.Text.Replace("<?xml version=""1.0""?><!", "<!")
@@ -54,6 +55,10 @@ Public Class TemplateEditor_frm
                 End If
             Else
                 MessageBox.Show(ex.ToString(), StartMod.clr(gSettings.UserLanguage).ReturnLngString(clsLanguageStringContainer.LngString.MsgError), MessageBoxButtons.OK, MessageBoxIcon.Error)
+            End If
+        Finally
+            If fi IsNot Nothing Then
+                fi.Close()
             End If
         End Try
     End Sub
@@ -120,6 +125,7 @@ Public Class TemplateEditor_frm
             ' CTRL-V : Remove formatting when pasting text
             ' from word or outlook
             Dim cbt As String = Clipboard.GetText()
+            cbt = cbt.Replace("&", "&amp;").Replace("<", "&lt;").Replace(">", "&gt;")
             ' Only the full Environment.NewLine sequence becomes a line break; a lone line feed
             ' stays as it is.
             cbt = cbt.Replace(Environment.NewLine, "<br>")
