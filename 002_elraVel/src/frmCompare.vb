@@ -62,10 +62,11 @@ Public Class frmCompare
     End Sub
     Public Sub FillRightSide(ProjectPath As String)
         Try
-            If Not System.IO.Directory.Exists(ProjectPath) Then Exit Sub
-            sRightPath = ProjectPath
+            sRightPath = String.Empty
             GridEXRight.BoundMode = BoundMode.Unbound
             GridEXRight.ClearItems()
+            If Not System.IO.Directory.Exists(ProjectPath) Then Exit Sub
+            sRightPath = ProjectPath
             If IO.Directory.Exists(ProjectPath) Then
                 Dim di As New System.IO.DirectoryInfo(ProjectPath)
                 Dim diar1 As System.IO.FileInfo() = di.GetFiles("*.*")
@@ -163,14 +164,16 @@ loop10:
             Console.WriteLine("Vergleiche " + sleft + " und " + sright)
             ' The same instance hashes both files. ComputeHash starts fresh on each call.
             Dim hash As System.Security.Cryptography.HashAlgorithm = Security.Cryptography.HashAlgorithm.Create()
-            Dim stream1 As New System.IO.FileStream(sleft, IO.FileMode.Open, IO.FileAccess.Read)
-            Dim hashByte1() As Byte = hash.ComputeHash(stream1)
-            stream1.Close()
+            Dim hashByte1() As Byte
+            Using stream1 As New System.IO.FileStream(sleft, IO.FileMode.Open, IO.FileAccess.Read)
+                hashByte1 = hash.ComputeHash(stream1)
+            End Using
             ' A file absent from the shared folder counts as a mismatch.
             If System.IO.File.Exists(sright) Then
-                Dim stream2 As New System.IO.FileStream(sright, IO.FileMode.Open, IO.FileAccess.Read)
-                Dim hashByte2() As Byte = hash.ComputeHash(stream2)
-                stream2.Close()
+                Dim hashByte2() As Byte
+                Using stream2 As New System.IO.FileStream(sright, IO.FileMode.Open, IO.FileAccess.Read)
+                    hashByte2 = hash.ComputeHash(stream2)
+                End Using
                 If BitConverter.ToString(hashByte1) = BitConverter.ToString(hashByte2) Then
                     Return "0 Dateien stimmen überein."
                 Else
