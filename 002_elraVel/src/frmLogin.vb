@@ -62,15 +62,19 @@ Public Class frmLogin
 
                     If CheckIfUserInMemberOrOU(xUser, sGroup) Then
                         blnFound = True
-                        cLoggedInUser = New clsLoggedInUser(txtUserName.Text)
-                        cLoggedInUser.Language = sSplit(1)
-                        cLoggedInUser.Note = sSplit(2)
-                        cLoggedInUser.Editor = sSplit(3)
-                        cLoggedInUser.SigPattern = sSplit(4)
-                        cLoggedInUser.SvPattern = sSplit(5)
-                        cLoggedInUser.svNew = sSplit(6)
-                        cLoggedInUser.svDelete = sSplit(7)
-                        cLoggedInUser.adEdit = sSplit(8)
+                        Try
+                            cLoggedInUser = New clsLoggedInUser(txtUserName.Text)
+                            cLoggedInUser.Language = sSplit(1)
+                            cLoggedInUser.Note = sSplit(2)
+                            cLoggedInUser.Editor = sSplit(3)
+                            cLoggedInUser.SigPattern = sSplit(4)
+                            cLoggedInUser.SvPattern = sSplit(5)
+                            cLoggedInUser.svNew = sSplit(6)
+                            cLoggedInUser.svDelete = sSplit(7)
+                            cLoggedInUser.adEdit = sSplit(8)
+                        Catch ex As Exception
+
+                        End Try
                     End If
                 End If
 
@@ -94,7 +98,7 @@ Public Class frmLogin
                 End If
             Next
             If blnFound Then
-                blnAuthenticated = AuthenticateUser(GetDomainName, txtUserName.Text.Trim, txtPassword.Text.Trim)
+                blnAuthenticated = AuthenticateUser(GetDomainName, txtUserName.Text.Trim, txtPassword.Text)
             Else
                 blnAuthenticated = False
                 If gSettings.UserLanguage.ToLower.StartsWith("en") Then
@@ -193,7 +197,7 @@ Public Class frmLogin
             Dim IsMember As Boolean = False
             sGroupname = sFilter.ToLower
             For a = 0 To xu.MemberOf.Count - 1
-                If xu.MemberOf(a).ToLower.Contains(sGroupname) Then
+                If xu.MemberOf(a).ToLower = sGroupname Then
                     IsMember = True
                     Exit For
                 End If
@@ -307,6 +311,8 @@ Public Class frmLogin
                     End If
 
                     Return Nothing
+                Finally
+                    rootDSE.Dispose()
                 End Try
             End If
 
@@ -352,7 +358,13 @@ Public Class frmLogin
                 Next
             End If
 
-            Dim result As SearchResult = ADSearch.FindOne()
+            Dim result As SearchResult = Nothing
+            Try
+                result = ADSearch.FindOne()
+            Finally
+                ADSearch.Dispose()
+                adEntry.Dispose()
+            End Try
             If blnDebug Then clsmodEventLog.WriteToEventLog("Searchresult / User search!", EventLogEntryType.Information)
 
             If Not IsNothing(result) Then
