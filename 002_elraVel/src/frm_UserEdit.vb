@@ -82,6 +82,7 @@ Public Class frm_UserEdit
         i_frm_Edit.UiStatusBar1.Panels(0).Text = lvwValues.SelectedItems(0).Tag.ToString
         i_frm_Edit.txtValue.Text = lvwValues.SelectedItems(0).SubItems(1).Text
         i_frm_Edit.ShowDialog()
+        i_frm_Edit.Dispose()
     End Sub
 
 
