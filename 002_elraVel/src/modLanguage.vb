@@ -372,7 +372,7 @@ Module modLanguage
                     arrLanguage.Add(New clsControl("lblcbfwdInfoOnly_OL", "@@empty"))
                     arrLanguage.Add(New clsControl("lblNote_OL", "@@empty"))
                     arrLanguage.Add(New clsControl("msgDeleteAppointment", "Are you sure you want to delete this record(s)?"))
-                    arrLanguage.Add(New clsControl("msgNoAppointmensFound", "The software ends now."))
+                    arrLanguage.Add(New clsControl("msgNoAppointmensFound", "No appointments found."))
                     arrLanguage.Add(New clsControl("msgNoDataFound", "No data found."))
                     arrLanguage.Add(New clsControl("lblmsgOtherMailBox", "Select mailbox:"))
                     arrLanguage.Add(New clsControl("lblmsgNoOtherMailBox", "You haven't access to any other mailbox."))
