@@ -393,6 +393,7 @@ Module modManagerXML
 
         'Datensatz oeffnen
         Reader = New System.Xml.XmlTextReader(IniFile)
+        Try
         ' These hold the current element name and attribute while the reader walks the file node
         ' by node.
         Dim NodeName As String
@@ -835,9 +836,11 @@ Module modManagerXML
             End Select
         Loop
 
+        Finally
         ' Releases the file so that XMLManagerWriter can replace it later.
         Reader.Close()
         Reader = Nothing
+        End Try
 
     End Sub
 
