@@ -228,7 +228,7 @@ DoConnect:
                     dRoot = rootDSE.Properties("DefaultNamingContext").Value.ToString()
                 Catch ex As Exception
                     WriteToEventLog("Can't connect to Domain-Controller!" & Environment.NewLine & "Description: " & ex.Message & " Error [DefaultNamingContext]: " & Err.Number, EventLogEntryType.Error)
-                    Exit Sub
+                    Throw
                 End Try
 
             End If
@@ -434,9 +434,11 @@ DoConnect:
                 End Try
             End Try
 
+        Else
+            CheckAdController(controllerAddress, domainRoot, _userName, _password)
         End If
 
-        WriteToEventLog("ADC Init -Active Directory root..." & _rootADEntry.Path)
+        WriteToEventLog("ADC Init -Active Directory root..." & If(_rootADEntry IsNot Nothing, _rootADEntry.Path, controllerAddress))
 
         _adController = controllerAddress
 
@@ -977,7 +979,7 @@ DoConnect:
         Return Nothing
     End Function
     Public Function GetUserByCompleteDistinguishedName(ByVal distinguishedName As String) As CIUser
-        Dim entry As New DirectoryEntry(distinguishedName, _domainName & "\" & _userName, _password, AuthenticationTypes.Secure)
+        Dim entry As New DirectoryEntry(distinguishedName, _userName, _password, AuthenticationTypes.Secure)
         entry.RefreshCache()
         Return FetchTheUser(entry)
     End Function
@@ -1420,6 +1422,8 @@ DoConnect:
                 Next
             End If
 
+            foundUsers.Dispose()
+            domainSearcher.Dispose()
             domainEntry.Close()
 
             Return _list
@@ -1752,7 +1756,7 @@ DoConnect:
             For Each res As System.DirectoryServices.SearchResult In results
                 Dim resultPropColl As ResultPropertyCollection = res.Properties
                 For Each member As String In resultPropColl("member")
-                    Dim member2 As New DirectoryEntry("LDAP://" + member)
+                    Dim member2 As New DirectoryEntry("LDAP://" + member.Replace("/", "\/"))
                     Dim _member As Object = member2.Properties("sAMAccountName").Value
                     If Not _member Is Nothing Then
                         liStringOfAccounts.Add(_member.ToString())
@@ -1839,7 +1843,7 @@ DoConnect:
                     Try
                         _groupEntry = foundResult.GetDirectoryEntry()
 
-                        Dim _group As CIUser = FetchGroupAsUser(foundResult.GetDirectoryEntry)
+                        Dim _group As CIUser = FetchGroupAsUser(_groupEntry)
 
                         If Not (_group.Mail = String.Empty) Then
                             _list.Add(_group)
@@ -1920,7 +1924,7 @@ DoConnect:
             For Each res As System.DirectoryServices.SearchResult In results
                 Dim resultPropColl As ResultPropertyCollection = res.Properties
                 For Each member As String In resultPropColl("member")
-                    Dim member2 As New DirectoryEntry("LDAP://" + member)
+                    Dim member2 As New DirectoryEntry("LDAP://" + member.Replace("/", "\/"))
                     Dim _member As Object = member2.Properties("sAMAccountName").Value
                     If Not _member Is Nothing Then
                         liStringOfAccounts.Add(_member.ToString())
