@@ -235,9 +235,14 @@ Public Class AdressList
                     Dim results As List(Of String()) = cWServiceMailbox.GetGALUsers(nuMaxResults.Value, tbSearchFor.Text)
                     AddLvItem(lvDetails, results)
                     bgw1.RunWorkerAsync()
+                Else
+                    ShowProgressState(False)
+                    bnSearch.Enabled = True
                 End If
             End If
         Catch ex As Exception
+            ShowProgressState(False)
+            bnSearch.Enabled = True
             If mySettings.INI_Language.ToLower.StartsWith("de") = True Then
                 MessageBox.Show("Die Suche nach dem Stellvertreter konnte nicht durchgeführt werden. Es besteht keine Netzwerkverbindung." & Environment.NewLine & "Bitte kontaktieren Sie Ihren zuständigen IT Service Desk.", "Fehler", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Else
@@ -321,6 +326,8 @@ Public Class AdressList
                 result(6) = "LDAP://" & CStr(IIf(String.IsNullOrEmpty(s_adcontroller) = True, "", s_adcontroller & "/")) & src.Properties("distinguishedName")(0)
             Next
         End If
+        srcResCollection.Dispose()
+        dirsearcher.Dispose()
 
         ' This also covers the case of no match, where the loop never ran. The caller then gets
         ' seven empty strings, not Nothing.
@@ -365,25 +372,38 @@ Public Class AdressList
         Dim rootDSE As DirectoryEntry = New DirectoryEntry("LDAP://RootDSE")
         m_entryOrgBase = New DirectoryEntry(String.Format("{0}{1}", "LDAP://", rootDSE.Properties("defaultNamingContext").Value.ToString()))
 
-        For i As Integer = 0 To lvDetails.Items.Count - 1
-            Dim lvItem As ListViewItem = lvDetails.Items.Item(i)
+        Dim itemCount As Integer = CInt(Me.Invoke(New Func(Of Integer)(AddressOf GetListedCount)))
+        For i As Integer = 0 To itemCount - 1
+            Dim lvItem As ListViewItem = CType(Me.Invoke(New Func(Of Integer, ListViewItem)(AddressOf GetListedItem), i), ListViewItem)
             ' Each row has its own try, so a failed lookup leaves that row as listed and the
             ' remaining rows are still processed.
             Try
                 ' Sub-item 1 is the e-mail column. For an empty address the lookup returns
                 ' Nothing, the next line throws, and the row stays unchanged.
-                Dim strFromLDAP() As String = GetUserByEmailAddress(lvItem.SubItems(1).Text)
+                Dim strFromLDAP() As String = GetUserByEmailAddress(CStr(Me.Invoke(New Func(Of ListViewItem, String)(AddressOf GetListedMail), lvItem)))
 
-                lvItem.Text = strFromLDAP(0)
-                For j As Integer = 1 To strFromLDAP.Length - 1
-                    lvItem.SubItems.Add(strFromLDAP(j))
-                Next
+                Me.Invoke(New Action(Of ListViewItem, String())(AddressOf ApplyLdapRow), lvItem, strFromLDAP)
             Catch ex As Exception
 
             End Try
         Next
-        ShowProgressState(False)
+        Me.Invoke(New Action(Of Boolean)(AddressOf ShowProgressState), False)
 
+    End Sub
+    Private Function GetListedCount() As Integer
+        Return lvDetails.Items.Count
+    End Function
+    Private Function GetListedItem(ByVal i As Integer) As ListViewItem
+        Return lvDetails.Items.Item(i)
+    End Function
+    Private Function GetListedMail(ByVal lvItem As ListViewItem) As String
+        Return lvItem.SubItems(1).Text
+    End Function
+    Private Sub ApplyLdapRow(ByVal lvItem As ListViewItem, ByVal strFromLDAP() As String)
+        lvItem.Text = strFromLDAP(0)
+        For j As Integer = 1 To strFromLDAP.Length - 1
+            lvItem.SubItems.Add(strFromLDAP(j))
+        Next
     End Sub
     ''' <summary>
     ''' Returns at most MaxCountOfResults rows of eight strings: name, mail, title, phone, office,
@@ -487,7 +507,7 @@ Public Class AdressList
                 userSuche.PropertiesToLoad.Add("mail")
                 userSuche.PropertiesToLoad.Add("title")
                 userSuche.PropertiesToLoad.Add("telephoneNumber")
-                userSuche.PropertiesToLoad.Add("PhysicalDeliveryOffice")
+                userSuche.PropertiesToLoad.Add("PhysicalDeliveryOfficeName")
                 userSuche.PropertiesToLoad.Add("department")
                 userSuche.PropertiesToLoad.Add("company")
                 userSuche.PropertiesToLoad.Add("distinguishedName")
@@ -541,8 +561,8 @@ Public Class AdressList
                         If find.Properties("telephoneNumber").Count > 0 Then
                             aryResult(3) = find.Properties("telephoneNumber")(0)
                         End If
-                        If find.Properties("PhysicalDeliveryOffice").Count > 0 Then
-                            aryResult(4) = find.Properties("PhysicalDeliveryOffice")(0)
+                        If find.Properties("PhysicalDeliveryOfficeName").Count > 0 Then
+                            aryResult(4) = find.Properties("PhysicalDeliveryOfficeName")(0)
                         End If
                         If find.Properties("department").Count > 0 Then
                             aryResult(5) = find.Properties("department")(0)
@@ -577,12 +597,18 @@ Public Class AdressList
                             If iCounter = MaxCountOfResults Then
                                 ' RootDSE is closed on this early return as well as at the end.
                                 directoryRootDSE.Close()
+                                users.Dispose()
+                                userSuche.Dispose()
+                                directoryUserBase.Dispose()
                                 Return lResults
                             End If
                         End If
                     Next
                 End If
+                users.Dispose()
             Next
+            userSuche.Dispose()
+            directoryUserBase.Dispose()
 
             If DebugMode = True Then
                 WriteToEventLog("GlobalAdressList 5", EventLogEntryType.Information)
@@ -626,6 +652,7 @@ Public Class AdressList
 
 
     Private Sub bgw1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgw1.RunWorkerCompleted
+        ShowProgressState(False)
         UpdateSearch()
     End Sub
 
