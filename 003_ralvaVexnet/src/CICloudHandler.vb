@@ -93,7 +93,7 @@ Public Class CICloudHandler
             End If
         Next
         bNoThumb = Not mySettings.INI_5_NotSaveThumnail
-        bNoJpegPhoto = mySettings.INI_5_NotSavejpegPhoto
+        bNoJpegPhoto = Not mySettings.INI_5_NotSavejpegPhoto
 
         If CreateSignaturesInAzureAsService Then
             bNoThumb = False
@@ -130,10 +130,9 @@ Public Class CICloudHandler
             If Not String.IsNullOrEmpty(fStr) Then
                 Dim jsonObj As JObject = JsonConvert.DeserializeObject(Of JObject)(fStr)
                 userNameOrEmail = userNameOrEmail.ToLower()
-                ' Or evaluates both sides, so an entry without "mail" or "mailNickname" throws and
-                ' the catch returns Nothing.
+                ' An entry without "mail" or "mailNickname" does not match on that field.
                 myUser = jsonObj("value").
-                    Where(Function(t) (t("mailNickname").ToString().ToLower() = userNameOrEmail) Or (t("mail").ToString().ToLower() = userNameOrEmail)).
+                    Where(Function(t) (t("mailNickname") IsNot Nothing AndAlso t("mailNickname").ToString().ToLower() = userNameOrEmail) OrElse (t("mail") IsNot Nothing AndAlso t("mail").ToString().ToLower() = userNameOrEmail)).
                     FirstOrDefault()
             Else
                 Throw New IOException("No values found in " & fileName)
