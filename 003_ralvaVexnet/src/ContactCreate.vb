@@ -16,6 +16,7 @@ Module ContactCreate
                 garbeLor.cWS = New clsWebService(garbeLor.mySettings.INI_ExchangeServerUser, sPassWord, garbeLor.mySettings.INI_ExchangeServerDomain, False)
                 If Not garbeLor.cWS Is Nothing Then
                     bGoAheadAndProcess = garbeLor.cWS.InitSession2010(garbeLor.mySettings.INI_Protocol, garbeLor.mySettings.INI_ExchangeServer, UserExchangeAccount)
+                    If Not bGoAheadAndProcess Then garbeLor.cWS = Nothing
                 End If
             End If
 
@@ -97,6 +98,7 @@ Module ContactCreate
                 garbeLor.cWS = New clsWebService(garbeLor.mySettings.INI_ExchangeServerUser, sPassWord, garbeLor.mySettings.INI_ExchangeServerDomain, False)
                 If Not garbeLor.cWS Is Nothing Then
                     bGoAheadAndProcess = garbeLor.cWS.InitSession2010(garbeLor.mySettings.INI_Protocol, garbeLor.mySettings.INI_ExchangeServer, UserExchangeAccount)
+                    If Not bGoAheadAndProcess Then garbeLor.cWS = Nothing
                 End If
             End If
 
