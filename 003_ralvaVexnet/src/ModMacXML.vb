@@ -15,6 +15,7 @@ Module ModMacXML
     ''' CreateSignaturesInAzureAsService is set. Both list files found in PathForSave.
     ''' </summary>
     Public Sub MacXMLWriter(ByVal MacIniFile As String, ByVal JSONIniFile As String, ByVal ModeHTMorTXT As String, ByVal last_NEW_Signature As String, ByVal last_FR_Signature As String, ByVal bCreateImagelist As Boolean, ByVal bDeleteOtherSignatures As Boolean, ByVal bJustDeploySignatures As Boolean, ByVal sCurrentUserMail As String)
+        Dim MacIniFileC As XmlTextWriter = Nothing
         Try
             Dim jObjectTemplateSettings As JObject = New JObject()
             Dim UE = New Text.UnicodeEncoding()
@@ -26,7 +27,7 @@ Module ModMacXML
 
             ' UnicodeEncoding writes UTF-16 with a byte order mark, and the XML declaration states
             ' utf-16. An existing file is overwritten.
-            Dim MacIniFileC As XmlTextWriter = New XmlTextWriter(MacIniFile, UE)
+            MacIniFileC = New XmlTextWriter(MacIniFile, UE)
 
             ' Use automatic string indenting for nicer XML
             MacIniFileC.Formatting = System.Xml.Formatting.Indented
@@ -141,8 +142,8 @@ Module ModMacXML
                     '
                     ' Write to JSON
                     Dim JFile As New JObject()
-                    JFile("File") = FInfo(h).Name
-                    JFile("Size") = FInfo(h).Length
+                    JFile("File") = FInfoHTM(h).Name
+                    JFile("Size") = FInfoHTM(h).Length
                     FlistHTM.Add(JFile)
                     '
                 Next
@@ -282,6 +283,8 @@ Module ModMacXML
         Catch ex As Exception
             ' Errors are swallowed here. They reach the event log only in DebugMode.
             If DebugMode Then WriteToEventLog("ERROR MacXMLWriter: " & ex.ToString, EventLogEntryType.[Error])
+        Finally
+            If MacIniFileC IsNot Nothing Then MacIniFileC.Close()
         End Try
 
     End Sub
@@ -304,6 +307,7 @@ Module ModMacXML
                 iname = m.Groups(1).Value
                 iname = Trim(iname)
                 If Not (iname.ToLower.StartsWith("http:") Or
+                                iname.ToLower.StartsWith("https:") Or
                                 iname.ToLower.StartsWith("www.") Or
                                 iname.ToLower.StartsWith("file:")) Then
                     IList.Add(iname)
