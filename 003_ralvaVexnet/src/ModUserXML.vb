@@ -337,13 +337,14 @@ Module ModUserXML
             ' Close flushes the output and writes the end of any element still open, then releases
             ' the file.
             xmlWriter = Nothing
+            Return True
         Catch ex As Exception
             ' Any write error is shown in this message box and not thrown any further. Execution
             ' then falls through to Return False.
             MessageBox.Show(ex.ToString(), "Fehler", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
-        ' The only path that returns True is the one where no field held a value. A file that was
-        ' written completely and a write that failed both reach this line and return False.
+        ' A file that was written completely returns True inside the Try. Only a write that
+        ' failed reaches this line and returns False.
         Return False
 
     End Function
@@ -413,6 +414,7 @@ Module ModUserXML
         Dim ValueContent As Object
 
         With xmlReader
+            Try
 
             ' Malformed XML throws from Read, and this Sub does not catch it. The exception
             ' reaches the caller. Fields already read keep their new values, and all the others
@@ -706,9 +708,10 @@ Module ModUserXML
                         Console.WriteLine("Es folgt ein Kommentar: " & .Value)
                 End Select
             Loop
-
+            Finally
             'XmlReader schließen und Ressourcen freigeben
             .Close()
+            End Try
 
         End With
 
