@@ -769,7 +769,7 @@ Public Class clsReplacements
         End Select
 
         If WhichWeek > 0 Then
-            If DayNumber > 0 Then
+            If DayNumber >= 0 Then
                 'Find x day of the week (2=tuesday) by weekcount (1=first,2=second, 5-last)
                 If GetNthDayOfNthWeek(dt, DayNumber, WhichWeek) = dt Then ReturnCode = True
             Else
@@ -1196,7 +1196,7 @@ Public Class clsReplacements
                             SplitMemberOffor = cuserMemberOf(i).Split(CType(myExtension, Char))
                         End If
 
-                        sSearchValue = sSearchValue.Substring(myCompare.Length + 1)
+                        sSearchValue = sSearchValue.Substring(myCompare.Length + 1, sSearchValue.Length - myCompare.Length - 1 - myExtension.Length)
                         SplitMemberOffor(0) = SplitMemberOffor(0).Substring(myCompare.Length)
 
                         If SplitMemberOffor(0).ToLower.EndsWith(sSearchValue.ToLower) Then
@@ -1865,19 +1865,19 @@ Public Class clsReplacements
                     Next
 
                     If String.IsNullOrEmpty(SplitValues(2)) Then bRet = bRet.Replace("@@xData" & i.ToString & "x2 ", SplitValues(2))
-                    bRet = ReplaceInTXT(bRet, "##xData" & i.ToString & "x2")
-                    If Not bRet Is Nothing Then bRet = ReplaceHashNumber(bRet, "xData" & i.ToString & "x2", mySettings)
-                    bRet = bRet.Replace("@@xData" & i.ToString & "x2", SplitValues(2))
+                    If String.IsNullOrEmpty(SplitValues(2)) Then bRet = ReplaceInTXT(bRet, "##xData" & i.ToString & "x2")
+                    If String.IsNullOrEmpty(SplitValues(2)) AndAlso Not bRet Is Nothing Then bRet = ReplaceHashNumber(bRet, "xData" & i.ToString & "x2", mySettings)
+                    bRet = bRet.Replace("@@xData" & i.ToString & "x2", SplitValues(2)).Replace("##xData" & i.ToString & "x2", SplitValues(2)).Replace("#1xData" & i.ToString & "x2", SplitValues(2)).Replace("#2xData" & i.ToString & "x2", SplitValues(2))
 
                     If String.IsNullOrEmpty(SplitValues(1)) Then bRet = bRet.Replace("@@xData" & i.ToString & "x1 ", SplitValues(1))
-                    bRet = ReplaceInTXT(bRet, "##xData" & i.ToString & "x1")
-                    If Not bRet Is Nothing Then bRet = ReplaceHashNumber(bRet, "xData" & i.ToString & "x1", mySettings)
-                    bRet = bRet.Replace("@@xData" & i.ToString & "x1", SplitValues(1))
+                    If String.IsNullOrEmpty(SplitValues(1)) Then bRet = ReplaceInTXT(bRet, "##xData" & i.ToString & "x1")
+                    If String.IsNullOrEmpty(SplitValues(1)) AndAlso Not bRet Is Nothing Then bRet = ReplaceHashNumber(bRet, "xData" & i.ToString & "x1", mySettings)
+                    bRet = bRet.Replace("@@xData" & i.ToString & "x1", SplitValues(1)).Replace("##xData" & i.ToString & "x1", SplitValues(1)).Replace("#1xData" & i.ToString & "x1", SplitValues(1)).Replace("#2xData" & i.ToString & "x1", SplitValues(1))
 
                     If String.IsNullOrEmpty(SplitValues(0)) Then bRet = bRet.Replace("@@xData" & i.ToString & "x0 ", SplitValues(0))
-                    bRet = ReplaceInTXT(bRet, "##xData" & i.ToString & "x0")
-                    If Not bRet Is Nothing Then bRet = ReplaceHashNumber(bRet, "xData" & i.ToString & "x0", mySettings)
-                    bRet = bRet.Replace("@@xData" & i.ToString & "x0", SplitValues(0))
+                    If String.IsNullOrEmpty(SplitValues(0)) Then bRet = ReplaceInTXT(bRet, "##xData" & i.ToString & "x0")
+                    If String.IsNullOrEmpty(SplitValues(0)) AndAlso Not bRet Is Nothing Then bRet = ReplaceHashNumber(bRet, "xData" & i.ToString & "x0", mySettings)
+                    bRet = bRet.Replace("@@xData" & i.ToString & "x0", SplitValues(0)).Replace("##xData" & i.ToString & "x0", SplitValues(0)).Replace("#1xData" & i.ToString & "x0", SplitValues(0)).Replace("#2xData" & i.ToString & "x0", SplitValues(0))
             End Select
 
             bRet = bRet.Replace("@@xData" & i.ToString, cUser.Item(i))
@@ -1940,7 +1940,7 @@ Public Class clsReplacements
                     ' In the example the match is at 5 and lngLen is 3, so lngP becomes 1. "A"
                     ' is kept, followed by the text from the CRLF after "##x".
                     lngP = lngP - lngLen - 1
-                    str_Source = Left(set1, lngP) & Mid(set1, lngP2)
+                    str_Source = Left(set1, lngP) & If(lngP2 > 0, Mid(set1, lngP2), "")
                 End If
             End While
 
@@ -1993,6 +1993,8 @@ Public Class clsReplacements
                 If iPos > -1 Then
                     bText = str_Source.Substring(0, iPos)
                     eText = str_Source.Substring(iPos)
+                    nbsp = 0
+                    LastSpacePos = 0
 
                     For i As Integer = bText.Length - 1 To 0 Step -1
                         If bText.Substring(i, 1) = " " Then
@@ -2062,6 +2064,8 @@ Public Class clsReplacements
                 If iPos > -1 Then
                     bText = str_Source.Substring(0, iPos)
                     eText = str_Source.Substring(iPos)
+                    nbsp = 0
+                    myPos = 0
 
                     For i As Integer = bText.Length - 1 To 0 Step -1
                         ' Compares one character at a time, so only a one-character
@@ -2403,7 +2407,7 @@ Public Class clsReplacements
                         ElseIf sDef(0).StartsWith("FileNotExist=") Then
                             If Not File.Exists(myValueList(i2)) Then bCompareResult = True
                         Else
-                            bCompareResult = DidValueHaveSearchValue(sDef(0), myValueList(i2), cUser)
+                            If DidValueHaveSearchValue(sDef(0), myValueList(i2), cUser) Then bCompareResult = True
                         End If
 
                         If Debugmode Then Log.Trace("AutoAddGroupAtRuntime IsSearchedValue: " & bCompareResult.ToString & " --- " & sDef(0) & " --- " & myValueList(i2))
@@ -2481,7 +2485,7 @@ Public Class clsReplacements
         ' set gives "".
         sVal = sVal.Replace("%localappdata%", Environment.GetFolderPath(System.Environment.SpecialFolder.LocalApplicationData))
         sVal = sVal.Replace("%appdata%", Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData))
-        sVal = sVal.Replace("%appdataweb%", Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData)).Replace("\", "/")
+        sVal = sVal.Replace("%appdataweb%", Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData).Replace("\", "/"))
 
         sVal = sVal.Replace("%logonserver%", Environ("logonserver"))
         sVal = sVal.Replace("%temp%", Environ("temp"))
