@@ -355,9 +355,11 @@ Public Class clsWebSCloud
             Console.WriteLine("Error: " + ex.Message)
             Console.WriteLine("Error: " + ex.XmlMessage)
             Console.Read()
+            Throw
         Catch ex As WebException
             Console.WriteLine("Error: " + ex.Message)
             Console.Read()
+            Throw
         End Try
 
     End Function
