@@ -368,6 +368,9 @@ Public Class clsWebService
                         Case = 1
                             If DebugMode Then WriteToEventLog("HandleExchangeVersion 15.1")
                             ev = RequestServerVersion.Exchange2016
+                        Case Else
+                            If DebugMode Then WriteToEventLog("HandleExchangeVersion 15-ELSE")
+                            ev = RequestServerVersion.Exchange2016
                     End Select
                 Case Else
                     If DebugMode Then WriteToEventLog("HandleExchangeVersion ELSE")
