@@ -55,6 +55,7 @@ Public Class frmConnectCloud
                 garbeLor.mySettings.INI_IsCIPVerified = True
                 clsCylaVikXML.XMLWriterCylaVik(garbeLor.IniFile, garbeLor.mySettings, True)
 
+                Me.CheckButtonState()
                 Return
             End If
 
@@ -398,16 +399,19 @@ Public Class frmConnectCloud
 
                 Dim sourceDir As String = fbd.SelectedPath
                 Dim backupPath As String = IO.Path.Combine(garbeLor.PathForOpen, "__Import")
+                If sourceDir.ToLower = backupPath Then
+                    MessageBox.Show("Import Pfad ist gleiche wie der ausgewählte. / Import Path is same as Selected.", "Fehler/Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    lblBtmInfo.Text = String.Empty
+                    bnImport.Enabled = True
+                    Return
+                End If
+
                 ' Any earlier staging folder is deleted with its contents and then re-created, so
                 ' only files from this import remain.
                 If IO.Directory.Exists(backupPath) Then
                     IO.Directory.Delete(backupPath, True)
                 Else
                     IO.Directory.CreateDirectory(backupPath)
-                End If
-
-                If sourceDir.ToLower = backupPath Then
-                    MessageBox.Show("Import Pfad ist gleiche wie der ausgewählte. / Import Path is same as Selected.", "Fehler/Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End If
 
 
@@ -496,7 +500,7 @@ Public Class frmConnectCloud
     End Sub
     ''' <summary>
     ''' This copies only the top level of FromPath and overwrites existing files. An exception ends
-    ''' the loop silently, keeping the files already copied. When nothing matches, GetUpperBound(0)
+    ''' the loop and is passed to the caller, keeping the files already copied. When nothing matches, GetUpperBound(0)
     ''' is -1 and the loop does not run.
     ''' </summary>
     Sub CopyFilesByType(FromPath As String, ToPath As String, FileType As String)
@@ -511,6 +515,7 @@ Public Class frmConnectCloud
             Next
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
