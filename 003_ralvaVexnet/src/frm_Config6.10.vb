@@ -340,14 +340,16 @@ Partial Public Class frm_Config6
             e.DrawBackground()
             e.DrawFocusRectangle()
 
-            If e.State = DrawItemState.Selected OrElse e.State = DrawItemState.ComboBoxEdit Then
+            If (e.State And DrawItemState.Selected) = DrawItemState.Selected OrElse (e.State And DrawItemState.ComboBoxEdit) = DrawItemState.ComboBoxEdit Then
                 myBrush = Brushes.White
             Else
                 myBrush = Brushes.Black
             End If
 
-            e.Graphics.DrawRectangle(New Pen(col), r)
-            e.Graphics.FillRectangle((New SolidBrush(col)), r)
+            Using colPen As New Pen(col), colBrush As New SolidBrush(col)
+                e.Graphics.DrawRectangle(colPen, r)
+                e.Graphics.FillRectangle(colBrush, r)
+            End Using
             ' Grows the rectangle by one pixel on each side so the black frame sits just outside
             ' the colour fill.
             r.Inflate(1, 1)
@@ -726,6 +728,7 @@ Partial Public Class frm_Config6
             End If
             If garbeLor.CurrentUser Is Nothing = False Then
                 sStartUser = garbeLor.CurrentUser
+                garbeLor.CurrentUser = sStartUser.CloneMS()
             End If
 
             ' This writes the typed account into CurrentUser before the directory lookup. If
@@ -759,10 +762,11 @@ Partial Public Class frm_Config6
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Return
+        Finally
+            If sStartUser Is Nothing = False Then
+                garbeLor.CurrentUser = sStartUser
+            End If
         End Try
-        If sStartUser Is Nothing = False Then
-            garbeLor.CurrentUser = sStartUser
-        End If
     End Sub
 
     Private Sub bnCopyClprd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bnCopyClprd.Click
@@ -812,6 +816,7 @@ Partial Public Class frm_Config6
         garbeLor.cuec = New frm_UserEditConfig()
 
         garbeLor.cuec.ShowDialog()
+        garbeLor.cuec.Dispose()
         garbeLor.cuec = Nothing
         WriteToEventLog("GALVENO-Sign Exit", EventLogEntryType.Information)
     End Sub
