@@ -128,10 +128,10 @@ Partial Public Class frm_Config6
             Else
                 Me.gvReplaceInVarAtRuntime.SetColumnNames(New String() {"Variable(s)", "Search for", "Replace with", "Group"})
             End If
-            Me.gvReplaceInVarAtRuntime.SetColumnWidth(1, CInt(Me.gvDeleteIfEmpty.Width / columns) - 5)
-            Me.gvReplaceInVarAtRuntime.SetColumnWidth(2, CInt(Me.gvDeleteIfEmpty.Width / columns) - 5)
-            Me.gvReplaceInVarAtRuntime.SetColumnWidth(3, CInt(Me.gvDeleteIfEmpty.Width / columns) - 5)
-            Me.gvReplaceInVarAtRuntime.SetColumnWidth(4, CInt(Me.gvDeleteIfEmpty.Width / columns) - 5)
+            Me.gvReplaceInVarAtRuntime.SetColumnWidth(1, CInt(Me.gvReplaceInVarAtRuntime.Width / columns) - 5)
+            Me.gvReplaceInVarAtRuntime.SetColumnWidth(2, CInt(Me.gvReplaceInVarAtRuntime.Width / columns) - 5)
+            Me.gvReplaceInVarAtRuntime.SetColumnWidth(3, CInt(Me.gvReplaceInVarAtRuntime.Width / columns) - 5)
+            Me.gvReplaceInVarAtRuntime.SetColumnWidth(4, CInt(Me.gvReplaceInVarAtRuntime.Width / columns) - 5)
 
             Dim ItemTemplate0 As New List(Of String)(New String() {"", "givenName", "firstchargivenName", "initials", "sn", "displayName", "description", "PhysicalDeliveryOfficeName", "telephoneNumber", "otherTelephone", "mail", "mailNickname", "wWWHomepage", "url", "streetAdress", "postOfficeBox", "l", "st", "postalCode", "c", "CO", "UserPrincipalName", "sAMAccountName", "logonWorkstations", "profilePath", "scriptPath", "homeDirectory", "homeDrive", "homePhone", "otherHomePhone", "pager", "otherPager", "mobile", "otherMobile", "facsimileTelephoneNumber", "otherFacsimileTelephoneNumber", "ipPhone", "otherIpPhone", "info", "title", "preferredLanguage", "department", "departmentNumber", "msExchHomeServerName", "company", "manager", "cn", "distinguishedName", "employeeType", "msExchAssistantName", "personalTitle", "extensionName", "middleName", "division", "info00", "info01", "info02", "info03", "info04", "info05", "info06", "info07", "info08", "info09", "xData1", "xData2", "xData3", "xData4", "xData5", "xData6", "xData7", "xData8", "xData9", "xData10", "xData11", "xData12", "xData13", "xData14", "xData15"})
             Me.gvReplaceInVarAtRuntime.Content(ItemTemplate0, 0)
@@ -144,11 +144,11 @@ Partial Public Class frm_Config6
 
             For i As Integer = 0 To garbeLor.mySettings.INI_5_DefReplaceInVariables.Count - 1
                 Dim myGotRow As String() = Split(garbeLor.mySettings.INI_5_DefReplaceInVariables.Item(i), ";")
-                Dim myPutRow(2) As String
+                Dim myPutRow(3) As String
                 ' Rows with at most four fields, the group included, go to the grid unchanged.
                 If myGotRow.Length > columns Then
                     myPutRow(0) = ""
-                    For x As Integer = 0 To myGotRow.Length - 3
+                    For x As Integer = 0 To myGotRow.Length - 4
                         myPutRow(0) = myPutRow(0) & myGotRow(x)
                         myPutRow(0) = myPutRow(0) & ";"
                     Next
@@ -156,8 +156,9 @@ Partial Public Class frm_Config6
                     If myPutRow(0).EndsWith(";") Then
                         myPutRow(0) = myPutRow(0).Substring(0, myPutRow(0).Length - 1)
                     End If
-                    myPutRow(1) = myGotRow(myGotRow.Length - 2)
-                    myPutRow(2) = myGotRow(myGotRow.Length - 1)
+                    myPutRow(1) = myGotRow(myGotRow.Length - 3)
+                    myPutRow(2) = myGotRow(myGotRow.Length - 2)
+                    myPutRow(3) = myGotRow(myGotRow.Length - 1)
                 Else
                     myPutRow = myGotRow
 
