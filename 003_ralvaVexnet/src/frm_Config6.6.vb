@@ -156,8 +156,8 @@ Partial Public Class frm_Config6
 
 
             cboImageFromSig.Text = mySettings.INI_PicFromSig
-            tbifsleft.Text = mySettings.INI_PicxTop
-            tbifstop.Text = mySettings.INI_PicxLeft
+            tbifsleft.Text = mySettings.INI_PicxLeft
+            tbifstop.Text = mySettings.INI_PicxTop
             tbifswidth.Text = mySettings.INI_PicxWidth
             tbifsheight.Text = mySettings.INI_PicxHeight
             tbifsQuality.Text = mySettings.INI_PicxQuality
