@@ -411,6 +411,7 @@ Partial Public Class frm_Config6
             lblRegDeploySettings.Text = "Deploy Fonts for EACH Outlook Version."
 
             cbExchangeImpersonate.Text = "Impersonate (2010-2021) (Default = active)"
+            SetLanguageGB5(cboLanguage.Text)
 
             rbUseWinIntegrated.Text = "Integrated Windows authentication"
             rbUseWinBasic.Text = "Basic authentication"
@@ -435,7 +436,7 @@ Partial Public Class frm_Config6
             cmdReadFonts.Text = "Refresh"
             Label19.Text = "from"
             gbReplaceGroupsOU.Text = "Replace by AD-Groups and OU's"
-            gbReplaceByDate.Text = "Ersetze by Date"
+            gbReplaceByDate.Text = "Replace by Date"
             gbRACFG.Text = "Replace in File(s) after conversion"
             gbRbCFG.Text = "Replace in File(s) before conversion"
             gbReplace.Text = "Replace on Empty Variable"
