@@ -535,6 +535,7 @@ Partial Public Class frm_Config6
             bnListGroups.Enabled = True
         Catch ex As Exception
             bnListGroups.Enabled = True
+            MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -582,16 +583,21 @@ Partial Public Class frm_Config6
                                 .Filter = "(objectClass=organizationalUnit)" _
         }
         ' Errors from the search are not caught here; they reach the caller.
-        Dim ouResults = ldapDirSearcher.FindAll()
-        If ouResults.Count > 0 Then
-            Dim oDir As DirectoryEntry
-            For Each oContainer As SearchResult In ouResults
-                oDir = oContainer.GetDirectoryEntry()
-                retOU.Add(oDir.Path)
-                oDir.Close()
-            Next
-        End If
-        root.Close()
+        Try
+            Using ouResults = ldapDirSearcher.FindAll()
+                If ouResults.Count > 0 Then
+                    Dim oDir As DirectoryEntry
+                    For Each oContainer As SearchResult In ouResults
+                        oDir = oContainer.GetDirectoryEntry()
+                        retOU.Add(oDir.Path)
+                        oDir.Close()
+                    Next
+                End If
+            End Using
+        Finally
+            ldapDirSearcher.Dispose()
+            root.Close()
+        End Try
 
         Return retOU
     End Function
