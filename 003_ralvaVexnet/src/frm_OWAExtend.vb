@@ -259,10 +259,14 @@ Public Class frm_OWAExtend
 
     ''' <summary>
     ''' Typing in cBoxLss does not raise SelectedIndexChanged and has no TextChanged handler.
-    ''' Leaving the box re-evaluates which options are enabled, but it does not set SomeChanged.
+    ''' Leaving the box re-evaluates which options are enabled and sets SomeChanged when the text
+    ''' differs from the stored template.
     ''' </summary>
     Private Sub cBoxLss_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles cBoxLss.Validating
         If StartupComplete Then
+            If cBoxLss.Text <> mySettings.INI_LSSTemplate Then
+                SomeChanged = True
+            End If
             Call CheckButtonState()
         End If
     End Sub
