@@ -228,6 +228,8 @@ Public Class frm_UserEditConfig
         Dim strAttibName As String
         Dim objAttibValue As Object
 
+        Try
+
         ''Die Datei Zeile für Zeile einlesen 
         Do While (reader.Read)
             ''überprüfen, um welche Art von Knotentyp 
@@ -273,7 +275,7 @@ Public Class frm_UserEditConfig
 
                                         Catch ex As Exception
                                         End Try
-                                    Case "cbRerunText"
+                                    Case "cbRerunText", "cbRerun"
                                         Try
                                             ''New #56
                                             frmEdit_cbRerunText = Convert.ToString(objAttibValue)
@@ -356,8 +358,10 @@ Public Class frm_UserEditConfig
 
         Loop
         ''nach Abarbeitung des Readers schließen 
+        Finally
         reader.Close()
         reader = Nothing
+        End Try
 
     End Sub
 
