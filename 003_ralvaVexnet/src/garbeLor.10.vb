@@ -196,6 +196,7 @@ Partial Module garbeLor
             End If
 
             ' Dateityp zuweisen
+            classesKey.Close()
             classesKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\Classes\" & description, True)
 
             If classesKey Is Nothing Then
@@ -203,10 +204,12 @@ Partial Module garbeLor
                 classesKey.SetValue("", description)
 
                 ' Icon für den Dateityp festlegen
+                classesKey.Close()
                 classesKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\Classes\" & description & "\DefaultIcon", RegistryKeyPermissionCheck.Default)
                 classesKey.SetValue("", """" & iconPath & """") ' Pfad zur Icon-Datei (kann auch über Anführungszeichen eingefügt werden)
             Else
                 ' Icon für den Dateityp festlegen
+                classesKey.Close()
                 classesKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\Classes\" & description & "\DefaultIcon", True)
                 If classesKey Is Nothing Then
                     classesKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\Classes\" & description & "\DefaultIcon", RegistryKeyPermissionCheck.Default)
@@ -218,6 +221,7 @@ Partial Module garbeLor
 
             End If
 
+            classesKey.Close()
             Return True
         Catch
             Return False
@@ -268,6 +272,7 @@ Partial Module garbeLor
                             ' Loading the image works as a filter. Files that are not readable
                             ' images throw, and the empty Catch leaves them off the list.
                             Dim im As Image = Image.FromFile(fi.FullName)
+                            im.Dispose()
                             Dim s = fi.FullName.Substring(folderPath.Length).Replace("\", "/")
                             aryList.Add(di2.Name & "\" & fi.Name & ";" & fi.LastWriteTimeUtc.Day.ToString("00") & "." & fi.LastWriteTimeUtc.Month.ToString("00") & "." & fi.LastWriteTimeUtc.Year.ToString("0000") & " " & fi.LastWriteTimeUtc.Hour.ToString("00") & ":" & fi.LastWriteTimeUtc.Minute.ToString("00") & ":" & fi.LastWriteTimeUtc.Second.ToString("00"))
                         Catch ex As Exception
