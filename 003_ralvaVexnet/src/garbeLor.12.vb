@@ -312,32 +312,36 @@ Partial Module garbeLor
     End Function
     Public Sub PlainTextNoAuthentication(ByVal oServer As String, ByVal oSendTo As String, ByVal oFrom As String,
     ByVal oSubject As String, ByVal oBody As String, ByVal EnableSSL As Boolean)
-        Dim myMail As MailMessage = New MailMessage(oFrom, oSendTo)
+        Using myMail As MailMessage = New MailMessage(oFrom, oSendTo)
 
 
         myMail.Subject = oSubject
         myMail.IsBodyHtml = False
         myMail.Body = oBody
-        Dim smtpMailServer As SmtpClient = New SmtpClient(oServer)
+        Using smtpMailServer As SmtpClient = New SmtpClient(oServer)
         smtpMailServer.EnableSsl = EnableSSL
         smtpMailServer.Send(myMail)
+        End Using
+        End Using
     End Sub
     Public Sub PlainTextAuthentication(ByVal oServer As String, ByVal oUser As String, ByVal oPassword As String, ByVal oSendTo As String, ByVal oFrom As String,
 ByVal oSubject As String, ByVal oBody As String, ByVal EnableSSL As Boolean)
-        Dim myMail As MailMessage = New MailMessage(oFrom, oSendTo)
+        Using myMail As MailMessage = New MailMessage(oFrom, oSendTo)
         Dim auth As New System.Net.NetworkCredential(oUser, oPassword)
 
         myMail.Subject = oSubject
         myMail.IsBodyHtml = False
         myMail.Body = oBody
 
-        Dim smtpMailServer As SmtpClient = New SmtpClient(oServer)
+        Using smtpMailServer As SmtpClient = New SmtpClient(oServer)
 
         smtpMailServer.Host = oServer
         smtpMailServer.UseDefaultCredentials = False
         smtpMailServer.Credentials = auth
         smtpMailServer.EnableSsl = EnableSSL
         smtpMailServer.Send(myMail)
+        End Using
+        End Using
     End Sub
 
     Private Sub EndWithSendEMailReport(ByVal EndState As String)
@@ -382,7 +386,8 @@ ByVal oSubject As String, ByVal oBody As String, ByVal EnableSSL As Boolean)
                         Try
                             myMailStatisticOverEMailEnableSSL = CType(sp(7), Boolean)
                         Catch ex As Exception
-
+                            WriteToEventLog("EndWithSendEMailreport: invalid SSL value: " & ex.ToString, EventLogEntryType.Error)
+                            Exit Sub
                         End Try
 
                     End If
@@ -400,7 +405,7 @@ ByVal oSubject As String, ByVal oBody As String, ByVal EnableSSL As Boolean)
                             encloseduser = CurrentUser.sn.Trim
                         End If
                         If Not String.IsNullOrEmpty(CurrentUser.givenName) Then
-                            encloseduser &= IIf(String.IsNullOrEmpty(CurrentUser.sn), "", ", ") & CurrentUser.givenName.Trim
+                            encloseduser = IIf(String.IsNullOrEmpty(CurrentUser.sn), "", encloseduser & ", ") & CurrentUser.givenName.Trim
                         End If
                         If String.IsNullOrEmpty(encloseduser) = True Then
                             encloseduser = CurrentUser.DisplayName
