@@ -64,7 +64,7 @@ Partial Module garbeLor
             ' This runs after both branches, so fixed and last signatures both get the en dash
             ' entity replaced with a plain hyphen.
             owaSettings.SignatureHtml = owaSettings.SignatureHtml.Replace("&#8211;", "-")
-            owaSettings.SignatureText = owaSettings.SignatureText.Replace(ChrW(19), "-")
+            owaSettings.SignatureText = owaSettings.SignatureText.Replace(ChrW(8211), "-")
 
             owaSettings.AutoAddSignatureOnReply = mySettings.INI_AutoAddSignatureOnReply
             cWC.SetOptionsToMailbox(cWC.cwsMailbox.EmailAddress, owaSettings)
@@ -174,7 +174,7 @@ Partial Module garbeLor
             End If
 
             owaSettings.SignatureHtml = owaSettings.SignatureHtml.Replace("&#8211;", "-")
-            owaSettings.SignatureText = owaSettings.SignatureText.Replace(ChrW(19), "-")
+            owaSettings.SignatureText = owaSettings.SignatureText.Replace(ChrW(8211), "-")
 
             owaSettings.AutoAddSignatureOnReply = mySettings.INI_AutoAddSignatureOnReply
             ' The result of SetOptionsToMailbox only goes to the log; the function returns True
@@ -201,8 +201,8 @@ Partial Module garbeLor
             Dim pp As Integer
             Do While True
                 ' r is non-zero only after a picture was swapped for its alt text. Pulling a back
-                ' by r restarts the search before the inserted text. Example: a 20-character tag
-                ' at 11 to 30 with alt "Logo" gives a = 30 - 24 = 6, so InStr starts at 7.
+                ' by r restarts the search right after the inserted text. Example: a 20-character tag
+                ' at 11 to 30 with alt "Logo" gives a = 30 - 16 = 14, so InStr starts at 15.
                 a = a - r
                 r = 0
                 pp = InStr(a + 1, IMaGe, searchString, CompareMethod.Text)
@@ -286,7 +286,7 @@ Partial Module garbeLor
                     End If
 
                     r = imgTag.Length
-                    r = r + alt.Length
+                    r = r - alt.Length
                     IMaGe = leftPart & alt & rightPart
                     Continue Do
                 End If
@@ -424,6 +424,7 @@ Partial Module garbeLor
 
                             ' filename stays empty when the image came from the cache.
                             imageAsBase64 = modForEWS.ImageToBase64(filename, bm, imageFormat)
+                            If Not ImageCache.ContainsValue(bm) Then bm.Dispose()
                             IMAGE_File = "data:image/" & imageType & ";base64," & imageAsBase64
                             ' Each src is converted once; repeats of the same src reuse the first
                             ' entry.
@@ -448,6 +449,10 @@ Partial Module garbeLor
         Catch ex As Exception
             WriteToEventLog("PictureBase64InHTM Error " & ex.Message, EventLogEntryType.Error)
             Return str_Source
+        Finally
+            For Each cached As System.Drawing.Image In ImageCache.Values
+                cached.Dispose()
+            Next
         End Try
     End Function
 
@@ -491,6 +496,7 @@ Partial Module garbeLor
                 Dim m2 As Match = r2.Match(imgString)
                 If m2.Success Then
                     Dim imageFromSignature As String = m2.Groups(1).Value.Trim()
+                    If Not imageFromSignature.StartsWith("data:") Then Continue Do
 
                     Dim IMAGE_File As String = String.Empty
 
@@ -510,6 +516,7 @@ Partial Module garbeLor
                     ' The file is always saved as JPEG, whatever type the data URI declared. JPEG
                     ' holds no transparency.
                     bm.Save(System.IO.Path.Combine(ImageFolder, new_IMAGE_File), System.Drawing.Imaging.ImageFormat.Jpeg)
+                    bm.Dispose()
                     ' The new src is relative and uses a backslash, matching the images folder
                     ' under PathForSave.
                     IMAGE_File = "images\" & new_IMAGE_File
