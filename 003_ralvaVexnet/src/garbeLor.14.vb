@@ -77,6 +77,7 @@ Module garbeLor
             End If
             If rk IsNot Nothing Then
                 subKeys = rk.GetSubKeyNames()
+                rk.Close()
             Else
                 ' A profile without this subkey ends the whole search with an empty name, and any
                 ' profiles after it are not checked.
@@ -91,7 +92,7 @@ Module garbeLor
                     modEventLog.WriteToEventLog("GetUserNameFromProfile 007", EventLogEntryType.Information)
                 End If
                 Try
-                    rk = Registry.CurrentUser.OpenSubKey(CitrixStartKey & "Software\Microsoft\Windows NT\CurrentVersion\Windows Messaging Subsystem\Profiles\" & profiles(profileIndex) & "\9375CFF0413111d3B88A00104B2A6676\" & subKeys(subKeyIndex), True)
+                    rk = Registry.CurrentUser.OpenSubKey(CitrixStartKey & "Software\Microsoft\Windows NT\CurrentVersion\Windows Messaging Subsystem\Profiles\" & profiles(profileIndex) & "\9375CFF0413111d3B88A00104B2A6676\" & subKeys(subKeyIndex), False)
                 Catch ex As Exception
                     modEventLog.WriteToEventLog("Exception rk Microsoft.Win32 CU OSK", EventLogEntryType.Information)
                 End Try
@@ -137,8 +138,10 @@ Module garbeLor
                     End If
                     ' The name is always returned lower-cased. An empty result means no matching
                     ' Exchange account was found.
+                    rk.Close()
                     Return userName.ToLower()
                 End If
+                rk.Close()
             Next
         Next
         If DebugMode Then
