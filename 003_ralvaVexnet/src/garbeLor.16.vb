@@ -72,7 +72,8 @@ Partial Module garbeLor
             Try
                 ocon = New System.Data.OleDb.OleDbConnection(accString)
             Catch ex As Exception
-                MessageBox.Show(ex.ToString())
+                WriteToEventLog("Connection GetDBGroupMembers create error: " & ex.ToString, EventLogEntryType.Error)
+                Return MyGroupMembers
             End Try
 
             Dim ocmd As OleDb.OleDbCommand = New OleDb.OleDbCommand(sqlCommand, ocon)
@@ -88,7 +89,14 @@ Partial Module garbeLor
             End Try
             If DebugMode = True Then WriteToEventLog("ocon.open!", EventLogEntryType.Information)
 
-            Dim dr As OleDbDataReader = ocmd.ExecuteReader
+            Dim dr As OleDbDataReader = Nothing
+            Try
+                dr = ocmd.ExecuteReader
+            Catch ex As Exception
+                WriteToEventLog("GetDBGroupMembers ExecuteReader error: " & ex.Message, EventLogEntryType.Error)
+                ocon.Close()
+                Return MyGroupMembers
+            End Try
             If DebugMode = True Then WriteToEventLog("dr.ExecuteReader!", EventLogEntryType.Information)
 
             Dim DBUserCount As Integer = 0
@@ -173,11 +181,11 @@ Partial Module garbeLor
             Else
                 user = GetCIUserOverApi(sUPN)
             End If
-            ' sAMAccountName must not be Nothing here, or ToLower throws and the function returns
-            ' False. The Login fallback below runs only after this point.
-            If (user IsNot Nothing) AndAlso (CachedUsers.ContainsKey(user.sAMAccountName.ToLower) = False) Then
+            ' The cache is keyed by the lowercased UPN, the same key used for the lookup above.
+            ' The Login fallback below runs only after this point.
+            If (user IsNot Nothing) AndAlso (CachedUsers.ContainsKey(sUPN.ToLower) = False) Then
                 Dim tempSaveUser As CIUser = user.CloneMS
-                CachedUsers.Add(tempSaveUser.sAMAccountName.ToLower, tempSaveUser)
+                CachedUsers.Add(sUPN.ToLower, tempSaveUser)
             End If
 
             If user IsNot Nothing Then
