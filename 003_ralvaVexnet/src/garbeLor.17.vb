@@ -79,6 +79,7 @@ Partial Module garbeLor
                         End If
 
 
+                        de.Dispose()
                         Return False
                     End Try
                 End If
@@ -98,6 +99,8 @@ Partial Module garbeLor
                         If DebugMode Then : WriteToEventLog("Dim ADEntry CHANGED: " & xdomain.ToString, EventLogEntryType.Information) : End If
                     Catch ex As Exception
                         MessageBox.Show("ERROR Adentry: " & ex.ToString)
+                        de.Dispose()
+                        Return False
                     End Try
                 End If
                 If DebugMode Then : WriteToEventLog("Dim ADSearch", EventLogEntryType.Information) : End If
@@ -185,7 +188,14 @@ Partial Module garbeLor
 
                 ' Only the first match is used. With no match, the method drops to the final
                 ' Return False.
-                Dim searchResult As SearchResult = search.FindOne
+                Dim searchResult As SearchResult = Nothing
+                Try
+                    searchResult = search.FindOne
+                Finally
+                    search.Dispose()
+                    entry.Dispose()
+                    de.Dispose()
+                End Try
                 If DebugMode Then : WriteToEventLog("Searchresult / User search!", EventLogEntryType.Information) : End If
                 If Not IsNothing(searchResult) Then
                     If DebugMode Then : WriteToEventLog("User is Found!", EventLogEntryType.Information) : End If
@@ -335,15 +345,14 @@ Partial Module garbeLor
                                     sb.RefreshCache()
                                     Domain = sb.Properties("configurationNamingContext")(0).ToString()
                                 End Using
-                                Dim entry2 As New DirectoryEntry("LDAP://" & IIf(Not String.IsNullOrEmpty(RootDSE), RootDSE & "/", "") & Domain)
-                                Dim ss = New DirectorySearcher(entry2)
+                                Using entry2 As New DirectoryEntry("LDAP://" & IIf(Not String.IsNullOrEmpty(RootDSE), RootDSE & "/", "") & Domain)
+                                Using ss As New DirectorySearcher(entry2)
                                 ' Setting a page size makes FindAll page through the results, so
                                 ' the server's size limit does not cut them off.
                                 ss.PageSize = 9000
                                 ss.Filter = "(&(objectClass=msExchExchangeServer)(name=" & EscapeLdapFilterValue(CurrentUser.msExchHomeServerName) & "))"
                                 ss.SearchScope = SearchScope.Subtree
-                                Dim allResults As System.DirectoryServices.SearchResultCollection
-                                allResults = ss.FindAll()
+                                Using allResults As System.DirectoryServices.SearchResultCollection = ss.FindAll()
                                 If allResults.Count > 0 Then
                                     Dim srhh As SearchResult
                                     For Each srhh In allResults
@@ -355,6 +364,9 @@ Partial Module garbeLor
                                         CurrentUser.msExchHomeServerVersion = OwaVersion
                                     Next
                                 End If
+                                End Using
+                                End Using
+                                End Using
                             Catch ex As Exception
                                 If DebugMode Then : WriteToEventLog("ERROR GetAD DATA! " & ex.ToString, EventLogEntryType.Information) : End If
                             End Try
