@@ -190,7 +190,7 @@ Partial Module garbeLor
         configurationSearcher.Filter = "(&(objectClass=msExchExchangeServer)(name=" & Servername & "))"
         configurationSearcher.SearchScope = SearchScope.Subtree
 
-        Dim configurationResults As SearchResultCollection = configurationSearcher.FindAll
+        Using configurationResults As SearchResultCollection = configurationSearcher.FindAll
 
         If configurationResults.Count > 0 Then
 
@@ -204,6 +204,7 @@ Partial Module garbeLor
                 Return serialNumber
             Next
         End If
+        End Using
 
         Return Nothing
 
@@ -238,8 +239,10 @@ Partial Module garbeLor
                 rootdn = myLDAP.Properties("DefaultNamingContext").Value.ToString
             Catch ex As Exception
                 WriteToEventLog("Can't connect to Domain-Controller!" & Environment.NewLine & "Description: " & ex.Message & " Error [DefaultNamingContext]: " & Err.Number, EventLogEntryType.Error)
+                myLDAP.Dispose()
                 Exit Sub
             End Try
+            myLDAP.Dispose()
             sharedame = rootdn
         End If
 
@@ -288,7 +291,9 @@ Partial Module garbeLor
                 WriteToEventLog("User is Found!", EventLogEntryType.Information)
             End If
 
-            Console.WriteLine(myADResult.GetDirectoryEntry.Properties("sn").Value)
+            Using foundEntry As DirectoryEntry = myADResult.GetDirectoryEntry
+                Console.WriteLine(foundEntry.Properties("sn").Value)
+            End Using
 
 
             Dim userDirectoryEntry As New System.DirectoryServices.DirectoryEntry
@@ -341,7 +346,10 @@ Partial Module garbeLor
             If DebugMode Then
                 WriteToEventLog("Exit SetActiveDirectoryData.", EventLogEntryType.Information)
             End If
+            userDirectoryEntry.Dispose()
         End If
+        myADSearch.Dispose()
+        myADEntry.Dispose()
 
     End Sub
 
@@ -386,7 +394,7 @@ Partial Module garbeLor
             ' In Automode the error goes to the event log so no dialog blocks an unattended run.
             ' Otherwise it is shown to the user.
             If Automode Then
-                WriteToEventLog("ERROR: SetProperty " & Environment.NewLine & PropertyName & Environment.NewLine & PropertyValue & Environment.NewLine & ex.ToString, EventLogEntryType.Information)
+                WriteToEventLog("ERROR: SetProperty " & Environment.NewLine & PropertyName & Environment.NewLine & PropertyValue & Environment.NewLine & ex.ToString, EventLogEntryType.Error)
             Else
                 MessageBox.Show(ex.ToString, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
