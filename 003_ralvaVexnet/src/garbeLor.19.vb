@@ -138,6 +138,7 @@ Partial Module garbeLor
                         End If
                     End If
                     If DebugMode Then modEventLog.WriteToEventLog("WTR2K3 004", EventLogEntryType.Information)
+                    If OutLookRegistryKey IsNot Nothing Then OutLookRegistryKey.Close() : OutLookRegistryKey = Nothing
 
                     ' Opens the fixed hex-named subkey below the profile read-only. Each of its
                     ' subkeys is treated as one mail account.
@@ -182,6 +183,7 @@ Partial Module garbeLor
                         Continue For
                     End If
 
+                    If OutLookRegistryKey IsNot Nothing Then OutLookRegistryKey.Close() : OutLookRegistryKey = Nothing
                     ' The same subkey is reopened writable for the value changes below.
                     If MSVersion = modOfficeInstalled.MSOfficeVersion.Office2013 Then
                         'Outlook 2013 hat noch ein Unterverzeichnis
@@ -241,6 +243,7 @@ Partial Module garbeLor
                         If DebugMode Then modEventLog.WriteToEventLog("WTR2K3 007 Key: " & subnames(j), EventLogEntryType.Information)
                         'alle subnames dieser Version eben abklappern
                         Dim myProperty As String = ""
+                        If OutLookRegistryKey IsNot Nothing Then OutLookRegistryKey.Close() : OutLookRegistryKey = Nothing
                         ' The account key is reopened writable. OpenSubKey returns Nothing rather
                         ' than throwing for a missing key, and that shows up later as the read
                         ' error logged below.
@@ -779,7 +782,7 @@ Partial Module garbeLor
                                         If strAccountName(xx).StartsWith("*") And strAccountName(xx).EndsWith("*") Then
                                             ' Substring(1, Length - 2) drops both the leading and
                                             ' the trailing "*".
-                                            testvariable = strAccountName(xx).Substring(1, testvariable.Length - 2)
+                                            testvariable = strAccountName(xx).Substring(1, strAccountName(xx).Length - 2)
                                             If myProperty.ToLower.Contains(testvariable.ToLower) Then testvariable = myProperty.ToLower
 
                                         ElseIf strAccountName(xx).StartsWith("*") Then
@@ -790,7 +793,7 @@ Partial Module garbeLor
                                             'Schritt 1 - suche eigene E-Mail Adresse aus !!!
                                             'mit einem Wildcard=* endend
                                             '"B2B@*" 
-                                            testvariable = strAccountName(xx).Substring(0, testvariable.Length - 1)
+                                            testvariable = strAccountName(xx).Substring(0, strAccountName(xx).Length - 1)
                                             If myProperty.ToLower.StartsWith(testvariable.ToLower) Then testvariable = myProperty.ToLower
 
                                         End If
@@ -1028,6 +1031,7 @@ NextSubKey:
                     If DebugMode Then modEventLog.WriteToEventLog("WTR2K3 Ex in Profilescount: " & ex.ToString, EventLogEntryType.Warning)
                 End Try
             Next
+            If OutLookRegistryKey IsNot Nothing Then OutLookRegistryKey.Close() : OutLookRegistryKey = Nothing
             If DebugMode Then modEventLog.WriteToEventLog("WTR2K3 016", EventLogEntryType.Information)
             ' True means the profile loop finished. It does not mean that every account received a
             ' value.
