@@ -48,12 +48,16 @@ Partial Module garbeLor
                         Try
                             File.WriteAllBytes(sAppUpdateFileName, My.Resources.ci_sign_ews_update)
                         Catch ex As Exception
+                            WriteToEventLog("DownloadAndHandleEWSUpdate Ex: " & ex.Message, EventLogEntryType.Error)
+                            Return False
                         End Try
 
                         If File.Exists(sAppUpdateConfigFileName) Then File.Delete(sAppUpdateConfigFileName)
                         Try
                             File.WriteAllText(sAppUpdateConfigFileName, My.Resources.ci_sign_ews_update_exe)
                         Catch ex As Exception
+                            WriteToEventLog("DownloadAndHandleEWSUpdate Ex: " & ex.Message, EventLogEntryType.Error)
+                            Return False
                         End Try
 
                         Try
@@ -238,7 +242,7 @@ Partial Module garbeLor
 
             Dim sFilename As String = "GALVENO-Sign.exe.config"
             Dim uriDLL = New Uri("https://downloads.example/base/sign/" & sFilename)
-            WebClient1.DownloadFileAsync(uriDLL, Path.Combine(sDestination, sFilename))
+            WebClient1.DownloadFile(uriDLL, Path.Combine(sDestination, sFilename))
             'wenn noch dl.
             Do
                 Application.DoEvents()
@@ -246,7 +250,7 @@ Partial Module garbeLor
 
             sFilename = "GALVENO-Sign.exe"
             uriDLL = New Uri("https://downloads.example/base/sign/" & sFilename)
-            WebClient1.DownloadFileAsync(uriDLL, Path.Combine(sDestination, sFilename))
+            WebClient1.DownloadFile(uriDLL, Path.Combine(sDestination, sFilename))
             'wenn noch dl.
             Do
                 Application.DoEvents()
