@@ -615,8 +615,8 @@ Partial Module garbeLor
                 End If
                 sSourceStr = sSourceStr.Replace("@@otherTelephone", CurrentUser.otherTelephone)
                 sSourceStr = sSourceStr.Replace("##otherTelephone", CurrentUser.otherTelephone)
-                sSourceStr = sSourceStr.Replace("#1telephoneNumber", CurrentUser.otherTelephone)
-                sSourceStr = sSourceStr.Replace("#2telephoneNumber", CurrentUser.otherTelephone)
+                sSourceStr = sSourceStr.Replace("#1otherTelephone", CurrentUser.otherTelephone)
+                sSourceStr = sSourceStr.Replace("#2otherTelephone", CurrentUser.otherTelephone)
                 Try
                     If CurrentUser.MailNickName = "" Then
                         sSourceStr = sSourceStr.Replace("@@mailNickname ", CurrentUser.MailNickName)
@@ -637,11 +637,11 @@ Partial Module garbeLor
                 sSourceStr = sSourceStr.Replace("##mail", CurrentUser.Mail)
 
                 If CurrentUser.Sip = "" Then
-                    sSourceStr = sSourceStr.Replace("@@sip ", CurrentUser.Mail)
+                    sSourceStr = sSourceStr.Replace("@@sip ", CurrentUser.Sip)
                     sSourceStr = ReplaceByType(myExtension, sSourceStr, "##sip")
                 End If
-                sSourceStr = sSourceStr.Replace("@@sip", CurrentUser.Mail)
-                sSourceStr = sSourceStr.Replace("##sip", CurrentUser.Mail)
+                sSourceStr = sSourceStr.Replace("@@sip", CurrentUser.Sip)
+                sSourceStr = sSourceStr.Replace("##sip", CurrentUser.Sip)
 
 
                 If CurrentUser.wWWHomepage = "" Then
@@ -1436,6 +1436,28 @@ Partial Module garbeLor
                         sSourceStr = ReplacePictureInHTM(sSourceStr)
                     End If
                 End If
+                Dim myWriter As StreamWriter = Nothing
+                If Not sDirectory.StartsWith("__") Then
+                    If bAdd365Mode Then
+                        Dim sMAddr As String = CurrentUser.Mail
+                        If BaseUser IsNot Nothing Then
+                            sMAddr = BaseUser.Mail
+                        End If
+                        Select Case myExtension
+                            Case myFormat.htm
+                                ' The mail address goes before the extension: "Sig.htm" becomes
+                                ' "Sig (address).htm". Replace changes every ".htm" in the whole
+                                ' path, not only the extension. The base user's address is used
+                                ' when one is loaded.
+                                FilenameSave = FilenameSave.Replace(".htm", " (" & sMAddr & ").htm")
+                            Case myFormat.rtf
+                                FilenameSave = FilenameSave.Replace(".rtf", " (" & sMAddr & ").rtf")
+                            Case Else
+                                FilenameSave = FilenameSave.Replace(".txt", " (" & sMAddr & ").txt")
+                        End Select
+                    End If
+                End If
+
                 Try
                     If Not sDirectory.StartsWith("__") Then ' -- für signaturen von anderen benutzern.
                         ' The writer below opens FilenameSave in append mode, so an existing file
@@ -1467,28 +1489,6 @@ Partial Module garbeLor
                     Exit Sub
                 End Try
 
-                Dim myWriter As StreamWriter
-                If Not sDirectory.StartsWith("__") Then
-                    If bAdd365Mode Then
-                        Dim sMAddr As String = CurrentUser.Mail
-                        If BaseUser IsNot Nothing Then
-                            sMAddr = BaseUser.Mail
-                        End If
-                        Select Case myExtension
-                            Case myFormat.htm
-                                ' The mail address goes before the extension: "Sig.htm" becomes
-                                ' "Sig (address).htm". Replace changes every ".htm" in the whole
-                                ' path, not only the extension. The base user's address is used
-                                ' when one is loaded.
-                                FilenameSave = FilenameSave.Replace(".htm", " (" & sMAddr & ").htm")
-                            Case myFormat.rtf
-                                FilenameSave = FilenameSave.Replace(".rtf", " (" & sMAddr & ").rtf")
-                            Case Else
-                                FilenameSave = FilenameSave.Replace(".txt", " (" & sMAddr & ").txt")
-                        End Select
-                    End If
-                End If
-
                 Try
                     If fUni Then
                         myWriter = New StreamWriter(FilenameSave.Substring(0, FilenameSave.LastIndexOf(Path.DirectorySeparatorChar) + 1) & FilenameSave.Substring(FilenameSave.LastIndexOf(Path.DirectorySeparatorChar) + 1).Replace("/", "-"), True, System.Text.Encoding.Unicode)
@@ -1518,6 +1518,7 @@ Partial Module garbeLor
                     End If
                 Catch ex2 As Exception
                     WriteToEventLog("EditFile FileCreate-Error! " & FilenameSave & " " & ex2.ToString(), EventLogEntryType.Error)
+                    If myWriter IsNot Nothing Then myWriter.Close()
                     Exit Sub
                 End Try
 
