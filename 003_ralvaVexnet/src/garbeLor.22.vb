@@ -26,7 +26,7 @@ Partial Module garbeLor
             Else
                 fileread = System.IO.File.ReadAllText(Filepath, System.Text.Encoding.Default)
             End If
-            Dim myLines As String() = fileread.Split(Environment.NewLine)
+            Dim myLines As String() = fileread.Split(New String() {vbCrLf, vbLf, vbCr}, StringSplitOptions.None)
 
             Dim line As String
             Dim myLine As String()
@@ -38,8 +38,8 @@ Partial Module garbeLor
 
             Dim cntEmptyLines As Integer = 0
             For i = cntSkipLineOnSplitByTab To myLines.Length - 1
-                ' After the split above, a line may still begin with the LF from a CRLF break.
-                ' Removing it keeps that stray character out of the first column.
+                ' The split above handles CRLF, LF and CR breaks. Removing any LF left over
+                ' keeps that stray character out of the first column.
                 line = myLines(i).Replace(vbLf, "")
                 If Not String.IsNullOrEmpty(line.Trim) Then
                     Dim x As New Replacement
@@ -102,7 +102,7 @@ Partial Module garbeLor
             Else
                 fileread = System.IO.File.ReadAllText(Filepath, System.Text.Encoding.Default)
             End If
-            Dim myLines As String() = fileread.Split(Environment.NewLine)
+            Dim myLines As String() = fileread.Split(New String() {vbCrLf, vbLf, vbCr}, StringSplitOptions.None)
 
             Dim line As String
             Dim myLine As String()
@@ -356,7 +356,7 @@ Partial Module garbeLor
                     Dim RandomTempOVEnd As String
                     Do
                         If COMPLETEVar.Length > 0 Then
-                            posStart = (COMPLETEVar.IndexOf(OHNE & cnt.ToString & "}", 1))
+                            posStart = (COMPLETEVar.IndexOf(OHNE & cnt.ToString & "}", 0))
                         Else
                             posStart = -1
                         End If
