@@ -278,6 +278,7 @@ Partial Module garbeLor
         ' With no resolver, external references such as a DTD are not fetched while parsing.
         objXML.XmlResolver = Nothing
 
+        Try
         Do While objXML.Read
             Select Case objXML.NodeType
                 Case XmlNodeType.Element
@@ -489,7 +490,9 @@ Partial Module garbeLor
             End Select
         Loop
 
-        objXML.Close()
+        Finally
+            objXML.Close()
+        End Try
         objXML = Nothing
     End Sub
 
