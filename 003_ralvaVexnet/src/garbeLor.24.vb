@@ -85,6 +85,8 @@ Partial Module garbeLor
                         Dim strStartToFoundpos As String = newString.Substring(0, intPos)
                         Dim strFoundposToEnd As String = newString.Substring(intPos)
                         newString = strStartToFoundpos & AddImagePath & strFoundposToEnd
+                    Else
+                        boolMoreTxt = False
                     End If
                 Else
                     boolMoreTxt = False
@@ -297,7 +299,7 @@ Partial Module garbeLor
                                         bFound = True
                                         Exit For
                                     Else
-                                        If Not sMemberOf.EndsWith("*") Then Continue For
+                                        If Not sMemberOf.EndsWith("*") AndAlso ipv4Address.ToLower <> sMemberOf.ToLower Then Continue For
                                         If Not ipv4Address.ToLower.StartsWith(sMemberOf.ToLower.Replace("*", "")) Then Continue For
                                         bFound = True
                                         Exit For
