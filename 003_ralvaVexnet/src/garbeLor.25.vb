@@ -18,7 +18,7 @@ Partial Module garbeLor
         ' Ersetzt @@nowformat(...) durch das Datum
         Dim i As Integer = 0
         Do
-            If (newHtml.IndexOf("nowformat") = -1) Or (i = 100) Then
+            If (newHtml.IndexOf("@@nowformat") = -1) Or (i = 100) Then
                 Return newHtml
             End If
             i = i + 1
@@ -26,8 +26,8 @@ Partial Module garbeLor
             Try
                 Dim strNowFormat As String = "dd.MM.yyyy"
 
-                If newHtml.IndexOf("nowformat") > 1 Then
-                    Dim f As Integer = newHtml.IndexOf("nowformat")
+                If newHtml.IndexOf("@@nowformat") > -1 Then
+                    Dim f As Integer = newHtml.IndexOf("@@nowformat") + 2
                     ' The length runs through the first ")" after the match. For example,
                     ' "@@nowformat(yyyy)" gives "nowformat(yyyy)", and its format is "yyyy".
                     Dim l As Integer = newHtml.IndexOf(")", f) - f + 1
@@ -70,6 +70,7 @@ Partial Module garbeLor
             DefaultProfile = rk.GetValue("DefaultProfile").ToString
         Catch ex As Exception
             If DebugMode Then WriteToEventLog("ex Defprofile", EventLogEntryType.Information)
+            If rk IsNot Nothing Then rk.Close()
             Return False
         End Try
 
@@ -98,6 +99,8 @@ Partial Module garbeLor
             End If
             If DebugMode Then WriteToEventLog("EMailAccountExist 004", EventLogEntryType.Information)
             Try
+                If rk IsNot Nothing Then rk.Close()
+                rk = Nothing
                 rk = Registry.CurrentUser.OpenSubKey(CitrixStartKey & "Software\Microsoft\Windows NT\CurrentVersion\Windows Messaging Subsystem\Profiles\" & ProfilesKeyNames(i) & "\9375CFF0413111d3B88A00104B2A6676\", False)
             Catch ex As Exception
                 If DebugMode Then WriteToEventLog("ex rk", EventLogEntryType.Information)
@@ -119,6 +122,7 @@ Partial Module garbeLor
                 If DebugMode Then WriteToEventLog("EMailAccountExist 007 Key: " & ProfileAccountKeyNames(ip), EventLogEntryType.Information)
                 Try
                     ' This key is opened writable, unlike the profile keys above.
+                    If rk IsNot Nothing Then rk.Close()
                     rk = Registry.CurrentUser.OpenSubKey(CitrixStartKey & "Software\Microsoft\Windows NT\CurrentVersion\Windows Messaging Subsystem\Profiles\" & ProfilesKeyNames(i) & "\9375CFF0413111d3B88A00104B2A6676\" & ProfileAccountKeyNames(ip), True)
                 Catch ex As Exception
                     WriteToEventLog("Exception rk Microsoft.Win32 CU OSK", EventLogEntryType.Information)
@@ -165,14 +169,15 @@ Partial Module garbeLor
                             Else
                                 AccountName = ""
 
-                                ' A match is attempted only when "email" is stored as binary. A
-                                ' string value is read but never compared.
+                                ' A match is attempted whether "email" is stored as binary or as
+                                ' a string value.
                                 For ix = 0 To wert.GetUpperBound(0)
                                     If Not wert(ix) = 0 Then
                                         AccountName = AccountName & Convert.ToChar(wert(ix))
                                     End If
 
                                 Next
+                            End If
 
                                 Dim StringToFind2 As String
 
@@ -210,7 +215,6 @@ Partial Module garbeLor
                                         GoTo NextProfileAccount
                                     End If
                                 End If
-                            End If
                         End If
 
                     Next ' CountAccounts
@@ -220,6 +224,7 @@ NextProfileAccount:
             Next
         Next
         If DebugMode Then WriteToEventLog("EMailAccountExist 016", EventLogEntryType.Information)
+        If rk IsNot Nothing Then rk.Close()
         Return FoundEmail
     End Function
 
