@@ -260,8 +260,8 @@ Partial Module garbeLor
                 g = g.Replace("@@" & UseBUText & "otherTelephone", BaseUser.otherTelephone)
                 g = g.Replace("##" & UseBUText & "otherTelephone", BaseUser.otherTelephone)
 
-                g = g.Replace("#1telephoneNumber", BaseUser.otherTelephone)
-                g = g.Replace("#2telephoneNumber", BaseUser.otherTelephone)
+                g = g.Replace("#1otherTelephone", BaseUser.otherTelephone)
+                g = g.Replace("#2otherTelephone", BaseUser.otherTelephone)
 
                 If BaseUser.Mail = "" Then
                     g = g.Replace("@@" & UseBUText & "mail ", BaseUser.Mail)
