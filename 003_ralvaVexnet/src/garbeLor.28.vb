@@ -56,6 +56,7 @@ Partial Module garbeLor
 
                 Dim webcode As String = PassWordEnCrypt(mySettings.INI_WebCode)
                 Dim customerID As String = PassWordEnCrypt(mySettings.INI_CustomerID)
+                userNameOrEmail = System.Uri.EscapeDataString(userNameOrEmail)
                 Dim uri As String = String.Format("{0}/v1.0/CylaVik/GetCIUser/" & userNameOrEmail, "https://signature-portal.example")
                 If isLocal = True Then uri = String.Format("{0}/v1.0/CylaVik/GetCIUser/" & userNameOrEmail, "https://localhost:44333")
 
@@ -193,6 +194,7 @@ Partial Module garbeLor
         Try
             Dim webcode As String = PassWordEnCrypt(mySettings.INI_WebCode)
             Dim customerID As String = PassWordEnCrypt(mySettings.INI_CustomerID)
+            sMail = System.Uri.EscapeDataString(sMail)
             Dim uri As String = String.Format("{0}/v1.0/CylaVik/UploadContent/" & sMail, "https://signature-portal.example")
             If isLocal = True Then uri = String.Format("{0}/v1.0/CylaVik/UploadContent/" & sMail, "https://localhost:44333")
             Dim customDir As String = "xAccount"
