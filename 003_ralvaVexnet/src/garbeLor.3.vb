@@ -42,6 +42,7 @@ Partial Module garbeLor
         Dim Profiles As String() = Nothing
         If MSVersion = modOfficeInstalled.MSOfficeVersion.Office2013 Then
             Try
+                CloseRegistryKey(rk)
                 rk = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(CitrixStartKey & "Software\Microsoft\Office\15.0\Outlook\Profiles\", False)
                 Profiles = rk.GetSubKeyNames
             Catch ex As Exception
@@ -49,6 +50,7 @@ Partial Module garbeLor
             End Try
         ElseIf MSVersion = modOfficeInstalled.MSOfficeVersion.Office2016 Then
             Try
+                CloseRegistryKey(rk)
                 rk = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(CitrixStartKey & "Software\Microsoft\Office\16.0\Outlook\Profiles\", False)
                 Profiles = rk.GetSubKeyNames
             Catch ex As Exception
@@ -89,6 +91,7 @@ Partial Module garbeLor
                             End If
                         End If
                         If DebugMode Then WriteToEventLog("GetOutlookAccounts 004", EventLogEntryType.Information)
+                        CloseRegistryKey(rk)
                         If MSVersion = modOfficeInstalled.MSOfficeVersion.Office2013 Then
                             Try
                                 ' OpenSubKey returns Nothing for a missing key rather than
@@ -119,6 +122,7 @@ Partial Module garbeLor
                             WriteToEventLog("Error in Profile... " & Profiles(x), EventLogEntryType.Warning)
                             Continue For
                         End If
+                        Dim rkRead As Microsoft.Win32.RegistryKey = rk
                         If MSVersion = modOfficeInstalled.MSOfficeVersion.Office2013 Then
                             Try
                                 ' The same key is opened a second time with write access, and its
@@ -141,6 +145,7 @@ Partial Module garbeLor
                                 If DebugMode Then WriteToEventLog("ex rk", EventLogEntryType.Information)
                             End Try
                         End If
+                        If rk IsNot rkRead Then rkRead.Close()
                         If DebugMode Then WriteToEventLog("GetOutlookAccounts 005", EventLogEntryType.Information)
                         ' If the key opened read-only but not writable, the whole method returns
                         ' here with only the accounts of earlier profiles. A missing read-only key
@@ -155,6 +160,7 @@ Partial Module garbeLor
                         For ce = 0 To Accounts.Length - 1
                             If DebugMode Then WriteToEventLog("GetOutlookAccounts 007 Key: " & Accounts(ce), EventLogEntryType.Information)
                             Dim sValue As String = ""
+                            CloseRegistryKey(rk)
                             If MSVersion = modOfficeInstalled.MSOfficeVersion.Office2013 Then
                                 Try
                                     rk = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(CitrixStartKey & "Software\Microsoft\Office\15.0\Outlook\Profiles\" & Profiles(x) & "\9375CFF0413111d3B88A00104B2A6676\" & Accounts(ce), True)
@@ -225,8 +231,15 @@ Partial Module garbeLor
         Catch ex As Exception
             If DebugMode Then WriteToEventLog("GetOutlookAccounts 017 ex: " & ex.ToString, EventLogEntryType.Warning)
             Return AccList
+        Finally
+            CloseRegistryKey(rk)
         End Try
     End Function
+
+    Private Sub CloseRegistryKey(ByRef rk As Microsoft.Win32.RegistryKey)
+        If rk IsNot Nothing Then rk.Close()
+        rk = Nothing
+    End Sub
 
     Private Function IsTemplate(ByVal sTemplate As String) As Boolean
         For i = 0 To CreateMultiFilesSpecialList.Count - 1
