@@ -155,9 +155,9 @@ NextIteration:
                         content = sHTML
 
 
-                        ' Exit Sub ends the whole method, so files after an empty one in
-                        ' ArrWordFiles are not processed.
-                        If String.IsNullOrEmpty(content) Then Exit Sub
+                        ' An empty file is skipped and the loop moves on to the next file in
+                        ' ArrWordFiles.
+                        If String.IsNullOrEmpty(content) Then Continue For
 
 
                         content = ImageScaleInContent(content, sFactor)
@@ -292,8 +292,8 @@ NextIteration:
                     ' The value ends at the next space inside the tag. For width=120 height=40,
                     ' width is "120" and width_Orig is "width=120". With width="120", the quotes
                     ' are dropped from width but kept in width_Orig. If width is the last
-                    ' attribute with no space before ">", width stays empty, Integer.Parse throws,
-                    ' and the Catch returns content with only the earlier images scaled.
+                    ' attribute with no space before ">", width stays empty and the width of that
+                    ' tag is left unscaled.
                     myHTML = AktueImage.Substring(pos + 6)
                     Dim width_Orig As String = AktueImage.Substring(pos)
                     pos = myHTML.IndexOf(" ")
@@ -305,14 +305,18 @@ NextIteration:
                     End If
 
                     'handle sFactor
-                    Dim width_int As Integer = Integer.Parse(width)
-                    ' Assigning the Single product to an Integer rounds to nearest, ties to even.
-                    ' For example, 120 * 1.5 gives 180, and 45 * 0.5 = 22.5 becomes 22.
-                    width_int = width_int * sFactor
-                    Dim width_Orig_new As String = width_Orig.Replace(width, width_int.ToString)
-                    ' Width is applied to the untouched tag and height to the result below, so
-                    ' both changes end up in AktueImage_new.
-                    AktueImage_new = AktueImage.Replace(width_Orig, width_Orig_new)
+                    Dim width_int As Integer
+                    If Integer.TryParse(width, width_int) Then
+                        ' Assigning the Single product to an Integer rounds to nearest, ties to even.
+                        ' For example, 120 * 1.5 gives 180, and 45 * 0.5 = 22.5 becomes 22.
+                        width_int = width_int * sFactor
+                        Dim width_Orig_new As String = width_Orig.Replace(width, width_int.ToString)
+                        ' Width is applied to the untouched tag and height to the result below, so
+                        ' both changes end up in AktueImage_new.
+                        AktueImage_new = AktueImage.Replace(width_Orig, width_Orig_new)
+                    Else
+                        WriteToEventLog("ImageScaleInContent WIDTH value not numeric: " & width_Orig, EventLogEntryType.Information)
+                    End If
 
                 Else
                     WriteToEventLog("ImageScaleInContent No WIDTH Tag in Content", EventLogEntryType.Information)
@@ -331,11 +335,15 @@ NextIteration:
 
                     End If
                     'handle sFactor
-                    Dim height_int As Integer = Integer.Parse(height)
-                    height_int = height_int * sFactor
-                    Dim height_Orig_real As String = height_Orig.Replace(height, height_int.ToString)
+                    Dim height_int As Integer
+                    If Integer.TryParse(height, height_int) Then
+                        height_int = height_int * sFactor
+                        Dim height_Orig_real As String = height_Orig.Replace(height, height_int.ToString)
 
-                    AktueImage_new = AktueImage_new.Replace(height_Orig, height_Orig_real)
+                        AktueImage_new = AktueImage_new.Replace(height_Orig, height_Orig_real)
+                    Else
+                        WriteToEventLog("ImageScaleInContent HEIGHT value not numeric: " & height_Orig, EventLogEntryType.Information)
+                    End If
                 Else
                     WriteToEventLog("ImageScaleInContent No HEIGHT Tag in Content", EventLogEntryType.Information)
                 End If
@@ -398,6 +406,7 @@ NextIteration:
             Catch ex As Exception
 
             End Try
+            If ArrWordFiles Is Nothing Then Exit Sub
             Dim foldername As String = "_files"
 
             For i As Integer = 0 To UBound(ArrWordFiles)
@@ -729,6 +738,7 @@ NextIteration:
                     bmpImportFile1.Dispose()
                     height = bmpImportFile2.Height.ToString
                     width = bmpImportFile2.Width.ToString
+                    bmpImportFile2.Dispose()
                 End If
 
                 sContent = String.Empty
