@@ -188,7 +188,7 @@ Partial Module garbeLor
 
                 Dim newCIGMailfile = "__gmailSig_" & Gmail & ".htm"
 
-                Dim SWCIGMail As New StreamWriter(Path.Combine(PathForSave, newCIGMailfile), True, System.Text.Encoding.Unicode)
+                Dim SWCIGMail As New StreamWriter(Path.Combine(PathForSave, newCIGMailfile), False, System.Text.Encoding.Unicode)
 
                 SWCIGMail.Write(ewsOptions.SignatureHtml)
                 SWCIGMail.Close()
@@ -203,6 +203,7 @@ Partial Module garbeLor
                 Dim procX As New System.Diagnostics.Process()
                 procX.StartInfo = New System.Diagnostics.ProcessStartInfo() With {.FileName = CIGMailapp, .Arguments = CIGMailParam, .UseShellExecute = False, .RedirectStandardOutput = True, .CreateNoWindow = True}
                 procX.Start()
+                procX.StandardOutput.ReadToEnd()
                 procX.WaitForExit()
                 If procX.ExitCode.ToString <> "0" Then
                     Splasher.Hide()
@@ -281,6 +282,7 @@ Partial Module garbeLor
                     Else
 
                         modEventLog.WriteToEventLog("CI-Kerio Templatefile NOT defined and Settings.cfg not exist", EventLogEntryType.Error)
+                        Return False
                     End If
                 End If
 
@@ -431,6 +433,7 @@ Partial Module garbeLor
                 FileIO = FileIO.Replace("<CIVALUE1>CIVALUE</CIVALUE1>", "<variable name=""" & variable & """ type=""boolean"">true</variable>")
                 IO.File.WriteAllText(Settingsfile, FileIO)
             Catch ex As Exception
+                modEventLog.WriteToEventLog("CI-Kerio UpdateSettingsFileWithKeriomailimgallowremote Exception: " & ex.ToString, EventLogEntryType.Error)
                 Return False
             End Try
             Return True
@@ -443,7 +446,7 @@ Partial Module garbeLor
     Public Function ClearPathVariables(sVal As String) As String
         sVal = sVal.Replace("%localappdata%", Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData))
         sVal = sVal.Replace("%appdata%", Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData))
-        sVal = sVal.Replace("%appdataweb%", Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData)).Replace("\", "/")
+        sVal = sVal.Replace("%appdataweb%", Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData).Replace("\", "/"))
         sVal = sVal.Replace("%logonserver%", Environ("logonserver"))
         sVal = sVal.Replace("%temp%", Environ("temp"))
         sVal = sVal.Replace("%programfiles(x86)%", Environ("programfiles(x86)"))
