@@ -345,12 +345,16 @@ Partial Module garbeLor
                     reader = New StreamReader(strFilePath, Encoding.Default)
                 End If
 
+                Try
                 Do While reader.Peek() > -1
                     ' Lines are lowercased and trimmed, and empty lines are dropped, so the
                     ' Contains check below compares against lowercased names.
                     Dim line As String = reader.ReadLine().ToLower.Trim
                     If Not String.IsNullOrEmpty(line) Then content.Add(line)
                 Loop
+                Finally
+                    reader.Close()
+                End Try
             End If
             ' to make sure, that Users in File where justed always processed
             ' (i.E. if just group-memberships change but also new Users join the group)
@@ -500,17 +504,18 @@ Partial Module garbeLor
                 Return allComObjects
             End If
 
-            ' Unlike ReadUserFile, items here are not lowercased and empty items are not dropped.
+            ' Unlike ReadUserFile, items here are not lowercased.
             Dim sContentItems = sContent.Split(Environment.NewLine).ToList()
 
             For Each additionalUser As clsAdditionalUser In AdditionalUsers
-                If Not sContentItems.Contains(additionalUser.sAMAccountName.ToLower) Then sContentItems.Add(additionalUser.sAMAccountName)
+                If Not sContentItems.Any(Function(x) String.Equals(x.Trim(), additionalUser.sAMAccountName, StringComparison.OrdinalIgnoreCase)) Then sContentItems.Add(additionalUser.sAMAccountName)
             Next
 
             For Each sContentItem In sContentItems
 
                 'Für jede Zeile einmal ausführen...!
                 Dim sReadPerson As String = sContentItem.Trim()
+                If String.IsNullOrEmpty(sReadPerson) Then Continue For
 
                 Dim ReadPerson() As String = sReadPerson.Split("\"c)
                 Dim sReadDomain As String = ReadPerson(0)
