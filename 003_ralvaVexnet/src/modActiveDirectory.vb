@@ -11,9 +11,12 @@ Module modActiveDirectory
         Try
             ' The directory entry binds lazily, so the credentials are only checked by FindOne
             ' below.
-            Dim objDirectoryEntry As New DirectoryEntry("LDAP://" & strDomain, strLoginName, strPassword)
-            Dim objDirectorySearch As New DirectorySearcher(objDirectoryEntry) With {.PageSize = 9000}
-            objDirectorySearch.FindOne()
+            If String.IsNullOrEmpty(strPassword) Then Return False
+            Using objDirectoryEntry As New DirectoryEntry("LDAP://" & strDomain, strLoginName, strPassword)
+                Using objDirectorySearch As New DirectorySearcher(objDirectoryEntry) With {.PageSize = 9000}
+                    objDirectorySearch.FindOne()
+                End Using
+            End Using
             AuthenticateUser = True
         Catch ex As Exception
             AuthenticateUser = False
