@@ -84,8 +84,8 @@ Module modEventLog
                         ' NICHT loggen
                         noInfoLog = True
                         ' From now on noInfoLog drops every non-error entry, and this entry is
-                        ' dropped as well.
-                        Exit Sub
+                        ' dropped as well unless it is an error.
+                        If EventType <> EventLogEntryType.Error Then Exit Sub
                     End If
                 End If
             Catch ex As Exception
