@@ -49,7 +49,9 @@ Module modOfficeInstalled
                    "PowerPoint.Application",
                    "Word.Application").ToString
             With Registry.ClassesRoot
-                OfficeAppInstalled = .OpenSubKey(strAppName, False) IsNot Nothing
+                Using rkApp As RegistryKey = .OpenSubKey(strAppName, False)
+                    OfficeAppInstalled = rkApp IsNot Nothing
+                End Using
             End With
         Catch ex As Exception
             WriteToEventLog("Could not read Office-KEY. Set found to TRUE.", EventLogEntryType.Warning)
@@ -83,7 +85,7 @@ Module modOfficeInstalled
                         "PowerPoint.Application",
                         "Word.Application").ToString
             'look up registry
-            Dim rkVer As RegistryKey = Registry.ClassesRoot.OpenSubKey(strAppName & "\CurVer\", False)
+            Using rkVer As RegistryKey = Registry.ClassesRoot.OpenSubKey(strAppName & "\CurVer\", False)
             'if no registry key, then set Office2003 and exit
             If rkVer Is Nothing Then Return MSOfficeVersion.Office2003
             'check if value is valid string
@@ -98,6 +100,7 @@ Module modOfficeInstalled
             If String.IsNullOrEmpty(strVer) Then Return MSOfficeVersion.Office2003
             'Now convert last part to number and give back as MSOfficeVersion
             Return CType(strVer, MSOfficeVersion)
+            End Using
 
         Catch
             WriteToEventLog("Could not read CurVer. Set NOTHING.", EventLogEntryType.Warning)
@@ -123,7 +126,9 @@ Module modOfficeInstalled
 
         Dim rK As Microsoft.Win32.RegistryKey
         rK = Registry.ClassesRoot
-        Return rK.OpenSubKey(strAppName, False) IsNot Nothing
+        Using rkApp As RegistryKey = rK.OpenSubKey(strAppName, False)
+            Return rkApp IsNot Nothing
+        End Using
 
     End Function
 
@@ -140,7 +145,9 @@ Module modOfficeInstalled
 
         Dim rK As Microsoft.Win32.RegistryKey
         rK = Registry.ClassesRoot
-        Return rK.OpenSubKey(strAppName, False) IsNot Nothing
+        Using rkApp As RegistryKey = rK.OpenSubKey(strAppName, False)
+            Return rkApp IsNot Nothing
+        End Using
 
     End Function
 
@@ -157,7 +164,9 @@ Module modOfficeInstalled
 
         Dim rK As Microsoft.Win32.RegistryKey
         rK = Registry.ClassesRoot
-        Return rK.OpenSubKey(strAppName, False) IsNot Nothing
+        Using rkApp As RegistryKey = rK.OpenSubKey(strAppName, False)
+            Return rkApp IsNot Nothing
+        End Using
 
     End Function
     Public Function OfficeAppInstalled15(ByVal nComponent As MSOfficeComponent) As Boolean
@@ -173,7 +182,9 @@ Module modOfficeInstalled
 
         Dim rK As Microsoft.Win32.RegistryKey
         rK = Registry.ClassesRoot
-        Return rK.OpenSubKey(strAppName, False) IsNot Nothing
+        Using rkApp As RegistryKey = rK.OpenSubKey(strAppName, False)
+            Return rkApp IsNot Nothing
+        End Using
 
     End Function
     Public Function OfficeAppInstalled16(ByVal nComponent As MSOfficeComponent) As Boolean
@@ -189,7 +200,9 @@ Module modOfficeInstalled
 
         Dim rK As Microsoft.Win32.RegistryKey
         rK = Registry.ClassesRoot
-        Return rK.OpenSubKey(strAppName, False) IsNot Nothing
+        Using rkApp As RegistryKey = rK.OpenSubKey(strAppName, False)
+            Return rkApp IsNot Nothing
+        End Using
 
     End Function
     ''' <summary>
@@ -231,6 +244,7 @@ Module modOfficeInstalled
                 OfficeInstallPath = RK.GetValue("SkipOpenAndSaveAsPlace", "").ToString
                 If OfficeInstallPath.Length <> 0 Then OfficeInstallPath = "Signatures"
             End If
+            RK.Close()
         End If
 
     End Function
