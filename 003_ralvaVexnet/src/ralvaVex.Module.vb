@@ -118,7 +118,7 @@ Partial Module garbeLor
                     clsLocaSettings = clsCylaVikXML.XMLReaderCylaVik(infname)
                     ' Compares the save timestamps of the two files. Equal values mean the local
                     ' __config settings stay in force without asking.
-                    If clsLocaSettings.INI_SaveDateTimeUTC <> myFromCloudsettings.INI_SaveDateTimeUTC Then
+                    If myFromCloudsettings IsNot Nothing AndAlso clsLocaSettings.INI_SaveDateTimeUTC <> myFromCloudsettings.INI_SaveDateTimeUTC Then
                         Dim msg_title As String = "Question"
                         Dim msg_string As String = "There are different configurations!" & Environment.NewLine & Environment.NewLine
                         msg_string = msg_string & "Cloud:" & myFromCloudsettings.INI_SaveDateTimeUTC & Environment.NewLine
@@ -147,10 +147,8 @@ Partial Module garbeLor
                                 InitMe()
                         End Select
                     End If
-                End If
-
-            Else
-                If ConfigMode AndAlso Not bNoCloudConf Then
+                Else
+                If ConfigMode AndAlso Not bNoCloudConf AndAlso myFromCloudsettings IsNot Nothing Then
 
                     'Hier den Export setzen
                     WriteToEventLog("Handle File from Cloud..." & runAttempt.ToString)
@@ -175,6 +173,7 @@ Partial Module garbeLor
 
                 End If
                 WriteToEventLog("Set done..." & runAttempt.ToString)
+                End If
             End If
 
             'Get CurrentUser
@@ -243,10 +242,11 @@ Partial Module garbeLor
                         If Not mySettings.INI_5_NotSaveThumnail AndAlso Not CurrentUser.thumbnailPhoto Is Nothing AndAlso Not String.IsNullOrEmpty(CStr(CurrentUser.thumbnailPhoto)) Then
                             Dim PathForThumb As String = IO.Path.Combine(PathForSave, "Images")
                             If Not IO.Directory.Exists(PathForThumb) Then IO.Directory.CreateDirectory(PathForThumb)
-                            Dim thmbImg As System.Drawing.Image = modForEWS.Base64ToImage(CStr(CurrentUser.thumbnailPhoto))
+                            Using thmbImg As System.Drawing.Image = modForEWS.Base64ToImage(CStr(CurrentUser.thumbnailPhoto))
                             Dim thmbImgName As String = IO.Path.Combine(PathForThumb, "thumb_" & CurrentUser.sAMAccountName & ".jpg")
                             If IO.File.Exists(thmbImgName) Then IO.File.Delete(thmbImgName)
                             thmbImg.Save(thmbImgName, Imaging.ImageFormat.Jpeg)
+                            End Using
                         Else
                             CurrentUser.thumbnailPhoto = Nothing
                         End If
@@ -259,10 +259,11 @@ Partial Module garbeLor
                         If Not mySettings.INI_5_NotSavejpegPhoto AndAlso Not CurrentUser.jpegPhoto Is Nothing AndAlso Not String.IsNullOrEmpty(CStr(CurrentUser.jpegPhoto)) Then
                             Dim PathForThumb As String = IO.Path.Combine(PathForSave, "Images")
                             If Not IO.Directory.Exists(PathForThumb) Then IO.Directory.CreateDirectory(PathForThumb)
-                            Dim thmbImg As System.Drawing.Image = modForEWS.Base64ToImage(CStr(CurrentUser.jpegPhoto))
+                            Using thmbImg As System.Drawing.Image = modForEWS.Base64ToImage(CStr(CurrentUser.jpegPhoto))
                             Dim thmbImgName As String = IO.Path.Combine(PathForThumb, "jpeg_" & CurrentUser.sAMAccountName & ".jpg")
                             If IO.File.Exists(thmbImgName) Then IO.File.Delete(thmbImgName)
                             thmbImg.Save(thmbImgName, Imaging.ImageFormat.Jpeg)
+                            End Using
                         Else
                             CurrentUser.jpegPhoto = Nothing
                         End If
@@ -355,7 +356,7 @@ Partial Module garbeLor
                     Dim encoding = Text.Encoding.Default
                     If LoadSaveUnicode Then encoding = Text.Encoding.Unicode
 
-                    For z As Integer = 0 To fileNameList(1).Length - 1
+                    For z As Integer = 0 To fileNameList.Count - 1
                     Next
 
 
