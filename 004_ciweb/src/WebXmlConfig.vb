@@ -38,7 +38,7 @@ Module WebXmlConfig
             Dim uniEncode As New System.Text.UnicodeEncoding()
             ' UnicodeEncoding writes UTF-16 little-endian with a byte order mark, and the XML
             ' declaration names that encoding.
-            Dim XMLWriter As New XmlTextWriter(IniFile, uniEncode)
+            Using XMLWriter As New XmlTextWriter(IniFile, uniEncode)
 
             With XMLWriter
 
@@ -128,6 +128,7 @@ Module WebXmlConfig
 
             End With
 
+            End Using
 
         Catch e As Exception
 
@@ -149,7 +150,7 @@ Module WebXmlConfig
         Dim fieldname As String
         Dim fieldvalue As String
 
-        Dim XMLReader As XmlReader = New XmlTextReader(IniFile)
+        Using XMLReader As XmlReader = New XmlTextReader(IniFile)
 
         With XMLReader
 
@@ -375,6 +376,8 @@ Module WebXmlConfig
             .Close()
 
         End With
+
+        End Using
 
     End Sub
 
