@@ -59,6 +59,14 @@ Public Class GMailSettingsTests
     End Sub
 
     <Fact>
+    Public Sub MalformedSettingsFileCanBeSavedAgainAfterTheFailedRead()
+        Dim iniFile As String = Path.Combine(_store, "CI-GSuite.xml")
+        File.WriteAllText(iniFile, "<Optionen><Option Domain=""company.example"" />")
+        Assert.ThrowsAny(Of Exception)(Sub() ModXML.XMLGMailReader(iniFile))
+        File.WriteAllText(iniFile, "<Optionen />")
+    End Sub
+
+    <Fact>
     Public Sub ProfileEnumeratorLoadsTheDomainUsersOnce()
         ' The credential as Mainform builds it for loading the list.
         Dim key As New X509Certificate2(Global.GMailSettings.My.Resources.Resources.ci_solution_58440b868582, "notasecret", X509KeyStorageFlags.Exportable)
