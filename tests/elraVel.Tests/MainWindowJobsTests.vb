@@ -161,6 +161,15 @@ Public Class MainWindowJobsTests
     End Sub
 
     <Fact>
+    Public Sub Editor_OpeningATemplateDropsTheXmlDeclarationBeforeTheDoctype()
+        Dim sFile As String = Path.Combine(dir, "Decl.htm")
+        File.WriteAllText(sFile, "<?xml version=""1.0""?><!DOCTYPE html><html><body>Sig</body></html>")
+        StartMod.htmlEd = New Editor_frm
+        StartMod.htmlEd.Init(sFile, dir)
+        Assert.Equal("<!DOCTYPE html><html><body>Sig</body></html>", StartMod.htmlEd.Editor.Text)
+    End Sub
+
+    <Fact>
     Public Sub UnicodeCommand_RewritesHtmAndTxtAsUtf16()
         StartMod.htmlEd = New Editor_frm
         File.WriteAllText(Path.Combine(dir, "Sig.htm"), "<html><body>Grüße</body></html>", Encoding.Default)
