@@ -681,6 +681,7 @@ Public Class SpezVar
             e.Handled = True
 
             Dim t As String = Clipboard.GetText()
+            t = t.Replace("&", "&amp;").Replace("<", "&lt;").Replace(">", "&gt;")
             t = t.Replace(Environment.NewLine, "<br>")
 
             Editor.EditInsertHtml(t)
