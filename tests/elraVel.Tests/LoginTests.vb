@@ -43,8 +43,9 @@ Public Class LoginTests
         u.MemberOf.Add("Signature-Editors")
         u.MemberOf.Add("Domain Users")
         Using login As New frmLogin
-            ' A plain filter is a part of a group name.
-            Assert.True(login.CheckIfUserInMemberOrOU(u, "editors"))
+            ' A plain filter is a whole group name.
+            Assert.True(login.CheckIfUserInMemberOrOU(u, "signature-editors"))
+            Assert.False(login.CheckIfUserInMemberOrOU(u, "editors"))
             Assert.False(login.CheckIfUserInMemberOrOU(u, "Admins"))
             ' $oub: the user's own (first) OU.
             Assert.True(login.CheckIfUserInMemberOrOU(u, "$oub=sales"))
