@@ -100,6 +100,17 @@ Public Class MainWindowJobsTests
     End Sub
 
     <Fact>
+    Public Sub SpecialVariables_ABlockWithoutItsTextKeepsItWhenTheSelectionMovesOn()
+        File.WriteAllText(Path.Combine(dir, "Marketing.htm"), TwoBlocks, Encoding.Default)
+        OpenSpecialVariables("Marketing.htm")
+        StartMod.formSpecialVarList.GridEX2.Row = 0
+        StartMod.formSpecialVarList.GridEX2.Row = 1
+        StartMod.formSpecialVarList.GridEX2.Row = 0
+        StartMod.formSpecialVar.SaveSpecialVarsAndCreateRtfTxt()
+        Assert.Contains("Meet us at the fair", File.ReadAllText(Path.Combine(dir, "Marketing.htm")))
+    End Sub
+
+    <Fact>
     Public Sub SpecialVariables_UnicodeAutoSavesUtf16AndAnOddReplacementListKeepsItsPairs()
         File.WriteAllText(Path.Combine(dir, "Odd.htm"), "<html><body>{##A}old text{end ##A}</body></html>", Encoding.Default)
         Dim sReplace As String = Path.Combine(System.Windows.Forms.Application.StartupPath, "Odd_htm.txt")
