@@ -2204,6 +2204,7 @@ Partial Module garbeLor
                                                 cWS = New clsWebService(mySettings.INI_ExchangeServerUser, myPasscode, mySettings.INI_ExchangeServerDomain, False)
                                                 If Not cWS Is Nothing Then
                                                     bLoginOK = cWS.InitSession2010(mySettings.INI_Protocol, mySettings.INI_ExchangeServer, InitMe)
+                                                    If Not bLoginOK Then cWS = Nothing
                                                 End If
                                             End If
                                             If Not cWS Is Nothing Then
