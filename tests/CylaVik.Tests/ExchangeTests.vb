@@ -504,6 +504,27 @@ Public Class ExchangeServiceMailboxTests
     End Sub
 
     <Fact>
+    Public Sub AddressList_ASearchTheServiceRefusesLeavesTheSearchOpen()
+        EwsSettings("wrong-password")
+        Dim before As String = Environment.GetEnvironmentVariable("EXCHANGE_STANDIN_DIR")
+        Environment.SetEnvironmentVariable("EXCHANGE_STANDIN_DIR", r.Store)
+        Try
+            garbeLor.mySettings = clsCylaVikXML.XMLReaderCylaVik(Path.Combine(r.Dir, "CylaVik.xml"))
+            garbeLor.cWServiceMailbox = Nothing
+            Using a As New AdressList
+                a.Show()
+                a.tbSearchFor.Text = "Anna"
+                a.bnSearch.PerformClick()
+                Assert.True(a.bnSearch.Enabled)
+                Assert.True(a.lvDetails.Enabled)
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("EXCHANGE_STANDIN_DIR", before)
+            garbeLor.cWServiceMailbox = Nothing
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub EditLanguageFiles_AreReadFromAndSavedToTheServiceMailbox()
         EwsSettings(ADStandIn.AdminPassword, "EWSXML=""True""")
         File.WriteAllText(Path.Combine(r.Dir, "ci-edit-lng-en.xml"), "<Optionen><Option TxtTextHeader=""Local header"" /></Optionen>")
