@@ -231,6 +231,8 @@ Public Class AdressListAD
             ShowProgressState(False)
             UpdateSearch()
         Catch ex As Exception
+            ShowProgressState(False)
+            Me.bnSearch.Enabled = True
             If StartMod.gSettings.UserLanguage.ToLower.StartsWith("de") Then
                 MessageBox.Show("Die Suche nach dem Stellvertreter konnte nicht durchgeführt werden. Es besteht keine Netzwerkverbindung." _
                                 & System.Environment.NewLine & "Bitte kontaktieren Sie Ihren zuständigen IT Service Desk.", "Fehler",
