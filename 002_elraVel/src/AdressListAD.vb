@@ -400,6 +400,9 @@ Public Class AdressListAD
                             ' nuMaxResults keeps the limit between 1 and 999.
                             If inCounter = MaxCountOfResults Then
                                 srrRootDSE.Close()
+                                results.Dispose()
+                                search.Dispose()
+                                EntryOrgBase.Dispose()
                                 Return returnList
                             Else
                                 Continue For
@@ -407,7 +410,10 @@ Public Class AdressListAD
                         End If
                     Next
                 End If
+                results.Dispose()
             Next
+            search.Dispose()
+            EntryOrgBase.Dispose()
 
             srrRootDSE.Close()
         Catch ex As Exception
