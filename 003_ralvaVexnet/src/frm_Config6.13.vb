@@ -55,10 +55,8 @@ Partial Public Class frm_Config6
         mySettings.INI_4_SetContact = cbSignaturesToContact.Checked
 
         mySettings.INI_PicFromSig = cboImageFromSig.Text
-        ' Init puts INI_PicxTop into tbifsleft and INI_PicxLeft into tbifstop; they go back the
-        ' same way.
-        mySettings.INI_PicxTop = tbifsleft.Text
-        mySettings.INI_PicxLeft = tbifstop.Text
+        mySettings.INI_PicxLeft = tbifsleft.Text
+        mySettings.INI_PicxTop = tbifstop.Text
         mySettings.INI_PicxWidth = tbifswidth.Text
         mySettings.INI_PicxHeight = tbifsheight.Text
         mySettings.INI_PicxQuality = tbifsQuality.Text
