@@ -52,6 +52,20 @@ Public Class ReplacementRulesTests
     End Sub
 
     <Fact>
+    Public Sub Variables_FilledSubFieldsOfXDataStayInTheText()
+        Dim u As CIUser = Anna()
+        u(2) = "Wien;1010"
+        Dim text = clsReplacements.ReplaceTxTVariable("Ort: ##xData2x0" & vbCrLf & "PLZ: ##xData2x1" & vbCrLf & "Ende", u, garbeLor.mySettings)
+        Assert.Equal("Ort: Wien" & vbCrLf & "PLZ: 1010" & vbCrLf & "Ende", text)
+    End Sub
+
+    <Fact>
+    Public Sub Variables_EmptyOneOnTheLastLineRemovesOnlyThatLine()
+        Dim text = clsReplacements.ReplaceInTXT("Anna" & vbCrLf & "Fax ##fax" & vbCrLf & "Berg" & vbCrLf & "Mobil ##fax", "##fax")
+        Assert.Equal("Anna" & vbCrLf & "Berg", text)
+    End Sub
+
+    <Fact>
     Public Sub ByGroup_MembersGetTheFirstTextOthersTheSecond()
         garbeLor.mySettings.INI_3_DefReplaceByMemberOrOU.Add("G-Vertrieb;[[team]];Team Vertrieb;Team")
         garbeLor.mySettings.INI_3_DefReplaceByMemberOrOU.Add("$oub=IT;[[ort]];IT Hamburg;Zentrale")
