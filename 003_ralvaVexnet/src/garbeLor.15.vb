@@ -215,11 +215,12 @@ Partial Module garbeLor
 
         Dim conCylaVik As OleDb.OleDbConnection = Nothing
         Try
-            ' If the connection string is rejected, conCylaVik stays Nothing and the Open below
-            ' fails, so the function returns False.
+            ' If the connection string is rejected, the error is logged and the function returns
+            ' False.
             conCylaVik = New OleDb.OleDbConnection(conDBStringConn)
         Catch ex As Exception
-            MessageBox.Show(ex.ToString)
+            WriteToEventLog("Connection create error: " & ex.ToString, EventLogEntryType.Error)
+            Return False
         End Try
 
         Dim cmdSqlOleDb As OleDb.OleDbCommand = New OleDb.OleDbCommand(strNewSQLView, conCylaVik)
@@ -240,6 +241,7 @@ Partial Module garbeLor
             dr = cmdSqlOleDb.ExecuteReader()
         Catch ex As Exception
             WriteToEventLog("Execute error: " & ex.Message, EventLogEntryType.Error)
+            conCylaVik.Close()
             Return False
         End Try
 
