@@ -149,6 +149,16 @@ Public Class ExchangeOwaTests
     End Sub
 
     <Fact>
+    Public Sub SetOwa_RemovesAPictureAtTheStartOfTheSignature()
+        OwaSettings("ExPass-1", "RemovePictureInOwa=""True""")
+        File.WriteAllText(Path.Combine(r.Dir, "Standard.htm"), "<img alt=""Company Logo"" src=""images/logo.png""><p>@@givenName @@sn</p>")
+        r.Run("jdoe", "/userxml", "/setowa")
+        Dim html = CStr(XElement.Load(r.MailboxFile(Host, "jdoe@example.test", "owa.xml")).Attribute("SignatureHtml"))
+        Assert.Contains("Company Logo<p>John Doe</p>", html)
+        Assert.DoesNotContain("<img", html)
+    End Sub
+
+    <Fact>
     Public Sub OwaOnly_SetsTheTextSignatureWithoutOutlook()
         OwaSettings("ExPass-1", "Ioc=""False""", "UseTxtforOWA=""True""", "UseTxtforOWAStartTag=""&lt;div class=&quot;sig&quot;&gt;""", "UseTxtforOWAEndTag=""&lt;/div&gt;""")
         ' Without Outlook on the machine a plain run ends at the Outlook check.
