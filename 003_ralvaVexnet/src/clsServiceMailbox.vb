@@ -1192,6 +1192,7 @@ Public Class clsServiceMailbox
                                                     Case ".emf"
                                                         sBase64 = ImageToBase64(fInfo.FullName, qqq, Drawing.Imaging.ImageFormat.Emf)
                                                 End Select
+                                                qqq.Dispose()
                                                 If Not String.IsNullOrEmpty(sBase64) Then
                                                     Dim sImageName As String = fInfo.FullName.Substring(TemplatePath.Length).Replace("\", "/")
                                                     sList.Add(fInfo.Name & ";" & _
