@@ -403,6 +403,15 @@ Public Class LocalJobsTests
         Assert.Empty(mails)
     End Sub
 
+    <Fact>
+    Public Sub J1_M365NamesAreRewrittenOnTheNextRun()
+        WriteSettings()
+        Assert.Equal(0, Run("/userxml", "/ioc", "/m365", "/user:anna", "/output:" & outDir))
+        Assert.Equal(0, Run("/userxml", "/ioc", "/m365", "/user:anna", "/output:" & outDir))
+        Dim htm = File.ReadAllText(Out("Standard (anna@corp.example).htm"))
+        Assert.Equal(htm.IndexOf("Anna Berg"), htm.LastIndexOf("Anna Berg"))
+    End Sub
+
 End Class
 
 ' J10: the other users of the share's list (PathForMultiUserSignatures\<user>.txt) each get their own
