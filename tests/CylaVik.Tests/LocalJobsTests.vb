@@ -412,6 +412,14 @@ Public Class LocalJobsTests
         Assert.Equal(htm.IndexOf("Anna Berg"), htm.LastIndexOf("Anna Berg"))
     End Sub
 
+    <Fact>
+    Public Sub J1_NowFormatAfterThePlainWord()
+        Template("Standard.htm", "<html><body>nowformat: @@nowformat(yyyy)</body></html>")
+        WriteSettings()
+        Assert.Equal(0, Run("/userxml", "/ioc", "/user:anna", "/output:" & outDir))
+        Assert.Contains("nowformat: " & Date.Now.Year, File.ReadAllText(Out("Standard.htm")))
+    End Sub
+
 End Class
 
 ' J10: the other users of the share's list (PathForMultiUserSignatures\<user>.txt) each get their own
