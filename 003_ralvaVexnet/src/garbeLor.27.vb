@@ -205,7 +205,7 @@ Partial Module garbeLor
                     ' The user is asked only when the downloaded cloud settings and the local
                     ' __config copy carry different save times. Yes adopts the cloud settings; No
                     ' deletes the download and reloads the local file.
-                    If tmpSettings.INI_SaveDateTimeUTC <> INI_SecondSettings.INI_SaveDateTimeUTC Then
+                    If INI_SecondSettings IsNot Nothing AndAlso tmpSettings.INI_SaveDateTimeUTC <> INI_SecondSettings.INI_SaveDateTimeUTC Then
                         Dim TitleQuestion As String = "Question"
                         Dim QuestionString As String = "There are different configurations!" & Environment.NewLine & Environment.NewLine
                         QuestionString &= "Cloud:" & INI_SecondSettings.INI_SaveDateTimeUTC & Environment.NewLine
@@ -235,11 +235,10 @@ Partial Module garbeLor
                         End If
                     End If
 
-                End If
-            Else
+                Else
                 'Set the downloaded settings
                 If ConfigMode Then
-                    If Not ErrorOnSetSettings Then
+                    If Not ErrorOnSetSettings AndAlso INI_SecondSettings IsNot Nothing Then
                         WriteToEventLog("Handle File from Cloud..." & c.ToString)
                         Dim tmpSetting As clsCylaVikSettings = Nothing
                         Try
@@ -269,7 +268,7 @@ Partial Module garbeLor
 
                 End If
                 WriteToEventLog("Set done..." & c.ToString)
-
+                End If
             End If
 
             'Read from Active Directory
@@ -340,7 +339,7 @@ Partial Module garbeLor
 
                             Dim tmpImagePath As String = Path.Combine(PathForSave, "Images")
                             If Not Directory.Exists(tmpImagePath) Then Directory.CreateDirectory(tmpImagePath)
-                            Dim tmpImageFromBase64 = modForEWS.Base64ToImage(CurrentUser.thumbnailPhoto)
+                            Using tmpImageFromBase64 = modForEWS.Base64ToImage(CurrentUser.thumbnailPhoto)
                             ' The account name comes from the server reply, so the file name is
                             ' passed through CombineInsideFolder to keep it inside the Images
                             ' folder; a throw lands in the catch below.
@@ -349,6 +348,7 @@ Partial Module garbeLor
                             ' than failing on an existing one.
                             If File.Exists(tmpImageForSave) Then File.Delete(tmpImageForSave)
                             tmpImageFromBase64.Save(tmpImageForSave, System.Drawing.Imaging.ImageFormat.Jpeg)
+                            End Using
 
                         Else
                             ' When the setting is off or no photo came back, the photo is cleared
@@ -369,12 +369,13 @@ Partial Module garbeLor
                         If Not mySettings.INI_5_NotSavejpegPhoto AndAlso CurrentUser.jpegPhoto IsNot Nothing AndAlso Not String.IsNullOrEmpty(CurrentUser.jpegPhoto) Then
                             Dim tmpImagePath As String = Path.Combine(PathForSave, "Images")
                             If Not Directory.Exists(tmpImagePath) Then Directory.CreateDirectory(tmpImagePath)
-                            Dim tmpImageFromBase64 = modForEWS.Base64ToImage(CurrentUser.jpegPhoto)
+                            Using tmpImageFromBase64 = modForEWS.Base64ToImage(CurrentUser.jpegPhoto)
                             ' Same rule as the thumbnail: the server-supplied name is kept inside
                             ' Images, and an old file is replaced.
                             Dim tmpImageForSave = CombineInsideFolder(tmpImagePath, "jpeg_" + CurrentUser.sAMAccountName + ".jpg")
                             If File.Exists(tmpImageForSave) Then File.Delete(tmpImageForSave)
                             tmpImageFromBase64.Save(tmpImageForSave, System.Drawing.Imaging.ImageFormat.Jpeg)
+                            End Using
 
                         Else
                             CurrentUser.jpegPhoto = Nothing
