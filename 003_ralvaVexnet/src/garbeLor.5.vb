@@ -1406,10 +1406,11 @@ Partial Module garbeLor
                                 Dim newDirectoryForImage As String = Path.Combine(PathForSave, "Images")
                                 If Not Directory.Exists(newDirectoryForImage) Then Directory.CreateDirectory(newDirectoryForImage)
                                 If TypeOf CurrentUser.thumbnailPhoto Is String Then
-                                    Dim strImage As Image = Base64ToImage(CStr(CurrentUser.thumbnailPhoto))
+                                    Using strImage As Image = Base64ToImage(CStr(CurrentUser.thumbnailPhoto))
                                     Dim strImageFile As String = Path.Combine(newDirectoryForImage, "thumb_" & CurrentUser.sAMAccountName & ".jpg")
                                     If File.Exists(strImageFile) Then File.Delete(strImageFile)
                                     strImage.Save(strImageFile, Imaging.ImageFormat.Jpeg)
+                                    End Using
                                 Else
                                     System.IO.File.WriteAllBytes(Path.Combine(newDirectoryForImage, "thumb_" & CurrentUser.sAMAccountName & ".jpg"), DirectCast(CurrentUser.thumbnailPhoto, Byte()))
                                 End If
@@ -1428,10 +1429,11 @@ Partial Module garbeLor
                                 Dim newDirectoryForImage As String = Path.Combine(PathForSave, "Images")
                                 If Not Directory.Exists(newDirectoryForImage) Then Directory.CreateDirectory(newDirectoryForImage)
                                 If TypeOf CurrentUser.jpegPhoto Is String Then
-                                    Dim strImage As Image = Base64ToImage(CStr(CurrentUser.jpegPhoto))
+                                    Using strImage As Image = Base64ToImage(CStr(CurrentUser.jpegPhoto))
                                     Dim strImageFile As String = Path.Combine(newDirectoryForImage, "jpeg_" & CurrentUser.sAMAccountName & ".jpg")
                                     If File.Exists(strImageFile) Then File.Delete(strImageFile)
                                     strImage.Save(strImageFile, Imaging.ImageFormat.Jpeg)
+                                    End Using
                                 Else
                                     System.IO.File.WriteAllBytes(Path.Combine(newDirectoryForImage, "jpeg_" & CurrentUser.sAMAccountName & ".jpg"), DirectCast(CurrentUser.jpegPhoto, Byte()))
                                 End If
