@@ -213,6 +213,22 @@ Public Class CloudPortalTests
         Assert.False(Directory.Exists(Path.Combine(dir, "home", ".local", "share", "cylavik", "__Cloud-Mode")))
     End Sub
 
+    <Fact>
+    Public Sub Sync_AListOfOneFileWithoutALineBreakIsFetched()
+        clsCylaVikXML.XMLWriterCylaVik(Path.Combine(dir, "CylaVik.xml"), portal.Settings("local"), False)
+        Dim htm As String = Path.Combine(portal.Folder, "files", "Standard.htm")
+        Dim list As String = Path.Combine(portal.Folder, "files", "__cloudfilelist.txt")
+        Using md5 = Security.Cryptography.MD5.Create()
+            File.WriteAllText(list, "Standard.htm;" & New FileInfo(htm).Length & ";" & BitConverter.ToString(md5.ComputeHash(File.ReadAllBytes(htm))).Replace("-", "").ToLowerInvariant())
+        End Using
+        Try
+            Run()
+        Finally
+            File.Delete(list)
+        End Try
+        Assert.Equal(File.ReadAllText(htm), File.ReadAllText(Path.Combine(dir, "home", ".local", "share", "cylavik", "__Cloud-Mode", "Standard.htm")))
+    End Sub
+
     ' Connects to the portal's sample customer as shipped (stubs/CloudPortal/sample-data).
     <Fact>
     Public Sub ConnectCloud_ConnectWritesTheSettingsWhereTheStartReadsThem()
