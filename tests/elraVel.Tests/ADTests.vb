@@ -42,4 +42,9 @@ Public Class ADTests
         Assert.False(AuthenticateUser(GetDomainName(), "asmith", "wrong"))
     End Sub
 
+    <Fact>
+    Public Sub Login_EmptyPasswordIsRefused()
+        Assert.False(AuthenticateUser(GetDomainName(), "asmith", ""))
+    End Sub
+
 End Class
