@@ -212,7 +212,7 @@ Public Class clsReplacements
 
                         ' The pattern needs a "*" at its start, its end, or both: "*x*" means
                         ' contains, "*x" means ends with, and "x*" means starts with. A
-                        ' pattern with no "*" at either end matches nothing. All "*" are
+                        ' pattern with no "*" at either end must equal the address. All "*" are
                         ' removed before comparing, so "10.*.1*" tests the prefix "10..1".
                         If (sSearchFor.StartsWith("*")) And (sSearchFor.EndsWith("*")) Then
                             If myIP.ToLower.IndexOf(sSearchFor.ToLower.Replace("*", "")) > -1 Then bFound = True : Exit For
@@ -220,6 +220,8 @@ Public Class clsReplacements
                             If myIP.ToLower.EndsWith(sSearchFor.ToLower.Replace("*", "")) Then bFound = True : Exit For
                         ElseIf sSearchFor.EndsWith("*") Then
                             If myIP.ToLower.StartsWith(sSearchFor.ToLower.Replace("*", "")) Then bFound = True : Exit For
+                        ElseIf myIP.ToLower = sSearchFor.ToLower Then
+                            bFound = True : Exit For
                         End If
                     Else
                         If Debugmode Then Log.Debug(String.Format("ip {0} ignored ", IPAddr.ToString))

@@ -394,8 +394,8 @@ Partial Module garbeLor
                                             ' The pattern needs a "*": "*x*" is a contains match,
                                             ' "*x" an ends-with match and "x*" a starts-with
                                             ' match, and every "*" is removed before comparing. A
-                                            ' pattern without "*" never matches, so the rule is
-                                            ' skipped. Example: "10.1.*" matches 10.1.4.20.
+                                            ' pattern without "*" must equal the address.
+                                            ' Example: "10.1.*" matches 10.1.4.20.
                                             If vip.StartsWith("*") And vip.EndsWith("*") Then
                                                 If ips.ToLower.IndexOf(vip.ToLower.Replace("*", "")) > -1 Then
                                                     ipfound = True
@@ -413,6 +413,9 @@ Partial Module garbeLor
                                                     ipfound = True
                                                     Exit For
                                                 End If
+                                            ElseIf ips.ToLower = vip Then
+                                                ipfound = True
+                                                Exit For
                                             End If
                                         Else
                                             If DebugMode Then modEventLog.WriteToEventLog(String.Format("ip {0} ignored ", ipitem.ToString), EventLogEntryType.Information)
