@@ -51,7 +51,7 @@ Module clsmodEventLog
                     ' will be done only once per Process
                     If RKalreadyChecked = False Then
                         ' A LogEvents value of "0" turns off non-error logging for the rest of the
-                        ' process. The current entry is dropped as well.
+                        ' process. The current entry is dropped as well unless it is an error.
                         RKalreadyChecked = True
                         Try
                             Dim rkCheckLogEvents As Microsoft.Win32.RegistryKey
@@ -62,7 +62,7 @@ Module clsmodEventLog
                                 Dim rkCheckLogEvents_Value As String = rkCheckLogEvents.GetValue("LogEvents").ToString
                                 If rkCheckLogEvents_Value = "0" Then
                                     noInfoLog = True
-                                    Exit Function
+                                    If EventType <> EventLogEntryType.Error Then Exit Function
                                 End If
                             End If
                         Catch ex5433 As Exception
