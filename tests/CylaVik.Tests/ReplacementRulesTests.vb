@@ -74,6 +74,14 @@ Public Class ReplacementRulesTests
     End Sub
 
     <Fact>
+    Public Sub ByIp_AnAddressOfThisMachineMatchesWithAndWithoutAWildcard()
+        Dim ip = Net.Dns.GetHostEntry(Net.Dns.GetHostName()).AddressList.First(Function(a) a.AddressFamily = Net.Sockets.AddressFamily.InterNetwork).ToString()
+        garbeLor.mySettings.INI_3_DefReplaceByMemberOrOU.Add("$ip=" & ip & ";[[netz]];Intern;Extern")
+        garbeLor.mySettings.INI_3_DefReplaceByMemberOrOU.Add("$ip=" & ip.Split("."c)(0) & ".*;[[ort]];Büro;Unterwegs")
+        Assert.Equal("Intern / Büro", clsReplacements.ReplaceByMemberOrOU("[[netz]] / [[ort]]", Anna(), garbeLor.mySettings))
+    End Sub
+
+    <Fact>
     Public Sub ByDate_InsideTheRangeAndOutside()
         Dim culture = Thread.CurrentThread.CurrentCulture
         Thread.CurrentThread.CurrentCulture = New CultureInfo("de-DE")
