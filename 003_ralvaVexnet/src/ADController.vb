@@ -1560,6 +1560,8 @@ DoConnect:
             Next
         End If
         domainEntry.Close()
+        foundUsers.Dispose()
+        domainSearcher.Dispose()
 
         Return _list
     End Function
@@ -2019,6 +2021,7 @@ DoConnect:
                 End Try
 
             Next
+            results.Dispose()
 
         Catch ex As Exception
             WriteToEventLog(String.Format("ERROR GetGroupMembers Level 1 - EX: {0}", ex.Message))
