@@ -111,7 +111,7 @@ Public Class ExchangeRun
     End Function
 End Class
 
-' J5 web-mail signature, J6 out-of-office text and J7 mailbox templates: the user comes from /userxml,
+' Web-mail signature, out-of-office text and mailbox templates: the user comes from /userxml,
 ' the server (ExchangeServer) is the stand-in's host 127.0.0.1, signed in as the Exchange admin account.
 Public Class ExchangeOwaTests
     Implements IDisposable
@@ -286,7 +286,7 @@ Public Class ExchangeOwaTests
 
 End Class
 
-' J9 the service mailbox signatures@example.test on 127.0.0.1 (EWSServerUrl). The EWS account CORP\svc-signature
+' The service mailbox signatures@example.test on 127.0.0.1 (EWSServerUrl). The EWS account CORP\svc-signature
 ' is also the directory account of the AD stand-in; its own mailbox is admin@example.test, so what the
 ' program keeps in the service mailbox is read from there and not from the account's own.
 <Collection("AD")>

@@ -168,7 +168,7 @@ Public Class LocalJobsTests
     Inherits CylaVikRun
 
     <Fact>
-    Public Sub J1_SignaturesFromTheTemplates()
+    Public Sub SignaturesFromTheTemplates()
         WriteSettings("DeploySubFolders=""True""", "DeleteOtherSignatures=""True""", "SignaturesReadonly=""True""", "CreateRtfFromHtm=""True""")
         Directory.CreateDirectory(Path.Combine(outDir, ".keep"))
         File.WriteAllText(Out("Alt.htm"), "old")
@@ -196,7 +196,7 @@ Public Class LocalJobsTests
     End Sub
 
     <Fact>
-    Public Sub J1_FileNamesOfVariantsAndRename()
+    Public Sub FileNamesOfVariantsAndRename()
         WriteSettings("CreateMultiFilesStartsWith=""Standard;Standard_DE;Standard_EN""")
         Assert.Equal(0, Run("/userxml", "/ioc", "/user:ben", "/renameto:_@@sAMAccountName", "/output:" & outDir))
         Assert.Equal({"Kurz_ben.htm", "Standard_DE_ben.htm", "Standard_EN_ben.htm", "Standard_ben.htm"},
@@ -205,7 +205,7 @@ Public Class LocalJobsTests
     End Sub
 
     <Fact>
-    Public Sub J2_PersonalDataOverridesTheUserRecord()
+    Public Sub PersonalDataOverridesTheUserRecord()
         Dim dataDir = Path.Combine(dir, "userdata")
         Directory.CreateDirectory(dataDir)
         File.WriteAllText(Path.Combine(dataDir, "anna.xml"), "<?xml version=""1.0"" encoding=""utf-16""?><Optionen><Option USER_telephoneNumber=""+49 30 999-1"" /><Option USER_title=""Leiterin Vertrieb"" /></Optionen>", Encoding.Unicode)
@@ -215,7 +215,7 @@ Public Class LocalJobsTests
     End Sub
 
     <Fact>
-    Public Sub J3_OutlookAccountsGetTheSignaturesOfTheirRule()
+    Public Sub OutlookAccountsGetTheSignaturesOfTheirRule()
         SeedOutlookProfile("anna@corp.example", "info@corp.example", "privat@example.org")
         WriteSettings("AccountData2=""info@corp.example;Kurz;&lt;nothing&gt;""", "AccountData3=""$memberof=G-Technik;Kurz;Kurz""",
                       "AccountData4=""privat@example.org;&lt;nothing&gt;;&lt;nothing&gt;""")
@@ -231,7 +231,7 @@ Public Class LocalJobsTests
     End Sub
 
     <Fact>
-    Public Sub J3_GroupRuleDecidesForItsMembers()
+    Public Sub GroupRuleDecidesForItsMembers()
         SeedOutlookProfile("ben@corp.example")
         WriteSettings("AccountData2=""$memberof=G-Technik;Kurz;Kurz""")
         Assert.Equal(0, Run("/userxml", "/ioc", "/user:ben", "/output:" & outDir))
@@ -240,7 +240,7 @@ Public Class LocalJobsTests
     End Sub
 
     <Fact>
-    Public Sub J13_ImageFromSignatureIsCroppedFromTheLeft()
+    Public Sub ImageFromSignatureIsCroppedFromTheLeft()
         ' The box lies at the right edge of the 2000 x 2000 rendering: left 1950, top 0.
         WriteSettings("PicFromSig=""Standard""", "PicxLeft=""1950""", "PicxTop=""0""", "PicxWidth=""50""", "PicxHeight=""300""", "PicxQuality=""90""")
         Assert.Equal(0, Run("/userxml", "/ioc", "/user:anna", "/output:" & outDir))
@@ -252,7 +252,7 @@ Public Class LocalJobsTests
     End Sub
 
     <Fact>
-    Public Sub J14_QrCodeOfTheFilledTemplate()
+    Public Sub QrCodeOfTheFilledTemplate()
         WriteSettings()
         Assert.Equal(0, Run("/userxml", "/ioc", "/user:anna", "/output:" & outDir))
         Using img = Image.FromFile(Out(Path.Combine("Images", "qr-anna.jpg")))
@@ -277,7 +277,7 @@ Public Class LocalJobsTests
     End Sub
 
     <Fact>
-    Public Sub J16_KerioSettingsGetTheSignature()
+    Public Sub KerioSettingsGetTheSignature()
         Template("kerio.cfg", "<?xml version=""1.0"" encoding=""utf-8""?><config><module name=""webmail""><variable name=""mailSignature""></variable></module></config>")
         WriteSettings()
         Dim store = Path.Combine(dir, "kerio") & Path.DirectorySeparatorChar
@@ -288,7 +288,7 @@ Public Class LocalJobsTests
     End Sub
 
     <Fact>
-    Public Sub J16_GSuiteSignatureThroughCIGSuite()
+    Public Sub GSuiteSignatureThroughCIGSuite()
         ' 001's CI-GSuite.exe with its settings, against the Google stand-in's store.
         Dim gsuite = Path.Combine(dir, "gsuite")
         Directory.CreateDirectory(gsuite)
@@ -313,7 +313,7 @@ Public Class LocalJobsTests
     End Sub
 
     <Fact>
-    Public Sub J17_MacInfoFileListsTheSignatures()
+    Public Sub MacInfoFileListsTheSignatures()
         SeedOutlookProfile("anna@corp.example")
         WriteSettings()
         Assert.Equal(0, Run("/userxml", "/ioc", "/setmac", "/user:anna", "/output:" & outDir))
@@ -326,7 +326,7 @@ Public Class LocalJobsTests
     End Sub
 
     <Fact>
-    Public Sub J18_EveryCopyFileOfAnEntryIsParsed()
+    Public Sub EveryCopyFileOfAnEntryIsParsed()
         Template("vcard.txt", "Name=@@givenName @@sn" & vbCrLf)
         Template("info.txt", "Abteilung=@@department" & vbCrLf)
         WriteSettings("DefCopyFiles1=""vcard.txt;@@sAMAccountName.vcf;yes;info.txt;info_@@sAMAccountName.txt;yes""")
@@ -336,7 +336,7 @@ Public Class LocalJobsTests
     End Sub
 
     <Fact>
-    Public Sub J19_AutoAdminRefusesAUserOutsideTheAdminGroups()
+    Public Sub AutoAdminRefusesAUserOutsideTheAdminGroups()
         WriteSettings()
         ' Without a directory the user is looked up in the database, which is missing: one error.
         Assert.Equal(1, Run("/forcedebug", "/autoadmin"))
@@ -347,7 +347,7 @@ Public Class LocalJobsTests
     End Sub
 
     <Fact>
-    Public Sub J20_PreviewWritesOnlyTheFirstUserAndNoRegistry()
+    Public Sub PreviewWritesOnlyTheFirstUserAndNoRegistry()
         SeedOutlookProfile("anna@corp.example")
         WriteSettings()
         Assert.Equal(0, Run("/userxml", "/preview", "/user:anna", "/output:" & outDir))
@@ -357,7 +357,7 @@ Public Class LocalJobsTests
     End Sub
 
     <Fact>
-    Public Sub J15_LogFileWithDebugLines()
+    Public Sub LogFileWithDebugLines()
         WriteSettings()
         Assert.Equal(0, Run("/userxml", "/ioc", "/debug", "/user:anna", "/output:" & outDir))
         Dim logs = Directory.GetFiles(Path.Combine(dir, "log"), "CylaVik_*_anna.log")
@@ -367,7 +367,7 @@ Public Class LocalJobsTests
     End Sub
 
     <Fact>
-    Public Sub J15_NoInfoLogDropsTheInformationOfTheRun()
+    Public Sub NoInfoLogDropsTheInformationOfTheRun()
         WriteSettings()
         Assert.Equal(0, Run("/userxml", "/ioc", "/noinfolog", "/user:anna", "/output:" & outDir))
         Assert.True(File.Exists(Out("Standard.htm")))
@@ -377,7 +377,7 @@ Public Class LocalJobsTests
     End Sub
 
     <Fact>
-    Public Sub J15_LogAndStatisticMailsToTheChosenServer()
+    Public Sub LogAndStatisticMailsToTheChosenServer()
         WriteSettings("MailLogsOverMail=""True""", "MailStatisticByMail=""True""",
                       "DefmyMailServers1=""$memberof=G-Technik;127.0.0.2;;;technik@corp.example;admin@corp.example;Technik-Log""",
                       "DefmyMailServers2=""$memberof=G-Vertrieb;127.0.0.1;;;cylavik@corp.example;admin@corp.example;Signatur-Log""")
@@ -394,7 +394,7 @@ Public Class LocalJobsTests
     End Sub
 
     <Fact>
-    Public Sub J15_NoMatchingMailServerSendsNothing()
+    Public Sub NoMatchingMailServerSendsNothing()
         WriteSettings("MailLogsOverMail=""True""", "DefmyMailServers1=""$memberof=G-Technik;127.0.0.1;;;technik@corp.example;admin@corp.example;Technik-Log""")
         Dim rc As Integer
         Dim mails = WithMailSink(Function() Run("/userxml", "/ioc", "/user:anna", "/output:" & outDir), rc)
@@ -404,7 +404,7 @@ Public Class LocalJobsTests
     End Sub
 
     <Fact>
-    Public Sub J1_M365NamesAreRewrittenOnTheNextRun()
+    Public Sub M365NamesAreRewrittenOnTheNextRun()
         WriteSettings()
         Assert.Equal(0, Run("/userxml", "/ioc", "/m365", "/user:anna", "/output:" & outDir))
         Assert.Equal(0, Run("/userxml", "/ioc", "/m365", "/user:anna", "/output:" & outDir))
@@ -413,7 +413,7 @@ Public Class LocalJobsTests
     End Sub
 
     <Fact>
-    Public Sub J1_NowFormatAfterThePlainWord()
+    Public Sub NowFormatAfterThePlainWord()
         Template("Standard.htm", "<html><body>nowformat: @@nowformat(yyyy)</body></html>")
         WriteSettings()
         Assert.Equal(0, Run("/userxml", "/ioc", "/user:anna", "/output:" & outDir))
@@ -422,7 +422,7 @@ Public Class LocalJobsTests
 
 End Class
 
-' J10: the other users of the share's list (PathForMultiUserSignatures\<user>.txt) each get their own
+' The other users of the share's list (PathForMultiUserSignatures\<user>.txt) each get their own
 ' signatures in the same run; their records come from the directory (the AD stand-in).
 <Collection("AD")>
 Public Class OtherUsersJobTests
@@ -432,7 +432,7 @@ Public Class OtherUsersJobTests
     End Sub
 
     <Fact>
-    Public Sub J10_EachListedUserGetsSignaturesOfTheirOwn()
+    Public Sub EachListedUserGetsSignaturesOfTheirOwn()
         Dim share = Path.Combine(dir, "multi")
         Directory.CreateDirectory(share)
         File.WriteAllText(Path.Combine(share, "jdoe.txt"), "mmuster" & vbCrLf & "asmith" & vbCrLf)
