@@ -42,15 +42,7 @@ Public Class frm_UserEditConfig
 
     Public frmEdit_lvwDescription As String = "Bezeichner"
     Public frmEdit_lvwValuetext As String = "Wert"
-    ''' <summary>
-    ''' NEW #56
-    ''' </summary>
-    ''' <remarks></remarks>
     Public frmEEdit_TxtTextHeader As String = "Bearbeiten:"
-    ''' <summary>
-    ''' NEW #56
-    ''' </summary>
-    ''' <remarks></remarks>
     Public frmEdit_cbRerunText As String = "OK führt CylaVik aus zur Aktualisierung der Signaturen (rerun)"
 
 #Region "Form Functions"
@@ -97,7 +89,6 @@ Public Class frm_UserEditConfig
             frmEdit_lvwValuetext = "Wert"
             frmEdit_btnOKText = "OK"
             frmEdit_btnCancelText = "Abbrechen"
-            '' New #56
             frmEEdit_TxtTextHeader = "Eintrag Bearbeiten"
             frmEdit_cbRerunText = "OK führt CylaVik aus zur Aktualisierung der Signaturen (rerun)"
         Else
@@ -114,7 +105,6 @@ Public Class frm_UserEditConfig
             frmEdit_lvwValuetext = "Value"
             frmEdit_btnOKText = "OK"
             frmEdit_btnCancelText = "Cancel"
-            '' New #56
             frmEEdit_TxtTextHeader = "Edit entry"
             frmEdit_cbRerunText = "OK runs CylaVik for refresh Signatures (rerun)"
         End If
@@ -270,14 +260,12 @@ Public Class frm_UserEditConfig
                                         End Try
                                     Case "EEditTxtTextHeader"
                                         Try
-                                            ''New #56
                                             frmEEdit_TxtTextHeader = Convert.ToString(objAttibValue)
 
                                         Catch ex As Exception
                                         End Try
                                     Case "cbRerunText", "cbRerun"
                                         Try
-                                            ''New #56
                                             frmEdit_cbRerunText = Convert.ToString(objAttibValue)
 
                                         Catch ex As Exception
