@@ -112,8 +112,7 @@ Public Class GoogleController
     End Function
 
     Private Function ParseStringProperty(ByVal propertyCollection As PropertyCollection, ByVal key As String) As String
-        Dim value As String = GetPropertyByName(propertyCollection, key)
-        Return value
+        Return GetPropertyByName(propertyCollection, key)
     End Function
 
     Private Function ParseSignaturesProperty(ByVal propertyCollection As PropertyCollection, ByVal key As String) As List(Of Signature)

@@ -16,10 +16,7 @@ Public Class clsWebService
     Private ewsService As Service
     Public ewsMailbox As Independentsoft.Exchange.Mailbox
     Private Const _Tls12 As System.Security.Authentication.SslProtocols = System.Security.Authentication.SslProtocols.Tls12
-    ''' <summary>
-    ''' 3072 is the numeric value of SecurityProtocolType.Tls12.
-    ''' </summary>
-    Private Const Tls12 As SecurityProtocolType = 3072
+    Private Const Tls12 As SecurityProtocolType = SecurityProtocolType.Tls12
 
     Public Sub New(sUser As String, sPassword As String, sDomain As String, bUseWIA As Boolean)
         Me.User = sUser

@@ -328,7 +328,6 @@ Partial Public Class frm_Config6
 
     End Sub
     Private Sub ComboBox_DrawItem(ByVal sender As Object, ByVal e As DrawItemEventArgs) Handles NumerPanelColorComboBox.DrawItem
-        Dim state As Boolean = (CInt(CInt(e.State) And 1) = 1)
         e.DrawBackground()
         e.DrawFocusRectangle()
         If e.Index >= 0 Then

@@ -12,8 +12,7 @@ Partial Module garbeLor
     ''' </summary>
     Public Function CropBitmap(ByRef bmp As Bitmap, ByVal cropX As Integer, ByVal cropY As Integer, ByVal cropWidth As Integer, ByVal cropHeight As Integer) As Bitmap
         Dim rect As New Rectangle(cropX, cropY, cropWidth, cropHeight)
-        Dim cropped As Bitmap = bmp.Clone(rect, bmp.PixelFormat)
-        Return cropped
+        Return bmp.Clone(rect, bmp.PixelFormat)
     End Function
     ''' <summary>
     ''' Returns relativePath resolved under baseFolder, or throws IOException when the result lies
