@@ -81,8 +81,8 @@ Public Class CICloudHandler
         Dim myUser As JToken = Nothing
         Log.Debug("Try to get user by Request.", EventLogEntryType.Information)
         Dim xAttributes As String = String.Empty
-        Dim bNoThumb As Boolean
-        Dim bNoJpegPhoto As Boolean
+        Dim bWithThumb As Boolean
+        Dim bWithJpegPhoto As Boolean
         Dim rS As RequestTypes.returnString
         ' Non-empty attributes joined by ";", e.g. "a", "", "c" at 0..2 with AdAttributeLength 2
         ' gives "a;c".
@@ -92,15 +92,15 @@ Public Class CICloudHandler
                 If i <> mySettings.AdAttributeLength Then xAttributes &= ";"
             End If
         Next
-        bNoThumb = Not mySettings.INI_5_NotSaveThumnail
-        bNoJpegPhoto = Not mySettings.INI_5_NotSavejpegPhoto
+        bWithThumb = Not mySettings.INI_5_NotSaveThumnail
+        bWithJpegPhoto = Not mySettings.INI_5_NotSavejpegPhoto
 
         If CreateSignaturesInAzureAsService Then
-            bNoThumb = False
-            bNoJpegPhoto = False
+            bWithThumb = False
+            bWithJpegPhoto = False
         End If
 
-        rS = New WebRequestPage("ciazure", sCustomer).GetCIUserFull(sMail, xAttributes, bNoThumb, bNoJpegPhoto)
+        rS = New WebRequestPage("ciazure", sCustomer).GetCIUserFull(sMail, xAttributes, bWithThumb, bWithJpegPhoto)
         If rS.responseState.ToLower() = "error" Then
             WriteToEventLog($"Could Not Read User from CI-Cloud-Portal: ({sMail}) - " & rS.responseValue, EventLogEntryType.Error)
         Else

@@ -406,7 +406,7 @@ Public Class clsServiceMailbox
                 Dim foundedCryptedString As String = rxm.Groups.Item(2).Value
                 If countOfChars = foundedCryptedString.Length Then
                     Try
-                        xmlString = EnCryptString(foundedCryptedString)
+                        xmlString = DeCryptString(foundedCryptedString)
                     Catch ex As Exception
                         WriteToEventLog("Error: xmlServiceGetXmlFromCryptedString (RegEx) - crypted string could not get uncrypted.")
                         Throw New Exception(ex.Message.ToString())
@@ -1024,8 +1024,8 @@ Public Class clsServiceMailbox
         Return ReturnString
     End Function
 
-    Public Function EnCryptString(sCrypted As String) As String
-        Dim qqq As String = String.Empty
+    Public Function DeCryptString(sCrypted As String) As String
+        Dim sPlain As String = String.Empty
 
         If sCrypted <> String.Empty Then
             Try
@@ -1052,7 +1052,7 @@ Public Class clsServiceMailbox
                 'Abrufen des Password aus dem Stream
                 Dim iLoaded As Integer = csDecrypt.Read(abPlain, 0, abPlain.Length)
                 'Zuweisen des eingänglichen Password-Strings zu einer Variablen
-                qqq = Encoding.UTF8.GetString(abPlain, 0, iLoaded)
+                sPlain = Encoding.UTF8.GetString(abPlain, 0, iLoaded)
                 'Schließen der Streams
                 csDecrypt.Close()
                 'Freigeben der Streams aus dem Speicher
@@ -1062,7 +1062,7 @@ Public Class clsServiceMailbox
                 WriteToEventLog("MBox PassWord_EnCrypt")
             End Try
         End If
-        Return qqq
+        Return sPlain
     End Function
     Public Function CryptString(sEnCrypted As String) As String
         'In dieser Funktion wird der eingegebene Text verschlüsselt und zurückgegeben
@@ -1179,20 +1179,20 @@ Public Class clsServiceMailbox
                                         Select Case fInfo.Extension.ToLower
                                             Case ".db"
                                             Case Else
-                                                Dim qqq = System.Drawing.Image.FromFile(fInfo.FullName)
+                                                Dim templateImage = System.Drawing.Image.FromFile(fInfo.FullName)
                                                 modEventLog.WriteToEventLog(fInfo.FullName)
                                                 Dim sBase64 As String = String.Empty
                                                 Select Case fInfo.Extension.ToLower
                                                     Case ".gif"
-                                                        sBase64 = ImageToBase64(fInfo.FullName, qqq, Drawing.Imaging.ImageFormat.Gif)
+                                                        sBase64 = ImageToBase64(fInfo.FullName, templateImage, Drawing.Imaging.ImageFormat.Gif)
                                                     Case ".jpg"
-                                                        sBase64 = ImageToBase64(fInfo.FullName, qqq, Drawing.Imaging.ImageFormat.Jpeg)
+                                                        sBase64 = ImageToBase64(fInfo.FullName, templateImage, Drawing.Imaging.ImageFormat.Jpeg)
                                                     Case ".png"
-                                                        sBase64 = ImageToBase64(fInfo.FullName, qqq, Drawing.Imaging.ImageFormat.Png)
+                                                        sBase64 = ImageToBase64(fInfo.FullName, templateImage, Drawing.Imaging.ImageFormat.Png)
                                                     Case ".emf"
-                                                        sBase64 = ImageToBase64(fInfo.FullName, qqq, Drawing.Imaging.ImageFormat.Emf)
+                                                        sBase64 = ImageToBase64(fInfo.FullName, templateImage, Drawing.Imaging.ImageFormat.Emf)
                                                 End Select
-                                                qqq.Dispose()
+                                                templateImage.Dispose()
                                                 If Not String.IsNullOrEmpty(sBase64) Then
                                                     Dim sImageName As String = fInfo.FullName.Substring(TemplatePath.Length).Replace("\", "/")
                                                     sList.Add(fInfo.Name & ";" & _

@@ -585,9 +585,9 @@ Public Class clsWebService
             If DebugMode Then WriteToEventLog("Mail = " + CurrentUser.Mail)
 
             ' get out of office setting
-            Dim ooo As OutOfOfficeResponse = ewsService.GetOutOfOffice(mailbox)
+            Dim oofResponse As OutOfOfficeResponse = ewsService.GetOutOfOffice(mailbox)
             If DebugMode Then WriteToEventLog("responce")
-            Dim oofSettings As OutOfOffice = ooo.OutOfOffice
+            Dim oofSettings As OutOfOffice = oofResponse.OutOfOffice
             ' A response without settings ends with False and nothing is written.
             If oofSettings Is Nothing Then
                 If DebugMode Then WriteToEventLog("out of office is NOTHING!")

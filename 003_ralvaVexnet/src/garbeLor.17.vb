@@ -354,12 +354,12 @@ Partial Module garbeLor
                                 ss.SearchScope = SearchScope.Subtree
                                 Using allResults As System.DirectoryServices.SearchResultCollection = ss.FindAll()
                                 If allResults.Count > 0 Then
-                                    Dim srhh As SearchResult
-                                    For Each srhh In allResults
+                                    Dim serverResult As SearchResult
+                                    For Each serverResult In allResults
                                         ' The version is the second space-separated token of
                                         ' serialNumber. Example: "Version 15.1 (Build 1)" gives
                                         ' "15.1". If several servers match, the last one wins.
-                                        Dim sn As String = srhh.Properties("serialNumber")(0).ToString
+                                        Dim sn As String = serverResult.Properties("serialNumber")(0).ToString
                                         Dim OwaVersion = sn.Split(" ")(1)
                                         CurrentUser.msExchHomeServerVersion = OwaVersion
                                     Next

@@ -433,8 +433,8 @@ Partial Module garbeLor
                                     If DebugMode Then modEventLog.WriteToEventLog("WTR2K3 Memberof start", EventLogEntryType.Information)
                                     ' Mid(…, 11) drops the ten characters of "$memberof=", and the
                                     ' group name reaches FoundUserInGroup in lower case.
-                                    Dim vgr As String = Mid(strAccountName(xx).ToLower, 11)
-                                    If clsReplacements.FoundUserInGroup(vgr, CurrentUser, mySettings) Then
+                                    Dim groupName As String = Mid(strAccountName(xx).ToLower, 11)
+                                    If clsReplacements.FoundUserInGroup(groupName, CurrentUser, mySettings) Then
                                         NewPrefix = clsReplacements.ReplaceTxTVariable(strSignatureName(xx), CurrentUser, mySettings)
                                         FRPrefix = clsReplacements.ReplaceTxTVariable(strSignatureRFName(xx), CurrentUser, mySettings)
                                     Else
@@ -444,11 +444,11 @@ Partial Module garbeLor
                                     'Neu 3.0.7
                                     '$memberof<>
                                 ElseIf strAccountName(xx).ToLower.StartsWith("$memberof<>") Then
-                                    Dim vgr As String = Mid(strAccountName(xx).ToLower, 12)
-                                    If DebugMode Then modEventLog.WriteToEventLog("MemberOf<> to find in FillUserSignatures: " & vgr, EventLogEntryType.Information)
+                                    Dim groupName As String = Mid(strAccountName(xx).ToLower, 12)
+                                    If DebugMode Then modEventLog.WriteToEventLog("MemberOf<> to find in FillUserSignatures: " & groupName, EventLogEntryType.Information)
                                     ' The "<>" form applies the rule only when FoundUserInGroup
                                     ' reports no membership.
-                                    If Not clsReplacements.FoundUserInGroup(vgr, CurrentUser, mySettings) Then
+                                    If Not clsReplacements.FoundUserInGroup(groupName, CurrentUser, mySettings) Then
                                         NewPrefix = clsReplacements.ReplaceTxTVariable(strSignatureName(xx), CurrentUser, mySettings)
                                         FRPrefix = clsReplacements.ReplaceTxTVariable(strSignatureRFName(xx), CurrentUser, mySettings)
                                     Else

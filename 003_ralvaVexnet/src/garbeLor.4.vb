@@ -43,18 +43,18 @@ Partial Module garbeLor
 
             Dim aDV() As String = sDownloadVersion.Split(".")
 
-            Dim bws As Boolean = False
+            Dim bFourPartVersion As Boolean = False
 
             Dim DMajor As Integer = 0
             Dim DMinor As Integer = 0
             Dim DBuild As Integer = 0
             Dim DRevision As Integer = 0
 
-            ' Only a four-part version is compared. With any other count bws stays False, nothing
+            ' Only a four-part version is compared. With any other count bFourPartVersion stays False, nothing
             ' counts as newer, and the method returns -1. CInt throws on a part that is not
             ' numeric.
             If aDV.Length = 4 Then
-                bws = True
+                bFourPartVersion = True
                 DMajor = CInt(aDV(0))
                 DMinor = CInt(aDV(1))
                 DBuild = CInt(aDV(2))
@@ -67,7 +67,7 @@ Partial Module garbeLor
             Dim ERevision As Integer = My.Application.Info.Version.Revision
 
             Dim bNewVersion As Boolean = False
-            If bws Then
+            If bFourPartVersion Then
                 If DMajor <> EMajor Then
                     bNewVersion = DMajor > EMajor
                 ElseIf DMinor <> EMinor Then
@@ -206,7 +206,7 @@ Partial Module garbeLor
 
             Dim aDV() As String = sDownloadVersion.Split(".")
 
-            Dim bws As Boolean = False
+            Dim bFourPartVersion As Boolean = False
 
             Dim DMajor As Integer = 0
             Dim DMinor As Integer = 0
@@ -214,7 +214,7 @@ Partial Module garbeLor
             Dim DRevision As Integer = 0
 
             If aDV.Length = 4 Then
-                bws = True
+                bFourPartVersion = True
                 DMajor = CInt(aDV(0))
                 DMinor = CInt(aDV(1))
                 DBuild = CInt(aDV(2))
@@ -227,7 +227,7 @@ Partial Module garbeLor
             Dim ERevision As Integer = My.Application.Info.Version.Revision
 
             Dim bNewVersion As Boolean = False
-            If bws Then
+            If bFourPartVersion Then
                 If DMajor <> EMajor Then
                     bNewVersion = DMajor > EMajor
                 ElseIf DMinor <> EMinor Then

@@ -189,11 +189,11 @@ Partial Module garbeLor
                     ' application settings define cCustomerPath or cSignaturesPath. If any switch
                     ' is given, all three values are passed on as they are, empty or not.
                     If String.IsNullOrEmpty(sCci) AndAlso String.IsNullOrEmpty(sCcp) AndAlso String.IsNullOrEmpty(sCco) Then
-                        Dim wrpd As New WebRequestPage("", "")
+                        Dim requestPage As New WebRequestPage("", "")
 
                         WriteToEventLog(OtherUser, EventLogEntryType.Information)
 
-                        Dim ret As RequestTypes.returnString = wrpd.GetCustomerByDomain(OtherUser)
+                        Dim ret As RequestTypes.returnString = requestPage.GetCustomerByDomain(OtherUser)
                         If ret.responseState = "ok" Then
                             WriteToEventLog("CylaVik 1a - " & ret.responseState & " - " & ret.returnValue)
                             Dim cCustomerPath As String = "S:\Customers"
@@ -2088,11 +2088,11 @@ Partial Module garbeLor
                     If bIgnoreReadWhileMultiFiles = True Then
                         ' Beginn der Vorgänge!
                         If Not String.IsNullOrEmpty(mySettings.INI_TerminalServer) Then
-                            Dim CTS As Boolean = CheckTerminalServer()
-                            If DebugMode = True Then WriteToEventLog("Checking Terminalserver Result: " & CTS.ToString, EventLogEntryType.Information)
+                            Dim bTerminalServer As Boolean = CheckTerminalServer()
+                            If DebugMode = True Then WriteToEventLog("Checking Terminalserver Result: " & bTerminalServer.ToString, EventLogEntryType.Information)
                             ' In a terminal-server session the registry path is prefixed with the
                             ' user's SID.
-                            If CTS = True Then
+                            If bTerminalServer = True Then
                                 OtherRegistryPath = CurrentUser.objectSid & "\"
                                 If DebugMode = True Then WriteToEventLog("OtherRegistryPath: " & OtherRegistryPath, EventLogEntryType.Information)
 
