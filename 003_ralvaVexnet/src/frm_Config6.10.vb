@@ -292,7 +292,7 @@ Partial Public Class frm_Config6
     ''' ShowBluePanel7 covers the content before the timer starts, and EnableTimer1 at the end
     ''' starts the slide-out. Errors during load are shown, not rethrown, so the form still opens.
     ''' </summary>
-    Private Sub frm_Config3_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frm_Config6_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
             ShowBluePanel7()
             Me.pnlConfig.Visible = False
@@ -541,7 +541,7 @@ Partial Public Class frm_Config6
 
     Private Sub PictureBox1_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox1.MouseLeave
     End Sub
-    Private Sub ppw10big_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbw10big.MouseLeave
+    Private Sub pbw10big_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbw10big.MouseLeave
         Me.pbw10big.Visible = False
     End Sub
 
@@ -575,7 +575,7 @@ Partial Public Class frm_Config6
 
 #End Region 'OWA
 #Region "doubleLoockImage"
-    Private Sub PictureBox5_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbTitleLogo.MouseHover
+    Private Sub pbTitleLogo_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbTitleLogo.MouseHover
         If Me.pbLogoBig.Visible = False Then
             Me.pbLogoBig.Visible = True
             ' The large logo is placed 2 pixels up and left of the small one, so it covers it.
@@ -584,11 +584,11 @@ Partial Public Class frm_Config6
         End If
     End Sub
 
-    Private Sub PictureBox6_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbLogoBig.MouseLeave
+    Private Sub pbLogoBig_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbLogoBig.MouseLeave
         Me.pbLogoBig.Visible = False
     End Sub
 
-    Private Sub PictureBox6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbLogoBig.Click
+    Private Sub pbLogoBig_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbLogoBig.Click
         System.Diagnostics.Process.Start("http://www.signature-vendor.example")
     End Sub
 #End Region
@@ -599,7 +599,7 @@ Partial Public Class frm_Config6
         End If
     End Sub
 
-    Private Sub ppw10big_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbw10big.Click
+    Private Sub pbw10big_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbw10big.Click
         If Me.cboLanguage.Text.ToLower.StartsWith("de") Then
             MessageBox.Show("GALVENO-Sign ist Zertifiziert durch Microsoft und VeriSign.", "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else

@@ -131,7 +131,7 @@ Public Class frm_OWAExtend
         End If
     End Sub
 
-    Private Sub frm_Config_Activated(sender As Object, e As EventArgs) Handles Me.Activated
+    Private Sub frm_OWAExtend_Activated(sender As Object, e As EventArgs) Handles Me.Activated
         If Not StartupComplete Then
             StartupComplete = True
         End If
@@ -226,7 +226,7 @@ Public Class frm_OWAExtend
         End If
     End Sub
 
-    Private Sub frm_Config3_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frm_OWAExtend_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Init()
     End Sub
 

@@ -63,7 +63,7 @@ Public Class frm_Proxy
             bnApply.Enabled = True
         End If
     End Sub
-    Private Sub frm_Config_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub frm_Proxy_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         If StartupComplete = False Then
             StartupComplete = True
         End If
@@ -139,7 +139,7 @@ Public Class frm_Proxy
         End If
     End Sub
 
-    Private Sub frm_Config3_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frm_Proxy_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Init()
     End Sub
 
