@@ -4,7 +4,7 @@ Imports System.Runtime.Serialization
 
 ''' <summary>
 ''' The replies of the cloud portal: its SOAP service (RequestPageHttp) and its REST calls
-''' (garbeLor.28) answer with these. responseState is "ok" or "error", responseValue the message.
+''' (garbeLor.CloudApi.vb) answer with these. responseState is "ok" or "error", responseValue the message.
 ''' </summary>
 Namespace RequestTypes
 

@@ -1,5 +1,5 @@
 ' Stand-in for the cloud portal host that 003 (ralvaVexnet) calls: one process serving the SOAP
-' service (WebRequestPage, RequestPageHttp.asmx) and the REST API (garbeLor.28: v1.0/CylaVik/...)
+' service (WebRequestPage, RequestPageHttp.asmx) and the REST API (garbeLor.CloudApi.vb: v1.0/CylaVik/...)
 ' on the local addresses the program picks with /islocal, answering from the data folder
 ' (PortalStore.vb). Started and stopped by portal.sh.
 '

@@ -1,4 +1,4 @@
-' Stand-in for the cloud portal's REST API that 003 calls (garbeLor.28): /servicestate,
+' Stand-in for the cloud portal's REST API that 003 calls (garbeLor.CloudApi.vb): /servicestate,
 ' v1.0/CylaVik/Check/ (gives a bearer token for a customer's web code, sent veiled, and customer
 ' number), and with that token and the customer's web code and number in the CustomWC/CustomId
 ' headers: GetCIUser/<name>, GetFile/<name> (subfolder in the CustomDir header) and

@@ -1,4 +1,4 @@
-' Stands in for cylavik-ews-update.exe, the updater that 003's EWS self-update (garbeLor.2.vb
+' Stands in for cylavik-ews-update.exe, the updater that 003's EWS self-update (garbeLor.UpdatesAndSplash.vb
 ' DownloadAndHandleEWSUpdate) writes from its resource ci_sign_ews_update beside cylavik.exe and starts
 ' with no arguments; the maker's updater can't be had. Once no cylavik.exe process runs, it replaces
 ' cylavik.exe of its own folder with the unpacked cylavik.exe.update, then starts cylavik.exe again.
