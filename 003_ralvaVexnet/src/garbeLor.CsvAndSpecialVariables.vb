@@ -38,9 +38,7 @@ Partial Module garbeLor
 
             Dim cntEmptyLines As Integer = 0
             For i = cntSkipLineOnSplitByTab To myLines.Length - 1
-                ' The split above handles CRLF, LF and CR breaks. Removing any LF left over
-                ' keeps that stray character out of the first column.
-                line = myLines(i).Replace(vbLf, "")
+                line = myLines(i)
                 If Not String.IsNullOrEmpty(line.Trim) Then
                     Dim x As New Replacement
                     ' Only the first line after the header decides the separator: no tab but a
@@ -110,7 +108,7 @@ Partial Module garbeLor
             Dim cntEmptyLines As Integer = 0
 
             'Diese funktion dient nur zum finden der ReadNVCol
-            line = myLines(0).Replace(vbLf, "")
+            line = myLines(0)
             If Not String.IsNullOrEmpty(line.Trim) Then
                 myLine = line.Split(vbTab)
                 For j = 1 To myLine.Length - 1
