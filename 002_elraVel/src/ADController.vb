@@ -119,7 +119,7 @@ Public Class ADController
                     WriteToEventLog("Init EX1", EventLogEntryType.Information)
                     ' Each IPv4 address of the domain is probed in turn, and the first that
                     ' passes CheckAdController wins. If none passes, adController keeps the
-                    ' value that failed above. Exceptions in this block are not rethrown.
+                    ' value that failed above, and the failed bind reaches the retry in New.
                     Dim ipHostEntry As IPHostEntry = Dns.GetHostEntry(domainName)
                     For Each adrip As IPAddress In ipHostEntry.AddressList
                         If adrip.AddressFamily = AddressFamily.InterNetwork Then
@@ -139,11 +139,17 @@ Public Class ADController
 
                     StartMod.LastSucessFullADController = adController
                 Catch ex2 As Exception
-
+                    Throw
                 End Try
 
 
             End Try
+        Else
+            ' A given controller is used as it is: the naming contexts are read from it and the
+            ' root entry binds to it, so a failed bind reaches the retry in New as well.
+            CheckAdController(adController, domainPathES, userName, password)
+            _rootADEntry = New DirectoryEntry("LDAP://" + adController + "/" + domainPathES, _userName, _password, AuthenticationTypes.Secure)
+            _rootADEntry.RefreshCache()
         End If
 
         _adController = adController
