@@ -296,9 +296,9 @@ Public Class ADController
         Return groupResult
     End Function
     Public Sub UpdateUser(ByVal user As User)
-        ' The distinguished name is used directly as the ADsPath and bound with the stored
+        ' The distinguished name gets the current controller prefix and is bound with the stored
         ' credentials. Fields that are Nothing on the User stay unchanged in the directory.
-        Using userDE As New DirectoryEntry(user.DistinguishedName, _userName, _password)
+        Using userDE As New DirectoryEntry(GetPathStartup() + user.DistinguishedName, _userName, _password)
             'AddressFields
             SetProperty(userDE, "physicalDeliveryOfficeName", user.PhysicalDeliveryOfficeName)
             SetProperty(userDE, "telephoneNumber", user.TelephoneNumber)

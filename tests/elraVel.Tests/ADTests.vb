@@ -59,4 +59,18 @@ Public Class ADTests
         Assert.ThrowsAny(Of Exception)(Function() New ADController("corp.example", "svc-signature", "wrong"))
     End Sub
 
+    <Fact>
+    Public Sub Controller_UpdateUserWritesTheFetchedUser()
+        Dim c As New ADController("corp.example", "svc-signature", ADStandIn.AdminPassword)
+        Dim u As User = c.GetUserBysAMAccountName("jdoe")
+        u.pager = "511"
+        c.UpdateUser(u)
+        Try
+            Assert.Equal("511", c.GetUserBysAMAccountName("jdoe").pager)
+        Finally
+            u.pager = "510"
+            c.UpdateUser(u)
+        End Try
+    End Sub
+
 End Class
