@@ -565,7 +565,7 @@ Public Class ADController
     Public Function GetGroup(ByVal SearchGroup As String) As Group
         WriteToEventLog("GetGroup: " & SearchGroup, EventLogEntryType.Information)
         'get the top entry of the domain!!!
-        Using rootDE As DirectoryEntry = GetDirectoryObject()
+        Dim rootDE As DirectoryEntry = GetDirectoryObject()
 
             Dim groupsSearch = New DirectorySearcher
             WriteToEventLog("GetGroup1", EventLogEntryType.Information)
@@ -598,7 +598,6 @@ Public Class ADController
                 ' A missing group yields Group.Empty rather than Nothing.
                 Return Group.Empty
             End If
-        End Using
     End Function
     Public Function IsGroupMember(ByVal memberPath As String, ByVal groupPath As String) As Boolean
         ' Paths without "CN=" are rejected before Substring, which would otherwise get -1.
