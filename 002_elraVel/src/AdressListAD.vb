@@ -152,8 +152,8 @@ Public Class AdressListAD
 
    
     Private Sub GridEX2_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles GridEX2.DoubleClick
-        ' Closes with OK using the SelectedUser that SelectionChanged last stored.
-        Me.DialogResult = DialogResult.OK
+        ' Closes with OK, as the OK button does, only while OK is enabled (a valid row is selected).
+        If Me.bnOK.Enabled Then Me.DialogResult = DialogResult.OK
     End Sub
 
     Private Sub GridEX2_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles GridEX2.SelectionChanged

@@ -73,4 +73,13 @@ Public Class ADTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub AddressList_DoubleClickWhileOkIsDisabledDoesNotConfirm()
+        Using f As New AdressListAD
+            f.SelectedUser = New GALUser With {.Mail = "jdoe@corp.example"}
+            GetType(AdressListAD).GetMethod("GridEX2_DoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {f.GridEX2, EventArgs.Empty})
+            Assert.NotEqual(Windows.Forms.DialogResult.OK, f.DialogResult)
+        End Using
+    End Sub
+
 End Class
