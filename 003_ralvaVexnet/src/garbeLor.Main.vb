@@ -1043,16 +1043,14 @@ Partial Module garbeLor
                                                     Dim myFiles As New List(Of String)
                                                     Dim myDownloadedFiles As New List(Of String)
 
-                                                    Dim sTempTemplatefolder As String = PathForOpen
+                                                    Dim sTempTemplatefolder As String = PathForOpen & "__" & Now.Year.ToString("0000") & Now.Month.ToString("00") & Now.Day.ToString("00") & Now.Hour.ToString("00") & Now.Minute.ToString("00") & "\"
                                                     ' The previous template folder is moved aside to a
                                                     ' sibling named after PathForOpen plus "__" and a
                                                     ' yyyyMMddHHmm stamp. It stays there while files are
                                                     ' compared, and it is deleted after the download.
                                                     ' PathForOpen then points at the EWSModePath
-                                                    ' subfolder. When PathForOpen already ends with
-                                                    ' EWSModePath, both names refer to the same folder.
+                                                    ' subfolder, unless it already ends with EWSModePath.
                                                     If Not PathForOpen.EndsWith(EWSModePath) Then
-                                                        sTempTemplatefolder = PathForOpen & "__" & Now.Year.ToString("0000") & Now.Month.ToString("00") & Now.Day.ToString("00") & Now.Hour.ToString("00") & Now.Minute.ToString("00") & "\"
                                                         PathForOpen = Path.Combine(PathForOpen, EWSModePath)
                                                     End If
 

@@ -16,9 +16,9 @@ Public Class ExchangeRun
     Private ReadOnly home As String
 
     ' The program's folder (templates beside it), the user's home and the store lie side by side.
-    Public Sub New()
+    Public Sub New(Optional folder As String = "app")
         root = Path.Combine(Path.GetTempPath(), "cvex_" & Guid.NewGuid().ToString("N"))
-        Dir = Path.Combine(root, "app")
+        Dir = Path.Combine(root, folder)
         Store = Path.Combine(root, "store")
         home = Path.Combine(root, "home")
         Directory.CreateDirectory(Dir)
@@ -295,9 +295,13 @@ Public Class ExchangeServiceMailboxTests
 
     Private Const Host As String = "127.0.0.1"
     Private Const Mailbox As String = "signatures@example.test"
-    Private ReadOnly r As New ExchangeRun()
+    Private r As New ExchangeRun()
 
     Public Sub New(ad As ADStandIn)
+        Accounts()
+    End Sub
+
+    Private Sub Accounts()
         r.Accounts(Host, "signatures@example.test;signatures;Sig-1;Signature Service", "admin@example.test;svc-signature;" & ADStandIn.AdminPassword & ";Signature Admin")
     End Sub
 
@@ -376,6 +380,21 @@ Public Class ExchangeServiceMailboxTests
         Assert.True(File.Exists(Path.Combine(ewsMode, "Standard.htm")))
         Assert.True(File.Exists(Path.Combine(ewsMode, "__ewsfilelist.txt")))
         Assert.True(File.Exists(Path.Combine(ewsMode, "images", "logo.png")))
+        Assert.Contains("<p>Anna Smith</p>", File.ReadAllText(Path.Combine(r.Signatures(), "Standard.htm")))
+    End Sub
+
+    <Fact>
+    Public Sub EwsRunMode_FromTheEwsModeFolderKeepsTheTemplatesItFetched()
+        ' The program itself lies in a folder named as the EWS-mode folder the templates are fetched into.
+        r.Dispose()
+        r = New ExchangeRun("__EWS-Mode")
+        Accounts()
+        EwsSettings(ADStandIn.AdminPassword)
+        r.Run("jdoe", "/ewssyncall")
+        File.Delete(Path.Combine(r.Dir, "Standard.htm"))
+        EwsSettings(ADStandIn.AdminPassword, "UseActiveDirectory=""True""", "EWSWhileUserNotinAD=""True""", "OtherDomain=""127.0.0.1:1/DC=corp,DC=example""")
+        r.Run("asmith", "/ews")
+        Assert.Contains("<p>@@givenName @@sn</p>", File.ReadAllText(Path.Combine(r.Dir, "Standard.htm")))
         Assert.Contains("<p>Anna Smith</p>", File.ReadAllText(Path.Combine(r.Signatures(), "Standard.htm")))
     End Sub
 
