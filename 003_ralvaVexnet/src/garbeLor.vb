@@ -460,9 +460,8 @@ Partial Module garbeLor
     Private Function CheckForDownload(ByVal sTempInformation As List(Of String), ByVal sInformation As List(Of String), ByVal sPathForTemp As String, ByVal sPathforOpen As String, ByVal sFile As String) As Boolean
 
         If sTempInformation.Count > 0 Then
-            ' This is a substring match, not an equality test. The first entry of sInformation
-            ' that contains sFile wins, so a short name can match a longer path.
-            Dim finding As String = sInformation.Find(Function(x) x.Contains(sFile))
+            ' The entry of sFile is the line that starts with sFile and ";".
+            Dim finding As String = sInformation.Find(Function(x) x.Trim.StartsWith(sFile & ";", StringComparison.Ordinal))
             If Not String.IsNullOrEmpty(finding) Then
                 ' The entry must appear unchanged in the cached list. A differing entry for the
                 ' same file means the cache is out of date.

@@ -181,6 +181,8 @@ Public Class CloudPortalTests
     <Fact>
     Public Sub Sync_RunTakesTheCloudSettingsTheUserAndTheTemplates()
         clsCylaVikXML.XMLWriterCylaVik(Path.Combine(dir, "CylaVik.xml"), portal.Settings("local"), False)
+        ' A template whose name holds "Standard.htm" and that stays unchanged; the list names it first.
+        File.WriteAllText(Path.Combine(portal.Folder, "files", "MyStandard.htm"), "<html><body>@@sn</body></html>")
         Dim log As String = Run()
 
         Dim cylavik As String = Path.Combine(dir, "home", ".local", "share", "cylavik")
