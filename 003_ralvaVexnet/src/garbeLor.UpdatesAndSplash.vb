@@ -134,19 +134,7 @@ Partial Module garbeLor
             bUpdateExe = False
             Dim FVI As FileVersionInfo = FileVersionInfo.GetVersionInfo(Path.Combine(Application.StartupPath, "cylavik.exe"))
             If sVersion_Latest <> String.Empty Then
-                Dim vv_AppLocal As Int64 = Convert.ToInt64(FVI.FileVersion.Replace(".", ""))
-                Dim vv_AppServer As Int64 = Convert.ToInt64(sVersion_Latest.Replace(".", ""))
-                If vv_AppLocal = 7000 Then vv_AppLocal = 70000 'ci-cloud - no main-version
-                If vv_AppLocal = 7001 Then vv_AppLocal = 70001 'ci-cloud - no main-version
-                If vv_AppLocal = 7002 Then vv_AppLocal = 70002 'ci-cloud - no main-version
-                If vv_AppLocal = 7003 Then vv_AppLocal = 70003 'ci-cloud - no main-version
-                If vv_AppLocal = 7004 Then vv_AppLocal = 70004 'ci-cloud - no main-version
-                If vv_AppLocal = 7005 Then vv_AppLocal = 70005 'ci-cloud - no main-version
-                If vv_AppLocal = 7006 Then vv_AppLocal = 70006 'ci-cloud - no main-version
-                If vv_AppLocal = 7007 Then vv_AppLocal = 70007 'ci-cloud - no main-version
-                If vv_AppLocal = 7008 Then vv_AppLocal = 70008 'ci-cloud - no main-version
-                If vv_AppLocal = 7009 Then vv_AppLocal = 70009 'ci-cloud - no main-version
-                If vv_AppServer > vv_AppLocal Then bUpdateExe = True
+                If New Version(sVersion_Latest.Trim) > New Version(FVI.FileVersion) Then bUpdateExe = True
             End If
         End If
         '-----------------
