@@ -475,7 +475,7 @@ Partial Module garbeLor
                     If LoadSaveUnicode Then
                         Encoder = Encoding.Unicode
                     End If
-                    Dim SplitLength = listCloudFilesPath(1).Length - 1
+                    Dim SplitLength = listCloudFilesPath.Count - 1
                     For iCounter As Integer = 0 To SplitLength
 
                     Next
