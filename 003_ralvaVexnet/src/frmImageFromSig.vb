@@ -80,6 +80,7 @@ Public Class frmImageFromSig
 		tbifsheight.Text = cf.tbifsheight.Text
 		Setlanguage()
 		SomeChanged = False
+		StartupComplete = True
 	End Sub
 
 	Private Sub Setlanguage()
@@ -94,7 +95,7 @@ Public Class frmImageFromSig
 		End If
 	End Sub
 
-	Private Sub tbifstop_TextChanged(sender As Object, e As EventArgs) Handles tbifswidth.TextChanged, _
+	Private Sub tbifstop_TextChanged(sender As Object, e As EventArgs) Handles tbifsheight.TextChanged, _
 			tbifswidth.TextChanged, _
 			tbifstop.TextChanged, _
 			tbifsleft.TextChanged
@@ -157,9 +158,9 @@ Public Class frmImageFromSig
 
 			Dim myImageCodecInfo As System.Drawing.Imaging.ImageCodecInfo = GetEncoder(System.Drawing.Imaging.ImageFormat.Jpeg)
 
-			myEncoderParameter = New System.Drawing.Imaging.EncoderParameter(myEncoder, mySettings.INI_PicxQuality)
+			myEncoderParameter = New System.Drawing.Imaging.EncoderParameter(myEncoder, CLng(Val(mySettings.INI_PicxQuality)))
 			myEncoderParameters.Param(0) = myEncoderParameter
-			image.Save(System.IO.Path.Combine(A, "ifs_@@sAMAccountName.jpg"))
+			image.Save(System.IO.Path.Combine(A, "ifs_@@sAMAccountName.jpg"), myImageCodecInfo, myEncoderParameters)
 		Catch ex As Exception
 			If DebugMode Then WriteToEventLog("ERROR in SignatureToImage: " + ex.ToString, EventLogEntryType.[Error])
 		End Try

@@ -300,6 +300,57 @@ Public Class ConfigDialogTests
         End Try
     End Sub
 
+    ' Answers the next message box or input box: fills its text box with text, if given, and clicks the
+    ' button named answer. Dispose it once the dialog is over.
+    Friend Shared Function Answering(answer As String, Optional text As String = Nothing) As Timer
+        Dim timer As New Timer With {.Interval = 300}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                                       Dim b As Button = f.Controls.OfType(Of Button)().FirstOrDefault(Function(x) x.Text = answer)
+                                       If b Is Nothing Then Continue For
+                                       timer.Stop()
+                                       If text IsNot Nothing Then f.Controls.OfType(Of TextBox)().First().Text = text
+                                       b.PerformClick()
+                                   Next
+                               End Sub
+        timer.Start()
+        Return timer
+    End Function
+
+    <Fact>
+    Public Sub ImageFromSig_BackOffersToKeepTheEditedScope()
+        garbeLor.mySettings = ShippedSettings()
+        Dim dlg As frm_Config6 = OpenDialog()
+        Dim frm As New frmImageFromSig
+        frm.Show()
+        frm.tbifsheight.Text = "120"
+        Using Answering("Yes")
+            frm.BackButton()
+        End Using
+        Assert.Equal("120", dlg.tbifsheight.Text)
+    End Sub
+
+    <Fact>
+    Public Sub ImageFromSig_SavesAJpegOfTheConfiguredQuality()
+        garbeLor.mySettings = ShippedSettings()
+        OpenDialog()
+        Dim frm As New frmImageFromSig
+        frm.Show()
+        frm.Controls.Find("urlTextBox", True)(0).Text = "file://" & Path.Combine(dir, "Standard.htm")
+        Dim saved As String = Path.Combine(dir, "Images", "ifs_@@sAMAccountName.jpg")
+        Dim lengths As New List(Of Long)
+        For Each quality As String In {"95", "10"}
+            garbeLor.mySettings.INI_PicxQuality = quality
+            frm.Button1.PerformClick()
+            Using img As Image = Image.FromStream(New MemoryStream(File.ReadAllBytes(saved)))
+                Assert.True(img.RawFormat.Equals(Imaging.ImageFormat.Jpeg))
+            End Using
+            lengths.Add(New FileInfo(saved).Length)
+        Next
+        Assert.True(lengths(1) < lengths(0), String.Join(" ", lengths))
+        frm.Close()
+    End Sub
+
     <Fact>
     Public Sub QrCode_WritesTemplateAndSampleWithEitherGenerator()
         garbeLor.mySettings = ShippedSettings()
