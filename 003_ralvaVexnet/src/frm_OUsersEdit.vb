@@ -160,16 +160,16 @@ Public Class frm_OUsersEdit
             Else
                 'Classic Path Dateien anzeigen...
                 Try
-                    ' Any read error is swallowed and the textbox keeps its previous text.
+                    ' A read error empties the textbox, so the previous entry's text is not shown
+                    ' or saved under this name.
                     sEditfile = myPath & CurrentUser.sAMAccountName & ".txt"
                     If IsUnicode(sEditfile) Then
                         Me.tbContent.Text = System.IO.File.ReadAllText(sEditfile, System.Text.Encoding.Unicode)
                     Else
                         Me.tbContent.Text = System.IO.File.ReadAllText(sEditfile, System.Text.Encoding.Default)
                     End If
-                    'Show selected File in Textbox
-                    Me.tbContent.Text = System.IO.File.ReadAllText(sEditfile)
                 Catch ex As Exception
+                    Me.tbContent.Text = String.Empty
                 End Try
 
             End If

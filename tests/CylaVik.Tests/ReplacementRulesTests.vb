@@ -146,6 +146,20 @@ Public Class ReplacementRulesTests
         Assert.Equal("mmuster@corp.example" & Environment.NewLine, editor.tbContent.Text)
     End Sub
 
+    ' An entry without its .txt file (any file of the share is listed) shows no list, not the one shown before.
+    <Fact>
+    Public Sub OtherUsers_EntryWithoutItsTextFileShowsNoList()
+        File.WriteAllText(Path.Combine(dir, "aaron.ini"), "[x]")
+        garbeLor.CurrentUser = New CIUser With {.sAMAccountName = "jdoe"}
+        Dim editor As New frm_OUsersEdit
+        Assert.True(editor.Init(dir & Path.DirectorySeparatorChar, False))
+        editor.Show()
+        editor.tbContent.Text = "ben"
+        editor.ShowSelectedUser()
+        Assert.Equal("aaron", garbeLor.CurrentUser.sAMAccountName)
+        Assert.Equal("", editor.tbContent.Text)
+    End Sub
+
 End Class
 
 <CollectionDefinition("CylaVikModule", DisableParallelization:=True)>
