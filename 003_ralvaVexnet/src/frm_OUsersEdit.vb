@@ -215,7 +215,7 @@ Public Class frm_OUsersEdit
                 'Prüfen ob der Benutzer noch nicht seine Signatur abgelegt hat...
                 For n As Integer = 0 To lvwFiles.Items.Count - 1
                     ' Names compare without case; an existing name leaves without selecting it.
-                    If sName.ToLower = lvwFiles.Items(n).Text.ToLower Then
+                    If sName.Replace(" ", "-").ToLower = lvwFiles.Items(n).Text.ToLower Then
                         'Die Datei existiert bereits!!!
                         Exit Sub
                     End If
@@ -229,7 +229,7 @@ Public Class frm_OUsersEdit
                 For n As Integer = 0 To lvwFiles.Items.Count - 1
                     ' The list was rebuilt by the save, so the new row is searched again;
                     ' selecting it raises SelectedIndexChanged, which loads the entry.
-                    If lvwFiles.Items(n).Text.ToLower = sName.ToLower Then
+                    If lvwFiles.Items(n).Text.ToLower = sName.Replace(" ", "-").ToLower Then
                         'Select Item in List
                         lvwFiles.Items(n).Selected = True
                         'Focus Textbox

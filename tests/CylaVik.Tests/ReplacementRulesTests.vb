@@ -146,6 +146,19 @@ Public Class ReplacementRulesTests
         Assert.Equal("mmuster@corp.example" & Environment.NewLine, editor.tbContent.Text)
     End Sub
 
+    ' Adding a name whose entry exists (its file has "-" for the spaces) keeps that entry's list.
+    <Fact>
+    Public Sub OtherUsers_AddingAnExistingNameKeepsItsList()
+        File.WriteAllText(Path.Combine(dir, "Anna-Berg.txt"), "ben", Text.Encoding.Unicode)
+        garbeLor.CurrentUser = New CIUser With {.sAMAccountName = "jdoe"}
+        Dim editor As New frm_OUsersEdit
+        Assert.True(editor.Init(dir & Path.DirectorySeparatorChar, False))
+        Using ConfigDialogTests.Answering("OK", "Anna Berg")
+            GetType(frm_OUsersEdit).GetMethod("cmdAdd_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(editor, {Nothing, EventArgs.Empty})
+        End Using
+        Assert.Equal("ben", File.ReadAllText(Path.Combine(dir, "Anna-Berg.txt")))
+    End Sub
+
     ' An entry without its .txt file (any file of the share is listed) shows no list, not the one shown before.
     <Fact>
     Public Sub OtherUsers_EntryWithoutItsTextFileShowsNoList()
