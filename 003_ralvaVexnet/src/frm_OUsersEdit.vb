@@ -179,7 +179,9 @@ Public Class frm_OUsersEdit
     Private Sub lvwFiles_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles lvwFiles.SelectedIndexChanged
         If Me.StartupComplete Then
             'Änderungen speichern? - Antrag:
-            If Me.lvwFiles.SelectedItems.Count = 0 Then
+            ' Unsaved edits are asked for while their entry is still loaded: a click on another entry
+            ' first leaves nothing selected, and CheckButtonState then empties the textbox.
+            If Me.lvwFiles.SelectedItems.Count = 0 AndAlso Not isModified Then
                 CheckButtonState()
                 Exit Sub
             Else
@@ -356,6 +358,8 @@ Public Class frm_OUsersEdit
         End Try
 
         'Selektierter Eintrag aus der ListView entfernen
+        ' Edits of the deleted entry are dropped, so removing its row does not offer to save them.
+        isModified = False
         lvwFiles.Items(selectedIndex).Remove()
 
         'Lösch Button lässt sich nur ausführen, wenn ein Item in der ListView ausgewählt ist, daher nur prüfen...

@@ -173,6 +173,24 @@ Public Class ReplacementRulesTests
         Assert.Equal("", editor.tbContent.Text)
     End Sub
 
+    ' Picking another entry asks to save the edited list; Yes saves it to the entry it was edited for.
+    <Fact>
+    Public Sub OtherUsers_EditsAreSavedWhenAnotherEntryIsPicked()
+        File.WriteAllText(Path.Combine(dir, "anna.txt"), "ben", Text.Encoding.Unicode)
+        File.WriteAllText(Path.Combine(dir, "max.txt"), "jdoe", Text.Encoding.Unicode)
+        garbeLor.CurrentUser = New CIUser With {.sAMAccountName = "jdoe"}
+        Dim editor As New frm_OUsersEdit
+        Assert.True(editor.Init(dir & Path.DirectorySeparatorChar, False))
+        editor.Show()
+        editor.tbContent.Text = "ben" & vbCrLf & "asmith"
+        GetType(frm_OUsersEdit).GetMethod("tbContent_KeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(editor, {editor.tbContent, New KeyPressEventArgs("h"c)})
+        Using ConfigDialogTests.Answering("Yes")
+            editor.lvwFiles.Items(1).Selected = True
+        End Using
+        Assert.Equal("ben" & vbCrLf & "asmith", File.ReadAllText(Path.Combine(dir, "anna.txt")))
+        Assert.Equal("jdoe", editor.tbContent.Text)
+    End Sub
+
 End Class
 
 <CollectionDefinition("CylaVikModule", DisableParallelization:=True)>
