@@ -117,6 +117,7 @@ Partial Public Class frm_Config6
                             tboad3.TextChanged, _
                             tboad2.TextChanged, _
                             tboad1.TextChanged, _
+                            tbifsheight.TextChanged, _
                             tbifswidth.TextChanged, _
                             tbifstop.TextChanged, _
                             tbifsleft.TextChanged, _

@@ -331,6 +331,17 @@ Public Class ConfigDialogTests
     End Sub
 
     <Fact>
+    Public Sub ScopeHeightEditEnablesApply()
+        garbeLor.mySettings = ShippedSettings()
+        Dim dlg As frm_Config6 = OpenDialog()
+        GetType(frm_Config6).GetMethod("frm_Config_Activated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dlg, {dlg, EventArgs.Empty})
+        dlg.CheckButtonState()
+        Assert.False(dlg.bnApply.Enabled)
+        dlg.tbifsheight.Text = "121"
+        Assert.True(dlg.bnApply.Enabled)
+    End Sub
+
+    <Fact>
     Public Sub ImageFromSig_SavesAJpegOfTheConfiguredQuality()
         garbeLor.mySettings = ShippedSettings()
         OpenDialog()
