@@ -73,8 +73,9 @@ Public Class SpezVar
     End Sub
 
     ''' <summary>
-    ''' Rebuilds SVars and the grid from the template file. Any failure is swallowed, leaving
-    ''' whatever was loaded up to that point.
+    ''' Rebuilds SVars and the grid from the template file. A failure is shown (when a file is
+    ''' chosen) and clears lblFileName, so that a save cannot write the part loaded up to that
+    ''' point over the file.
     ''' </summary>
     Public Function ReadSpecialVariables(ByVal sPath As String) As String
         Dim EditorBasePath As String = "file:///" & StartMod.MyProjectPath.Replace("\", "/") & "/"
@@ -148,8 +149,8 @@ Public Class SpezVar
                 End If
 
                 sv.visibility = visibility
-                ' A second block with a name already in SVars makes Add throw. The empty Catch
-                ' then ends loading, so the blocks after it are neither listed nor kept in SVars.
+                ' A second block with a name already in SVars makes Add throw. The Catch then
+                ' ends loading, so the blocks after it are neither listed nor kept in SVars.
                 SVars.Add(sv.Name, sv)
 
                 ' Only visible entries get a grid row. The grid therefore may hold fewer entries
@@ -191,7 +192,8 @@ Public Class SpezVar
             Dim colList As List(Of Description) = StartMod.cDescription.LoadDescription()
             StartMod.formSpecialVarList.ShowDescription(colList)
         Catch ex As Exception
-
+            lblFileName.Text = String.Empty
+            If StartMod.myMainForm.cbcSpecialVar.Text <> "" Then MessageBox.Show(ex.ToString, StartMod.clr(StartMod.gSettings.UserLanguage).ReturnLngString(clsLanguageStringContainer.LngString.MsgError), MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
         Return returnValue
     End Function

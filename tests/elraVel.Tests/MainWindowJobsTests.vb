@@ -22,6 +22,8 @@ Public Class MainWindowJobsTests
             StartMod.clr.Add("en", New clsLanguageStringContainer(Path.GetTempPath(), "en"))
         End If
         If StartMod.myMainForm Is Nothing Then StartMod.myMainForm = New Mainform()
+        ' The forms of an earlier case would read their file again when the date below changes.
+        StartMod.formSpecialVar = Nothing
         StartMod.myMainForm.CalendarCombo1.Checked = False
         StartMod.myMainForm.bcwpcompatible.Checked = False
         modManagerXML.INI_ManagerUnicodeAuto = False
@@ -44,6 +46,22 @@ Public Class MainWindowJobsTests
         StartMod.formSpecialVar = New SpezVar
         StartMod.formSpecialVar.ReadSpecialVariables(dir)
     End Sub
+
+    ''' <summary>Runs a job, closing each message box it shows; returns their captions.</summary>
+    Private Shared Function MessageBoxesOf(job As Action) As List(Of String)
+        Dim captions As New List(Of String)
+        Using t As New System.Windows.Forms.Timer With {.Interval = 200}
+            AddHandler t.Tick, Sub()
+                                   For Each f In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form)().Where(Function(x) x.GetType().Name = "MessageBoxForm").ToList()
+                                       captions.Add(f.Text)
+                                       f.Close()
+                                   Next
+                               End Sub
+            t.Start()
+            job()
+        End Using
+        Return captions
+    End Function
 
     Private Function GridColumn(column As String) As List(Of String)
         Dim g = StartMod.formSpecialVarList.GridEX2
@@ -108,6 +126,15 @@ Public Class MainWindowJobsTests
         StartMod.formSpecialVarList.GridEX2.Row = 0
         StartMod.formSpecialVar.SaveSpecialVarsAndCreateRtfTxt()
         Assert.Contains("Meet us at the fair", File.ReadAllText(Path.Combine(dir, "Marketing.htm")))
+    End Sub
+
+    <Fact>
+    Public Sub SpecialVariables_AFileThatCannotBeReadWholeIsReportedAndNotOverwritten()
+        Dim sFile As String = Path.Combine(dir, "Dup.htm")
+        File.WriteAllText(sFile, "<html><body>{##A}x{end ##A}{##A}y{end ##A}{##B}z{end ##B}</body></html>", Encoding.Default)
+        Assert.Single(MessageBoxesOf(Sub() OpenSpecialVariables("Dup.htm")))
+        MessageBoxesOf(Sub() StartMod.formSpecialVar.SaveSpecialVarsAndCreateRtfTxt())
+        Assert.Contains("{##B}z{end ##B}", File.ReadAllText(sFile))
     End Sub
 
     <Fact>
