@@ -118,7 +118,7 @@ Public Class SpezVar
                         StartMod.myMainForm.UiStatusBar1.Panels(1).Text = StartMod.cLoggedInUser.SvPattern
                         Dim Arrcstm As String() = StartMod.cLoggedInUser.SvPattern.Split(CChar("|"))
                         For a1 = 0 To Arrcstm.Length - 1
-                            If Arrcstm(a1).StartsWith("*") And Arrcstm(a1).EndsWith("*") Then
+                            If Arrcstm(a1).Length > 1 And Arrcstm(a1).StartsWith("*") And Arrcstm(a1).EndsWith("*") Then
                                 Dim tmp As String = Arrcstm(a1).Substring(1).ToLower()
                                 tmp = tmp.Substring(0, tmp.Length - 1).ToLower()
                                 If sv.Name.ToLower().Contains(tmp) Then

@@ -129,6 +129,14 @@ Public Class MainWindowJobsTests
     End Sub
 
     <Fact>
+    Public Sub SpecialVariables_APatternPartOfOnlyAStarShowsEveryVariable()
+        File.WriteAllText(Path.Combine(dir, "Marketing.htm"), TwoBlocks, Encoding.Default)
+        StartMod.cLoggedInUser = New clsLoggedInUser("jdoe") With {.SvPattern = "*"}
+        OpenSpecialVariables("Marketing.htm")
+        Assert.Equal({"Winter", "Fair"}, GridColumn("Variable").ToArray())
+    End Sub
+
+    <Fact>
     Public Sub SpecialVariables_AFileThatCannotBeReadWholeIsReportedAndNotOverwritten()
         Dim sFile As String = Path.Combine(dir, "Dup.htm")
         File.WriteAllText(sFile, "<html><body>{##A}x{end ##A}{##A}y{end ##A}{##B}z{end ##B}</body></html>", Encoding.Default)
