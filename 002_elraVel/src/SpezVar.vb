@@ -32,6 +32,7 @@ Public Class SpezVar
         End Set
     End Property
     Public mylastSelIndex As Integer = -1
+    Public mylastSelRow As Janus.Windows.GridEX.GridEXRow
 
     Public Sub Init()
         WriteToEventLog("SInit1", EventLogEntryType.Information)

@@ -49,8 +49,8 @@ Public Class SpezVarList
             If formSpecialVar.mylastSelIndex > -1 Then
                 ' The stored value has the form {##Name}{dats dd.MM.yyyy}{date dd.MM.yyyy}body{end
                 ' ##Name}, and both date tags are optional. The row written to is the previously
-                ' selected one, because mylastSelIndex is updated only further down.
-                Dim myValue As String = "{##" & Me.GridEX2.GetRow(formSpecialVar.mylastSelIndex).Cells("Variable").Value.ToString & "}"
+                ' selected one, because mylastSelRow is updated only further down.
+                Dim myValue As String = "{##" & formSpecialVar.mylastSelRow.Cells("Variable").Value.ToString & "}"
                 If formSpecialVar.DateTimePicker1.Checked Then
                     myValue = myValue & "{dats " & formSpecialVar.DateTimePicker1.Value.ToString("dd.MM.yyyy") & "}"
                 End If
@@ -70,8 +70,8 @@ Public Class SpezVarList
                 ' "</body></html>" is removed only when the two tags are adjacent and exactly in
                 ' this form.
                 myValue = myValue & tempText.Replace("<body>", "").Replace("</body></html>", "")
-                myValue = myValue & "{end ##" & Me.GridEX2.GetRow(formSpecialVar.mylastSelIndex).Cells("Variable").Value.ToString & "}"
-                Dim gridRow As Janus.Windows.GridEX.GridEXRow = Me.GridEX2.GetRow(formSpecialVar.mylastSelIndex)
+                myValue = myValue & "{end ##" & formSpecialVar.mylastSelRow.Cells("Variable").Value.ToString & "}"
+                Dim gridRow As Janus.Windows.GridEX.GridEXRow = formSpecialVar.mylastSelRow
 
                 gridRow.BeginEdit()
                 gridRow.Cells("Value").Value = myValue
@@ -86,8 +86,10 @@ Public Class SpezVarList
                 Exit Sub
             End If
 
-            ' Position is stored so the next selection change saves the editor back into this row.
+            ' The row itself is stored so the next selection change saves the editor back into
+            ' this row, even when a filter typed meanwhile has moved the positions.
             formSpecialVar.mylastSelIndex = Me.GridEX2.SelectedItems(0).Position
+            formSpecialVar.mylastSelRow = Me.GridEX2.SelectedItems(0).GetRow
             ' zeige den content der selektierten Position im Editor an
             Dim html As String = CStr(Me.GridEX2.SelectedItems(0).GetRow.Cells("Value").Value)
 

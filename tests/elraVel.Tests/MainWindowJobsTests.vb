@@ -129,6 +129,20 @@ Public Class MainWindowJobsTests
     End Sub
 
     <Fact>
+    Public Sub SpecialVariables_EditorTextStaysWithItsVariableWhenTheFilterRowHidesIt()
+        File.WriteAllText(Path.Combine(dir, "Marketing.htm"), TwoBlocks, Encoding.Default)
+        OpenSpecialVariables("Marketing.htm")
+        Dim g = StartMod.formSpecialVarList.GridEX2
+        g.Row = 0
+        StartMod.formSpecialVar.Editor.Text = "<html><head></head><body>Spring offer</body></html>"
+        Dim filter = g.Controls.OfType(Of System.Windows.Forms.Panel)().SelectMany(Function(p) p.Controls.OfType(Of System.Windows.Forms.TextBox)()).First(Function(tb) tb.Tag Is g.RootTable.Columns("Variable"))
+        filter.Text = "Fair"
+        filter.Text = ""
+        Assert.Contains("Spring offer", GridColumn("Value")(0))
+        Assert.Contains("Meet us at the fair", GridColumn("Value")(1))
+    End Sub
+
+    <Fact>
     Public Sub SpecialVariables_APatternPartOfOnlyAStarShowsEveryVariable()
         File.WriteAllText(Path.Combine(dir, "Marketing.htm"), TwoBlocks, Encoding.Default)
         StartMod.cLoggedInUser = New clsLoggedInUser("jdoe") With {.SvPattern = "*"}
