@@ -567,6 +567,7 @@ Public Class SpezVar
             Case ""
                 MessageBox.Show(StartMod.clr(StartMod.gSettings.UserLanguage).ReturnLngString(clsLanguageStringContainer.LngString.NoFileSelected), _
                     StartMod.clr(StartMod.gSettings.UserLanguage).ReturnLngString(clsLanguageStringContainer.LngString.MsgError), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Exit Sub
         End Select
         Dim fileTO As String = tmp.Substring(0, tmp.LastIndexOf("."))
         Dim strHTMFileName As String = fileTO & ".htm"

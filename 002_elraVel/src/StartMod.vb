@@ -1079,6 +1079,7 @@ Module StartMod
             Dim myFile As String = FileName
             If myFile = "" Then
                 MessageBox.Show(clr(gSettings.UserLanguage).ReturnLngString(clsLanguageStringContainer.LngString.NoFileSelected), clr(gSettings.UserLanguage).ReturnLngString(clsLanguageStringContainer.LngString.MsgError), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Exit Sub
             End If
             Dim myf1 As String = myFile.Substring(0, myFile.LastIndexOf("."))
             Dim myFileHtm As String = myf1 & ".htm"
@@ -1145,6 +1146,7 @@ Module StartMod
             Dim myFile As String = FileName
             If myFile = "" Then
                 MessageBox.Show(clr(gSettings.UserLanguage).ReturnLngString(clsLanguageStringContainer.LngString.NoFileSelected), clr(gSettings.UserLanguage).ReturnLngString(clsLanguageStringContainer.LngString.MsgError), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Exit Sub
             End If
             Dim myf1 As String = myFile.Substring(0, myFile.Length - 4)
 

@@ -237,6 +237,8 @@ Public Class MainWindowJobsTests
         StartMod.CreateUnicodeFilesManually(Path.Combine(dir, "Sig.htm"), False)
         Assert.True(StartMod.IsUnicode(Path.Combine(dir, "Sig.htm")))
         Assert.Equal("Grüße", File.ReadAllText(Path.Combine(dir, "Sig.txt"), Encoding.Unicode))
+        ' With no template open the command only says so.
+        Assert.Single(MessageBoxesOf(Sub() StartMod.CreateUnicodeFilesManually("", False)))
     End Sub
 
     <Fact>
