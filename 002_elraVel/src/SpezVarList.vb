@@ -76,6 +76,8 @@ Public Class SpezVarList
                 gridRow.BeginEdit()
                 gridRow.Cells("Value").Value = myValue
                 gridRow.EndEdit()
+                ' The save takes a row that the filter row hides from SVars, so it is kept there too.
+                formSpecialVar.SVars(gridRow.Cells("Variable").Value.ToString).Content = DefaultReplacementForHtm(myValue)
 
             End If
 

@@ -137,6 +137,9 @@ Public Class MainWindowJobsTests
         StartMod.formSpecialVar.Editor.Text = "<html><head></head><body>Spring offer</body></html>"
         Dim filter = g.Controls.OfType(Of System.Windows.Forms.Panel)().SelectMany(Function(p) p.Controls.OfType(Of System.Windows.Forms.TextBox)()).First(Function(tb) tb.Tag Is g.RootTable.Columns("Variable"))
         filter.Text = "Fair"
+        ' Saved while the filter still hides it.
+        StartMod.formSpecialVar.SaveSpecialVarsAndCreateRtfTxt()
+        Assert.Contains("{##Winter}{dats 01.12.2026}{date 28.02.2027}Spring offer{end ##Winter}", File.ReadAllText(Path.Combine(dir, "Marketing.htm")))
         filter.Text = ""
         Assert.Contains("Spring offer", GridColumn("Value")(0))
         Assert.Contains("Meet us at the fair", GridColumn("Value")(1))
