@@ -3,9 +3,10 @@ Imports Xunit
 Imports elraVel
 
 ' The login of elraVel against the Active Directory stand-in (ADStandIn, domain corp.example): the
-' account table's $memberof= rule read from the directory, and the password check; ADController's
-' start, lookup and user update; the address list's double-click.
-' (The address list's search, CI-Web's group members and CI-Edit were run against the stand-in too, but closing
+' account table's $memberof= rule read from the directory, and the password check; the address list's
+' double-click.
+' (The address list's search, CI-Web's group members, CI-Edit and ADController's start, lookup and user
+' update were run against the stand-in too, but closing
 ' many directory connections in one test process now and then crashes Mono's runtime - its LDAP library
 ' aborts the connections' reader threads - so they have no test here.)
 <Collection("AD")>
@@ -46,31 +47,6 @@ Public Class ADTests
     <Fact>
     Public Sub Login_EmptyPasswordIsRefused()
         Assert.False(AuthenticateUser(GetDomainName(), "asmith", ""))
-    End Sub
-
-    <Fact>
-    Public Sub Controller_GivenControllerIsSearched()
-        Dim c As New ADController("corp.example", "svc-signature", ADStandIn.AdminPassword, "127.0.0.1")
-        Assert.Equal("John", c.GetUserBysAMAccountName("jdoe").givenName)
-    End Sub
-
-    <Fact>
-    Public Sub Controller_WrongPasswordFailsTheConstructor()
-        Assert.ThrowsAny(Of Exception)(Function() New ADController("corp.example", "svc-signature", "wrong"))
-    End Sub
-
-    <Fact>
-    Public Sub Controller_UpdateUserWritesTheFetchedUser()
-        Dim c As New ADController("corp.example", "svc-signature", ADStandIn.AdminPassword)
-        Dim u As User = c.GetUserBysAMAccountName("jdoe")
-        u.pager = "511"
-        c.UpdateUser(u)
-        Try
-            Assert.Equal("511", c.GetUserBysAMAccountName("jdoe").pager)
-        Finally
-            u.pager = "510"
-            c.UpdateUser(u)
-        End Try
     End Sub
 
     <Fact>
