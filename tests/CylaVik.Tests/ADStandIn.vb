@@ -61,8 +61,9 @@ Public Class ADStandIn
     ' (Novell.Directory.Ldap under System.DirectoryServices) now and then throws from its reader thread or a
     ' connection's finalizer when a connection closes, which ends the process: the program's config in the
     ' run's folder gets Mono's legacyUnhandledExceptionPolicy, under which such an exception ends that
-    ' thread only. The library may then block the runtime's finalizers at exit: a run that does not end is
-    ' stopped and started again (three runs at most), after beforeRetry.
+    ' thread only. The library may then block the runtime's finalizers at exit, or Mono aborts (exit code
+    ' 134, seen once in five runs of the assembly): a run that does not end is stopped, and such a run is
+    ' started again (three runs at most), after beforeRetry.
     Public Shared Function RunProgram(psi As ProcessStartInfo, Optional beforeRetry As Action = Nothing) As Integer
         Dim program = psi.Arguments.Split(" "c)(0)
         Dim config = Path.Combine(psi.WorkingDirectory, program & ".config")
@@ -75,9 +76,10 @@ Public Class ADStandIn
                 p.BeginErrorReadLine()
                 If p.WaitForExit(60000) Then
                     p.WaitForExit()
-                    Return p.ExitCode
+                    If p.ExitCode <> 134 Then Return p.ExitCode
+                Else
+                    p.Kill()
                 End If
-                p.Kill()
             End Using
             If beforeRetry IsNot Nothing Then beforeRetry()
         Next
