@@ -15,6 +15,8 @@ for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
   name=$(basename "$dll" .dll)
   timeout 300 mono "$runner" "$dll" -noshadow -xml "testresults/$name.xml" 2>&1 | tee "testresults/$name.out" | tail -40
   rc=${PIPESTATUS[0]}
+  # The failures again, with their messages, which the lines above may have left out.
+  grep -A8 "\[FAIL\]" "testresults/$name.out" | head -60
   # Mono itself sometimes aborts (a native crash, no result file or one without counts), or hangs unloading
   # the tests' domain after they have finished (time-out after "Finished:"): such an assembly runs once more.
   if ! grep -qs '<assembly [^>]* passed="' "testresults/$name.xml" && { [ "$rc" != 124 ] || grep -q "Finished: *$name\$" "testresults/$name.out"; }; then
