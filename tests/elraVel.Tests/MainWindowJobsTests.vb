@@ -50,10 +50,12 @@ Public Class MainWindowJobsTests
     ''' <summary>Runs a job, closing each message box it shows; returns their captions.</summary>
     Private Shared Function MessageBoxesOf(job As Action) As List(Of String)
         Dim captions As New List(Of String)
+        ' A box that a tick closes may still be listed at the next tick: each box counts once.
+        Dim seen As New HashSet(Of System.Windows.Forms.Form)
         Using t As New System.Windows.Forms.Timer With {.Interval = 200}
             AddHandler t.Tick, Sub()
                                    For Each f In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form)().Where(Function(x) x.GetType().Name = "MessageBoxForm").ToList()
-                                       captions.Add(f.Text)
+                                       If seen.Add(f) Then captions.Add(f.Text)
                                        f.Close()
                                    Next
                                End Sub
