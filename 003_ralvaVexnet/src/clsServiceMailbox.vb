@@ -1620,16 +1620,18 @@ Public Class clsServiceMailbox
                 Dim pagingview As New Independentsoft.Exchange.IndexedPageView(offset, Independentsoft.Exchange.IndexBasePoint.Beginning, 100)
                 Dim response As Independentsoft.Exchange.FindItemResponse = myServiceService.FindItem(contactsFolder, Independentsoft.Exchange.AppointmentPropertyPath.AllPropertyPaths, containsRestriction, pagingview)
 
+                Dim iDeleted As Integer = 0
                 For i As Integer = 0 To response.Items.Count - 1
                     If TypeOf response.Items(i) Is Independentsoft.Exchange.Contact Then
                         myServiceService.DeleteItem(response.Items(i).ItemId, Independentsoft.Exchange.DeleteType.HardDelete)
+                        iDeleted += 1
                     End If
                 Next
 
                 If response.IndexedPagingOffset >= response.TotalItemsInView Then
                     Exit Do
                 End If
-                offset = response.IndexedPagingOffset
+                offset = response.IndexedPagingOffset - iDeleted
                 RaiseEvent BgwInfo(response.IndexedPagingOffset, response.TotalItemsInView)
 
             Loop
@@ -1657,6 +1659,7 @@ Public Class clsServiceMailbox
                 Dim response As Independentsoft.Exchange.FindItemResponse = myServiceService.FindItem(contactsFolder, Independentsoft.Exchange.AppointmentPropertyPath.AllPropertyPaths, pagingview)
 
                 Dim oContact As Independentsoft.Exchange.Contact = Nothing
+                Dim iDeleted As Integer = 0
                 For i As Integer = 0 To response.Items.Count - 1
                     If TypeOf response.Items(i) Is Independentsoft.Exchange.Contact Then
                         oContact = myServiceService.GetContact(response.Items(i).ItemId)
@@ -1664,13 +1667,14 @@ Public Class clsServiceMailbox
                         Dim bDelete As Boolean = False
 
                         For j As Integer = 0 To tDelete.Count - 1
-                            If oContact.Email1Address.StartsWith(tDelete(j)) Then
+                            If oContact.Email1Address IsNot Nothing AndAlso oContact.Email1Address.StartsWith(tDelete(j)) Then
                                 bDelete = True
                                 Exit For
                             End If
                         Next
                         If bDelete Then
                             myServiceService.DeleteItem(response.Items(i).ItemId, Independentsoft.Exchange.DeleteType.HardDelete)
+                            iDeleted += 1
                         End If
                     End If
                 Next
@@ -1678,7 +1682,7 @@ Public Class clsServiceMailbox
                 If response.IndexedPagingOffset >= response.TotalItemsInView Then
                     Exit Do
                 End If
-                offset = response.IndexedPagingOffset
+                offset = response.IndexedPagingOffset - iDeleted
                 RaiseEvent BgwInfo(response.IndexedPagingOffset, response.TotalItemsInView)
 
             Loop

@@ -31,18 +31,20 @@ Public Module modShareEWS
         Do
             Dim pagingview As New Independentsoft.Exchange.IndexedPageView(offset, Independentsoft.Exchange.IndexBasePoint.Beginning, 100)
             Dim response As Independentsoft.Exchange.FindItemResponse = svc.FindItem(contactsFolder, Independentsoft.Exchange.ContactPropertyPath.AllPropertyPaths, containsRestriction, pagingview)
+            Dim iDeleted As Integer = 0
             For i As Integer = 0 To response.Items.Count - 1
                 If TypeOf response.Items(i) Is Independentsoft.Exchange.Contact Then
                     Dim c As Independentsoft.Exchange.Contact = response.Items(i)
                     If c.Email1Address IsNot Nothing AndAlso c.Email1Address.ToLower.EndsWith(TemplateDomain) Then
                         svc.DeleteItem(response.Items(i).ItemId, Independentsoft.Exchange.DeleteType.HardDelete)
+                        iDeleted += 1
                     End If
                 End If
             Next
             If response.IndexedPagingOffset >= response.TotalItemsInView Then
                 Exit Do
             End If
-            offset = response.IndexedPagingOffset
+            offset = response.IndexedPagingOffset - iDeleted
         Loop
         Return True
     End Function

@@ -318,8 +318,18 @@ Public Class ExchangeServiceMailboxTests
     <Fact>
     Public Sub EwsSyncTemplates_UploadsTemplatesImagesAndTheFileList()
         EwsSettings(ADStandIn.AdminPassword)
+        ' An earlier upload left more templates than one page of the mailbox search (100); all go.
+        Dim earlier = Path.Combine(r.Dir, "earlier")
+        Directory.CreateDirectory(earlier)
+        File.Copy(Path.Combine(r.Dir, "CylaVik.xml"), Path.Combine(earlier, "CylaVik.xml"))
+        For i = 1 To 120
+            File.WriteAllText(Path.Combine(earlier, "Old" & i & ".htm"), "<p>" & i & "</p>")
+        Next
+        r.Run("jdoe", "/input:" & earlier, "/ewsynctemplates")
+        Assert.Equal(120, r.Contacts(Host, Mailbox).Keys.Where(Function(k) k.Contains("_Old")).Count())
         r.Run("jdoe", "/ewsynctemplates")
         Dim stored = r.Contacts(Host, Mailbox)
+        Assert.DoesNotContain(stored.Keys, Function(k) k.Contains("_Old"))
         Assert.Contains("<p>@@givenName @@sn</p>", stored("_cylavik-mastertemplate_Standard.htm@defaultdomain.com"))
         Assert.Contains("_cylavik-mastertemplate_Standard.txt@defaultdomain.com", stored.Keys)
         Assert.Contains("_cylavik-mastertemplate_CylaVik.xml@defaultdomain.com", stored.Keys)
