@@ -318,9 +318,9 @@ Partial Module garbeLor
 
                     For i = 0 To allLang.Length - 1
                         ' The first line whose start matches the value, ignoring case, wins. A
-                        ' short prefix therefore selects the earliest matching line. Each line
-                        ' holds co;c;countryCode in that order.
-                        If allLang(i).ToLower.StartsWith(PropertyValue.ToLower) Then
+                        ' short prefix therefore selects the earliest matching line; an empty
+                        ' value matches none. Each line holds co;c;countryCode in that order.
+                        If PropertyValue <> "" AndAlso allLang(i).ToLower.StartsWith(PropertyValue.ToLower) Then
                             Dim oneLang As String() = Split(allLang(i), ";", -1, CompareMethod.Text)
                             ' Each SetProperty call commits and catches its own errors. A failure
                             ' on one field leaves the fields already written in place, and the

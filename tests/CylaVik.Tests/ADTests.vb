@@ -136,12 +136,18 @@ Public Class ADTests
 
     <Fact>
     Public Sub AutoAdmin_NeedsAnAdminGroup()
-        WriteSettings()
+        WriteSettings("UserDataPath=""" & Path.Combine(dir, "users") & """")
         Assert.Contains("Admin... Permission exit", Run("jdoe", "/autoadmin"))
         For Each l In Directory.GetFiles(dir, "CylaVik_*.log") : File.Delete(l) : Next
+        ' jdoe's data file empties the country; the table's first line is no match for it.
+        Directory.CreateDirectory(Path.Combine(dir, "users"))
+        File.WriteAllText(Path.Combine(dir, "users", "jdoe.xml"), "<Optionen><Option USER_CO="""" /></Optionen>", Encoding.Unicode)
+        File.WriteAllText(Path.Combine(dir, "langcodecs.txt"), "Afghanistan;AF;4" & Environment.NewLine & "Germany;DE;276")
         Dim log = Run("asmith", "/autoadmin")
         Assert.Contains("GALVENO-Sign Admin...", log)
         Assert.DoesNotContain("Permission exit", log)
+        Assert.Contains("CO, c, countryCode was not found in table.", log)
+        Assert.DoesNotContain("Afghanistan", log)
     End Sub
 
 End Class
