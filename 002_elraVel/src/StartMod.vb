@@ -1059,7 +1059,7 @@ Module StartMod
         ' UFT-8   /ASCII    Unicode
 
 
-        sr1 = New StreamReader(FileName, True)
+        sr1 = New StreamReader(FileName, System.Text.Encoding.Default, True)
         Dim InhaltText As String = sr1.ReadToEnd
         sr1.Close()
 
